@@ -1,0 +1,14 @@
+namespace Solrivel.Mivador.Baseball
+{
+    /// <summary>
+    /// プレーの対象の種別
+    /// </summary>
+    public enum PlayTargetKind
+    {
+        /// <summary>打者</summary>
+        Batter,
+
+        /// <summary>走者</summary>
+        Runner,
+    }
+}
