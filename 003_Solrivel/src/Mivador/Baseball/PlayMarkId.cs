@@ -1,4 +1,4 @@
-namespace Solrivel.Mivador.Baseball
+namespace Solrivel.Visco.Baseball
 {
     /// <summary>マークの種類の識別子</summary>
     public enum PlayMarkId

@@ -3,7 +3,7 @@ using System.Collections.Generic;
 using System.Linq;
 using System.Xml.Serialization;
 
-namespace Solrivel.Mivador.Baseball
+namespace Solrivel.Visco.Baseball
 {
     /// <summary>プレイ記録(守備妨害)を定義するクラスです。</summary>
     public class PlayRecordDefInterfere : PlayRecord

@@ -1,7 +1,7 @@
 using System;
 using System.Xml.Serialization;
 
-namespace Solrivel.Mivador.Baseball
+namespace Solrivel.Visco.Baseball
 {
     /// <summary>プレイ記録(打撃妨害)を定義するクラスです。</summary>
     public class PlayRecordInterfere : PlayRecordBall

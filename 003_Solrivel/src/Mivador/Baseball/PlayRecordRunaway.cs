@@ -2,7 +2,7 @@ using System;
 using System.Collections.Generic;
 using System.Xml.Serialization;
 
-namespace Solrivel.Mivador.Baseball
+namespace Solrivel.Visco.Baseball
 {
     /// <summary>プレイ記録(振り逃げ)を定義するクラスです。</summary>
     public class PlayRecordRunaway : PlayRecord

@@ -1,4 +1,4 @@
-namespace Solrivel.Mivador.Baseball
+namespace Solrivel.Visco.Baseball
 {
     #region APIインターフェース
     /// <summary>送信可能な掛打結果列挙型。</summary>
@@ -192,9 +192,9 @@ namespace Solrivel.Mivador.Baseball
     public enum FieldPlayer
     {
         /// <summary>
-        /// Values 1-9 are the fielders' scoring numbers; 0 has no member and is used as an empty
-        /// flow slot.
+        /// Values 1-9 are the fielders' scoring numbers; 0 is the empty flow slot.
         /// </summary>
+        NONE          = 0,
         Pitcher       = 1,
         Catcher       = 2,
         FirstBaseman  = 3,

@@ -1,4 +1,4 @@
-namespace Solrivel.Mivador.Baseball
+namespace Solrivel.Visco.Baseball
 {
     /// <summary>
     /// プレーの対象の種別

@@ -1,4 +1,4 @@
-namespace Solrivel.Mivador.Baseball
+namespace Solrivel.Visco.Baseball
 {
     /// <summary>選手ポジション</summary>
     public enum PlayerPosition

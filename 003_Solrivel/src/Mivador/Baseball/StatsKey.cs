@@ -1,4 +1,4 @@
-namespace Solrivel.Mivador.Baseball
+namespace Solrivel.Visco.Baseball
 {
     /// <summary>個人成績別の成績項目コード</summary>
     public enum StatsKey

@@ -195,7 +195,7 @@ namespace Solrivel.Visco.Baseball {
                 this.countUpDasuu();
 
                 this.DrawScoreMark(
-                    type == PlayRecordType.BuntFoul ? PlayMarkId.StrikeSacBunt : PlayMarkId.StrikeSwing,
+                    type == PlayRecordType.BuntFoul ? PlayMarkId.BuntFailure : PlayMarkId.StrikeSwing,
                     DrawingPosition.First);
 
                 this.BatterOut();
@@ -483,7 +483,7 @@ namespace Solrivel.Visco.Baseball {
 
                     // Honruida_ExtraAdvがOperateAdvanceに届いた時のため、
                     // この場合はOperateKakeen2で True にして、OperateAdvanceで False にしている。
-                    this._context.IsHomeRunning = true;
+                    this._context.IsHomeRunning = prm.Result == KakeenResult.Honruida_ExtraAdv;
                     break;
 
                 case KakeenResult.Yasen:
@@ -672,7 +672,6 @@ namespace Solrivel.Visco.Baseball {
                 {
                     if (battingOrders.Count >= 2)
                     {
-                        this.DrawDoublePlay(battingOrders);
                         break;
                     }
                     else
@@ -967,7 +966,7 @@ namespace Solrivel.Visco.Baseball {
                 {
                     var battingOrders = new List<int>();
                     battingOrders.Add(PlayerHelper.GetPreviousOrder(
-                        this._context.BattingOrder, writingOrder: 1));
+                        this._context.BattingOrder, prevCount: 1));
                     battingOrders.Add(prm.BattingOrder);
                     this.DrawDoublePlay(battingOrders);
 
@@ -975,7 +974,7 @@ namespace Solrivel.Visco.Baseball {
                     this.CountUpFieldingStats(StatsKey.Sankaninzuu,
                         this._context.Catcher);
 
-                    var countedFielders = new HashSet<FieldPlayer>() { FieldPlayer.C };
+                    var countedFielders = new HashSet<FieldPlayer>() { FieldPlayer.Catcher };
                     foreach (var flo in flow)
                     {
                         if (!countedFielders.Contains(flo)
@@ -1025,7 +1024,7 @@ namespace Solrivel.Visco.Baseball {
                     case MemberChangeMode.ChangePitcher:
                     case MemberChangeMode.ChangeFielder:
                         var newPlayer = this._context.FieldingListSet.MemberChange(mc, false);
-                        if (newPlayer.Position != PlayerPosition.NONE
+                        if (newPlayer.Position != PlayerPosition.Undefined
                             && newPlayer.Position != PlayerPosition.DesignatedHitter)
                         {
                             this.SetFieldingStats(StatsKey.Siai, newPlayer, 1);

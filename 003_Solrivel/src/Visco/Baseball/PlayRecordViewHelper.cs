@@ -76,7 +76,7 @@ namespace Solrivel.Visco.Baseball
                 {
                     // 進塁プレイの場合
                     PlayRecordAdvance adv = new PlayRecordAdvance(record.ToRecordString());
-                    if (adv.Reason == AdvanceReason.Honruida
+                    if (adv.Reason == AdvanceReason.NormalAdvance
                         || adv.Reason == AdvanceReason.Honruida_ExtraAdv)
                     {
                         // 攻撃結果の打者に関連する進塁の場合、紐付ける

@@ -155,7 +155,7 @@ namespace Solrivel.Visco.Baseball
             string memberTypeString = PlayerHelper.GetMemberTypeString(this);
             
             // 試合出場が1の場合、または交代選手でない場合に守備位置を表示する
-            if (this.FieldingStats.Siai == 1 || this.MemberType == MemberChangeMode.None)
+            if (this.FieldingStats.Siai == 1 || this.MemberType == MemberChangeMode.StartingMember)
             {
                 foreach (PlayerPosition p in this.PreviousPositions)
                 {

@@ -39,7 +39,7 @@ namespace Solrivel.Visco.Baseball {
 		public int LastFlowIndex{
 			get{
 				for(int i=PinchFlow.Length - 1; i>=0; i--){
-					if (PinchFlow[i] > FieldPlayer.None){
+					if (PinchFlow[i] > FieldPlayer.NONE){
 						return i;
 					}
 				}
