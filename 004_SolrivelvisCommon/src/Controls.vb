@@ -45,6 +45,15 @@ Public Class Controls
         End Get
     End Property
 
+    ''' <summary>
+    ''' The same row as the default property by index, under the name ShapeUtils uses.
+    ''' </summary>
+    Public ReadOnly Property Item(ByVal index As Short) As Control
+        Get
+            Return Row(index)
+        End Get
+    End Property
+
     Public Function Count() As Short
         Return MyVisioSection.Count
     End Function

@@ -106,4 +106,26 @@ Friend Class Routines
         End Try
     End Function
 
+    Friend Shared Sub SetGeometorysRowType(ByRef visShape As Visio.Shape, ByVal sectionIndex As Short, ByVal rowIndex As Short, ByVal rowType As Visio.VisRowTags)
+        Dim formulas As New System.Collections.Generic.List(Of String)
+        Dim visRow As Visio.Row
+        Dim i As Short
+        Try
+            ' A row's type cannot be written, so the row is replaced by a new row of that type at the
+            ' same index, and the old row's formulas are copied into it cell by cell.
+            visRow = visShape.Section(sectionIndex).Row(rowIndex)
+            For i = 0 To visRow.Count - 1
+                formulas.Add(visRow.Cell(i).Formula)
+            Next
+            visShape.DeleteRow(sectionIndex, rowIndex)
+            visShape.AddRow(sectionIndex, rowIndex, rowType)
+            visRow = visShape.Section(sectionIndex).Row(rowIndex)
+            For i = 0 To formulas.Count - 1
+                visRow.Cell(i).FormulaForce = formulas(i)
+            Next
+        Catch ex As Exception
+            Throw ex
+        End Try
+    End Sub
+
 End Class

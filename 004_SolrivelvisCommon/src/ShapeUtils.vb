@@ -307,7 +307,7 @@ Public Class ShapeUtils
             ' one of FlipX and FlipY set it gives +30 degrees.
             visShsht.ShapeTransform.SetAngle("IF(BITXOR(Sheet." & strVisGroupShapeID & "!FlipX,Sheet." & strVisGroupShapeID & "!FlipY),1,-1)*Sheet." & strVisGroupShapeID & "!Angle")
 
-            visShsht.LineFormat.SetLinePattern(0)   '線を表示させない
+            visShsht.LineFormat.SetLinePattern(CByte(0))   '線を表示させない
 
             visShsht.TextBlockFormat.SetTopMargin(0)    '上部マージンをなくす
             visShsht.TextBlockFormat.SetBottomMargin(0)
