@@ -293,7 +293,7 @@ Friend Class InputController
         Dim param As New PlayerFormParam
         Select Case menuType
             Case MasuMenuType.PinchHitter
-                param.Mode = MemberChangeMode.PinchHit
+                param.Mode = MemberChangeMode.PinchHitter
             Case MasuMenuType.PinchRunner
                 param.Mode = MemberChangeMode.PinchRunner
             Case MasuMenuType.ChangePitcher
@@ -350,7 +350,7 @@ Friend Class InputController
 
         ' A home run skips the auto-advance setting and the re-entry prompt; its advances are
         ' always generated.
-        If record.Result = KakeenResult.HomeRun Then
+        If record.Result = KakeenResult.Honruida_ExtraAdv Then
             '本塁打の場合は、本塁打後の入力を行う。
             Return AfterKakeen_Homerun(newState, record)
         Else
@@ -411,12 +411,12 @@ Friend Class InputController
                             End If
                             Dim advrec As New PlayRecordAdvance
                             advrec.BattingOrder = prevRunState.GetBattingOrderOnBase(i + 1).Value
-                            advrec.Reason = AdvanceReason.None
+                            advrec.Reason = AdvanceReason.NormalAdvance
                             advrec.AdvNum = frm.AdvNumOfRunners(i)
                             advrec.Continue = False
                             advrec.RelatedBatter = record.BattingOrder
                             ' Only a Choice_Hit result marks these advances as not earning RBIs.
-                            advrec.NotRBIs = (record.Result = KakeenResult.Choice_Hit)
+                            advrec.NotRBIs = (record.Result = KakeenResult.Yasen)
                             result.Add(advrec)
                         Next
                     End If
@@ -447,7 +447,7 @@ Friend Class InputController
             ' The first record is taken as the batted ball that is being replaced.
             If replacePlayRecors(0).Type = PlayRecordType.Kakeen2 Then
                 Dim kakeen As PlayRecordKakeen2 = CType(replacePlayRecors(0), PlayRecordKakeen2)
-                If kakeen.Result <> KakeenResult.HomeRun Then
+                If kakeen.Result <> KakeenResult.Honruida_ExtraAdv Then
                     result = True
                 End If
             End If
@@ -470,7 +470,7 @@ Friend Class InputController
                 '順位記録が存在するとき、進塁記録を行う
                 Dim advrec As New PlayRecordAdvance
                 advrec.BattingOrder = order.Value
-                advrec.Reason = AdvanceReason.None
+                advrec.Reason = AdvanceReason.NormalAdvance
                 ' Every runner scores: from third 4-3=1 base, from second 2, from first 3.
                 advrec.AdvNum = (4 - i)
                 advrec.Continue = False
@@ -483,7 +483,7 @@ Friend Class InputController
         'ホームランを打った打者を記録する
         Dim adv As New PlayRecordAdvance
         adv.BattingOrder = record.BattingOrder
-        adv.Reason = AdvanceReason.Homerun
+        adv.Reason = AdvanceReason.Honruida_ExtraAdv
         adv.AdvNum = 4
         adv.Continue = False
         adv.RelatedBatter = record.BattingOrder
@@ -503,41 +503,30 @@ Friend Class InputController
         ' bunts, 2 for a double, 3 for a triple, 4 for a home run. It is 0 for forced awards and
         ' event results, and -1 for fouls, which turns auto-advance off.
         Select Case result
-            Case KakeenResult.Ground_Out, KakeenResult.DoublePlay, KakeenResult.Hit
+            Case KakeenResult.Out, KakeenResult.Itiruida
                 Return 1
 
-            Case KakeenResult.Choice_Hit
+            Case KakeenResult.Yasen
                 Return 1
 
-            Case KakeenResult.Fly_SF, KakeenResult.Fly_SH
+            Case KakeenResult.Gihi, KakeenResult.Gida
                 Return 1
 
-            Case KakeenResult.Fly_Out, KakeenResult.Bunt, KakeenResult.BuntGroundOut
+            Case KakeenResult.NaiyaAnda, KakeenResult.BuntHit, KakeenResult.Sissaku, KakeenResult.Safe
                 Return 1
 
-            Case KakeenResult.Double_Hit
+            Case KakeenResult.Niruida
                 Return 2
 
-            Case KakeenResult.Triple_Hit
+            Case KakeenResult.Sanruida
                 Return 3
 
-            Case KakeenResult.HomeRun, KakeenResult.GrandSlum
+            Case KakeenResult.Honruida, KakeenResult.Honruida_ExtraAdv
                 Return 4
 
-            Case KakeenResult.Foul, KakeenResult.Foul_Fly
+            Case KakeenResult.Foul, KakeenResult.FoulError
                 '故意フォアボール、振り逃げは、打者の一塁進塁を0としておく
                 Return -1
-
-                '各種フォアボールは、対象が異なる
-            Case KakeenResult.Intentional_Foreball, KakeenResult.Foreball, KakeenResult.DeadBallForce, KakeenResult.DefaultForce, KakeenResult.CatchDroppedForce, KakeenResult.BaseOccupationForce, KakeenResult.RunnerInterfere, KakeenResult.DefInterfere, KakeenResult.Sayonara
-
-                Return 0
-
-                '以下イベント関連は、対象が異なる
-            Case KakeenResult.OutOfField, KakeenResult.Steal, KakeenResult.SacrificeSteal, KakeenResult.WildPitch, KakeenResult.PassedBall, KakeenResult.Balk, KakeenResult.CatchDropped, KakeenResult.CatchDroppedThrow, KakeenResult.DeadBall, KakeenResult.OpponentError, KakeenResult.FielderChoice, KakeenResult.Throwing, KakeenResult.DamageTouch, KakeenResult.BaseOccupation, KakeenResult.BaseOccupationSlide, KakeenResult.BunderInterfere, KakeenResult.Point, KakeenResult.Manuke, KakeenResult.OptionRun, KakeenResult.SecondRun, KakeenResult.ThirdRun, KakeenResult.FourthRun, KakeenResult.PitcherError, KakeenResult.RunnerError, KakeenResult.BunderError, KakeenResult.CatchDroppedError, KakeenResult.FielderError, KakeenResult.RunnerConfuse, KakeenResult.CatchDroppedConfuse, KakeenResult.RunnerSteal, KakeenResult.BunderSafe, KakeenResult.FlyFall, KakeenResult.BuntFall, KakeenResult.InfieldFall, KakeenResult.CheatSteal, KakeenResult.CheatThrow, KakeenResult.BuntSF
-                Return 0
-            Case KakeenResult.PhantomHit, KakeenResult.PhantomHit_GroundOut, KakeenResult.PhantomHit_Error, KakeenResult.SecondSelection, KakeenResult.MissThrow, KakeenResult.Assist, KakeenResult.ThrowOut, KakeenResult.ThrowOne, KakeenResult.CatchDroppedBlock, KakeenResult.FreeThrow, KakeenResult.FailedFreeThrow, KakeenResult.DuringThrow, KakeenResult.AfterThrow, KakeenResult.Obstruction, KakeenResult.BunderTagOut, KakeenResult.SlideTagOut, KakeenResult.Dissatisfaction, KakeenResult.ByHit, KakeenResult.PrefixFielderChoice, KakeenResult.ByWildPitch, KakeenResult.ByPassedBall
-                Return 0
 
             Case Else
                 '上記以外の場合は、進塁を行わない。（打球に関する状況を記録しない）

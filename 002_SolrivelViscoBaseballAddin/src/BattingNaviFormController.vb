@@ -20,7 +20,7 @@ Friend Class BattingNaviFormController
         Me._visApp = visApp
         Me._visAppEventListener = New VisAppEventListener(Me._visApp)
         ' Marker events carry the "RefreshLabel" and "CloseBatterForm" commands handled below.
-        Me._visAppEventListener.SetEventListening(Microsoft.Office.Interop.Visio.VisEventCodes.visEvtMarker, True)
+        Me._visAppEventListener.SetEventListening(Microsoft.Office.Interop.Visio.VisEventCodes.visEvtApp + Microsoft.Office.Interop.Visio.VisEventCodes.visEvtMarker, True)
         Me._visAppEventListener.SetEventListening(Microsoft.Office.Interop.Visio.VisEventCodes.visEvtCodeExitScope, True)
         Me._visAppEventListener.SetEventListening(Microsoft.Office.Interop.Visio.VisEventCodes.visEvtCodeWinPageTurn, True)
         ' Delete plus document is the BeforeDocumentClose event code.

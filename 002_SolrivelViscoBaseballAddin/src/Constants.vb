@@ -5,6 +5,12 @@ Friend Class Constants
     Public Const ProductName As String = "Visco for Baseball"
     Public Const ProjectName As String = "Solrivel.ViscoBBAddin"
     Public Const ResourceNamespace As String = "Solrivel.Visco.BaseballAddin"
+    ''' <summary>
+    ''' メッセージボックスの見出しと AppData のフォルダ名に使う名前。
+    ''' </summary>
+    Public Const MyCaption As String = ProductName
+    Public Const CommaChar As Char = ","c
+    Public Const DoubleQuotationChar As Char = """"c
 
     ''' <summary>
     ''' &amp;H8000 stored as a signed Short; in Visio event codes this bit marks an add event.
@@ -122,6 +128,36 @@ Friend Class Constants
         End Select
         Return Nothing
     End Function
+
+    ''' <summary>
+    ''' マーカーイベントの cmd の値。CMD_ 定数と同じ文字列。
+    ''' </summary>
+    Friend Class Commands
+        Friend Const InputGameInfo As String = CMD_InputGameInfo
+        Friend Const InputPlayer As String = CMD_InputPlayer
+        Friend Const PlayBall As String = CMD_PlayBall
+        Friend Const TieBreak As String = CMD_TieBreak
+        Friend Const GameSet As String = CMD_GameSet
+        Friend Const InningClear As String = CMD_InningClear
+        Friend Const InningRevision As String = CMD_InningRevision
+        Friend Const Totaling As String = CMD_Totaling
+        Friend Const OutputData As String = CMD_OutputData
+        Friend Const FilesTotal As String = CMD_FilesTotal
+        Friend Const Setting As String = CMD_Setting
+        Friend Const Help As String = CMD_Help
+        Friend Const ScoringGuide As String = CMD_ScoringGuide
+        Friend Const VersionInfo As String = CMD_VersionInfo
+        Friend Const DropBallCount As String = CMD_DropBallCount
+        Friend Const DropBallDead As String = CMD_DropBallDead
+        Friend Const DropBatter As String = CMD_DropBatter
+        Friend Const DropComment As String = CMD_DropComment
+        Friend Const DropEraser As String = CMD_DropEraser
+        Friend Const DropTieBreak As String = CMD_DropTieBreak
+        Friend Const MasuMenu As String = CMD_MasuMenu
+        Friend Const InningMenu As String = CMD_InningMenu
+        Friend Const ShowThisTeam As String = CMD_ShowThisTeam
+        Friend Const ShowCustProp As String = CMD_ShowCustProp
+    End Class
 
     ''' <summary>
     ''' Ribbon control IDs, each prefixed with the project name using underscores.

@@ -60,31 +60,27 @@ Class DrawingUpdater
                 Dim drawer As Baseball.DrawDoublePlay = CType(method, Baseball.DrawDoublePlay)
                 Dim masus As List(Of Masu) = Me.GetTargetMasus(drawer.BattingOrders)
                 Me._inning.DrawDoublePlay(masus)
-            Case Baseball.DrawingMethodType.BatterLeave
+            Case Baseball.DrawingMethodType.DrawBatterLeave
                 Me.BatterLeave(masu)
-            Case Baseball.DrawingMethodType.MoveNext
+            Case Baseball.DrawingMethodType.DrawMoveNext
                 Me.MoveNext(masu)
             Case Baseball.DrawingMethodType.DrawOutCount
                 Dim drawer As Baseball.DrawOutCount = CType(method, Baseball.DrawOutCount)
                 masu.DrawOutCount(drawer.OutCount)
-            Case Baseball.DrawingMethodType.GameSet
+            Case Baseball.DrawingMethodType.DrawGameSet
                 Me.GameSet(masu)
         End Select
     End Sub
 
     ''' <summary>
-    ''' A timing mark counts as touching the active masu whatever its batting order, unless its
-    ''' timing is BATTER_HAND. Other methods count only when their batting order is the active one.
+    ''' A timing mark counts as touching the active masu whatever its batting order. Other methods
+    ''' count only when their batting order is the active one.
     ''' </summary>
     Private Function IsIncludeActiveMasuDrawing(method As Baseball.DrawingMethod) As Boolean
         Select Case method.Type
             Case Baseball.DrawingMethodType.DrawBallCountTimingMark
-                Dim drawer As Baseball.DrawBallCountTimingMark = CType(method, Baseball.DrawBallCountTimingMark)
-                If drawer.Timing = Baseball.OccasionCase.BATTER_HAND Then
-                    Return False
-                Else
-                    Return True
-                End If
+                ' The core has no batter-hand timing, so every timing mark touches the active masu.
+                Return True
         End Select
         Return (method.BattingOrder = Me._inning.ActiveMasuID)
     End Function
@@ -134,7 +130,7 @@ Class DrawingUpdater
     ''' either case.
     ''' </summary>
     Private Sub GameSet(gsMasu As Masu)
-        gsMasu.DrawScoreMark(43, Baseball.DrawingPosition.Mark, ViscoStencil.StencilIDs.ScoreMark)
+        gsMasu.DrawScoreMark(43, Baseball.DrawingPosition.AutoPosition, ViscoStencil.StencilIDs.ScoreMark)
         gsMasu.Inning.InningTotal.ShowZero(True)
         If gsMasu.Inning.ActiveMasuID > 0 Then
             gsMasu.Inning.ChangeProc(False)

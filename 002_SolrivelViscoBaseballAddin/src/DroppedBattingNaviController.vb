@@ -1,4 +1,4 @@
-Imports ViscoStencil
+Imports Solrivel.Visco.BaseballAddin.ViscoStencil
 Imports Solrivel.Visco.Baseball
 
 ''' <summary>

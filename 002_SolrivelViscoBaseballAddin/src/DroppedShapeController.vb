@@ -1,5 +1,5 @@
 Imports System.Windows.Forms
-Imports ViscoStencil
+Imports Solrivel.Visco.BaseballAddin.ViscoStencil
 Imports Solrivel.Visco.Baseball
 
 ''' <summary>

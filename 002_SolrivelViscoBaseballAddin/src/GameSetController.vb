@@ -118,8 +118,8 @@ Friend Class GameSetController
         finalScorePage = New ScorePage(Me._visDoc, ScorePageTypes.LastPage)
         visPage = finalScorePage.Page
 
-        param.TopTeamTokuten = finalScorePage.GetTokuten(Team.First, inningNum)
-        param.BottomTeamTokuten = finalScorePage.GetTokuten(Team.Last, inningNum)
+        param.TopTeamTokuten = finalScorePage.GetTokuten(0, inningNum)
+        param.BottomTeamTokuten = finalScorePage.GetTokuten(1, inningNum)
 
         'ゲームセット時の状態（投手）を取得
         totalizer = New Totalizer()

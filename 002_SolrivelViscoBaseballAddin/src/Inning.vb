@@ -6,7 +6,7 @@ Partial Friend Class Inning
     ''' <summary>
     ''' These values are row indices in the user-defined section. Record rows follow from index 9.
     ''' </summary>
-    Private Enum UserCell As Integer
+    Private Enum UserCell As Short
         ShapeKind = 0
         ActiveMasuID = 1
         OutCount = 2
@@ -21,13 +21,13 @@ Partial Friend Class Inning
     Private MyShape As Visio.Shape
     Private MyScorePage As ScorePage
     Private MyHasBack As Boolean
+    Private MyUsers As VisCommon.UserDefinedCells
+    Private MySheet As VisCommon.ShapeSheet
     Public Sub New(inningShape As Visio.Shape)
         If IsNothing(inningShape) = False Then
+            MyShape = inningShape
             If IsInning() Then
-                MyShape = inningShape
                 MyHasBack = Back
-            Else
-                MyShape = inningShape
             End If
         End If
     End Sub
@@ -225,14 +225,14 @@ Partial Friend Class Inning
             Else
                 ' Records are 1-based and follow the fixed rows, so record n sits at user row 8 +
                 ' n. Example: Record(1) is row 9.
-                Return Users(UserCell.Record + recordNo - 1).GetValueFormula
+                Return Users(CShort(UserCell.Record + recordNo - 1)).GetValueFormula
             End If
         End Get
         Set(value As String)
             If MyHasBack Then
                 backInning.Record(recordNo) = value
             Else
-                Users(UserCell.Record + recordNo - 1).SetValue(value)
+                Users(CShort(UserCell.Record + recordNo - 1)).SetValue(value)
             End If
         End Set
     End Property
@@ -323,6 +323,28 @@ Partial Friend Class Inning
                 Return False
         End Select
     End Function
+    ''' <summary>
+    ''' Advance, Kakeen2 and ball-type records carry the earned-run flag. Any other record is left
+    ''' unchanged and False is returned.
+    ''' </summary>
+    Public Function RewriteRecord_EarnedRuns(scoreRecordNo As Integer, isEarnedRun As Boolean) As Boolean
+        Dim recordString As String = Me.Record(scoreRecordNo)
+        Dim pr As PlayRecord = PlayRecordHelper.GeneratePlayRecord(recordString)
+        Select Case pr.Type
+            Case PlayRecordType.Advance
+                DirectCast(pr, PlayRecordAdvance).IsEarnedRun = isEarnedRun
+            Case PlayRecordType.Kakeen2
+                DirectCast(pr, PlayRecordKakeen2).IsEarnedRun = isEarnedRun
+            Case Else
+                If TypeOf pr Is PlayRecordBall Then
+                    DirectCast(pr, PlayRecordBall).IsEarnedRun = isEarnedRun
+                Else
+                    Return False
+                End If
+        End Select
+        Me.Record(scoreRecordNo) = pr.ToRecordString
+        Return True
+    End Function
     Public Function IsEnd() As Boolean
         ' Three outs end the inning.
         Return OutCount = 3
@@ -340,14 +362,14 @@ Partial Friend Class Inning
                     masu.Runner = 0
                     masu.Score = 4
 
-                    masu.DrawScoreMark()
+                    masu.DrawScoreMark(ViscoStencil.MarkIDs.Leave, DrawingPosition.Center)
 
                 End If
                 masu.Active = False
             Next
             If dropChangeMark Then
                 Dim chengeMasu As Masu = Me.ChangeMasu
-                chengeMasu.DrawScoreMark(6, DrawingPosition.ChangeMasu)
+                chengeMasu.DrawScoreMark(6, DrawingPosition.AutoPosition)
             End If
             ' This runs only when nothing was recorded in this continuation column (see IsScored),
             ' so the expansion made by ExpandInning is undone here.
@@ -407,7 +429,7 @@ Partial Friend Class Inning
             Dim prc As PlayRecordMemberChange = DirectCast(pr, PlayRecordMemberChange)
             For Each cm As ChangingMember In prc.ChangingMembers
                 Select Case prc.Mode
-                    Case MemberChangeMode.PinchHitter, MemberChangeMode.PinchRanner
+                    Case MemberChangeMode.PinchHitter, MemberChangeMode.PinchRunner
                         Return cm.ToPlayer.Order
                 End Select
             Next
@@ -574,7 +596,7 @@ Partial Friend Class Inning
             Exit Sub
         End If
 
-        Dim row As VisCommon.ShapeSheetRow = Me.Sheet.CustomProperties.AddRow()
+        Dim row As VisCommon.CustomProperty = Me.Sheet.CustomProperties.AddRow()
         row.SetValue(record)
     End Sub
     Public Function GetCustomRecords() As Array
@@ -686,7 +708,7 @@ Partial Friend Class Inning
             ' Deleting row 0 Count times empties the section, since each delete moves the
             ' remaining rows up.
             For i = 0 To sheet.CustomProperties.Count - 1
-                sheet.CustomProperties.DeleteRow(0)
+                sheet.CustomProperties.DeleteRow(0S)
             Next
         End If
         ' DeleteID holds comma-separated NameIDs of shapes drawn by DrawDoublePlay. Their delete
@@ -1074,15 +1096,15 @@ Partial Friend Class Inning
             Dim ydiff As Double = 0.0984251968503937 - oMasuBottomY
             Dim ctrls As New VisCommon.Controls(shape)
 
-            ctrls(0).SetX(maxYX + xdiff)
-            ctrls(0).SetY(maxY + ydiff)
+            ctrls(0S).SetX(maxYX + xdiff)
+            ctrls(0S).SetY(maxY + ydiff)
 
-            ctrls(1).SetX(minYX + xdiff)
-            ctrls(1).SetY(minY + ydiff)
+            ctrls(1S).SetX(minYX + xdiff)
+            ctrls(1S).SetY(minY + ydiff)
 
             If outMasus.Count = 3 Then
-                ctrls(2).SetX(midYX + xdiff)
-                ctrls(2).SetY(midY + ydiff + 0.3937007874015748)
+                ctrls(2S).SetX(midYX + xdiff)
+                ctrls(2S).SetY(midY + ydiff + 0.3937007874015748)
             End If
         End If
         ' The shape is locked against deletion and recorded in DeleteID, so only Clear removes it.

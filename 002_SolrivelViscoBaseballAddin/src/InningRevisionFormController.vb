@@ -1,5 +1,4 @@
 Imports Solrivel.Visco.Baseball
-Imports Solrivel.Visco.Baseball.ScorePlayValidator
 Imports Solrivel.Visco.BaseballAddin.Solrivel.VisioLib.Event
 Imports Visio = Microsoft.Office.Interop.Visio
 Imports VisApp = Microsoft.Office.Interop.Visio.Application

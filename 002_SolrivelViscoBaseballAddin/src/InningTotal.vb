@@ -1,4 +1,3 @@
-Imports Solrivel.Visco.BaseballUILib
 Imports Microsoft.Office.Interop
 Imports Microsoft.Office.Interop.Visio
 Friend Class InningTotal

@@ -11,11 +11,11 @@ Friend Class KakeenCommand
     Private MyFlow As Integer() = New Integer(8) {}
     Private MyReturnFlow As Integer() = New Integer(1) {}
     Private MyDropPoint As Baseball.DropPoint
-    Private MyLine As Baseball.BallLineType = Baseball.BallLineType.Left
+    Private MyLine As Baseball.BallLineType = Baseball.BallLineType.Grounder
 
     Private MyErrorFlow As Integer = 0
-    Private MyOutType As Baseball.OutType = Baseball.OutType.None
-    Private MyResult As Baseball.KakeenResult = Baseball.KakeenResult.Other
+    Private MyOutType As Baseball.OutType = Baseball.OutType.CatchOut
+    Private MyResult As Baseball.KakeenResult = Baseball.KakeenResult.Out
     Private MyGidaGarami As Boolean = False
     Private MyPass As Integer = 0
     Private MyRunnerPinchFlows As New List(Of Baseball.RunnerPinchFlow)
@@ -37,7 +37,7 @@ Friend Class KakeenCommand
         ' Text before the first "-" is the batter part; each later piece is one runner part.
         Dim cmdLines = MyCmd.Split("-")
         Dim cmdLine As String = cmdLines(0)
-        Dim batterStruct As New batterStruct(cmdLine, Me.MyResult = Baseball.KakeenResult.Single)
+        Dim batterStruct As New batterStruct(cmdLine, Me.MyResult = Baseball.KakeenResult.Itiruida)
         MyFlow = batterStruct.Flow
         MyDropPoint = batterStruct.DropPoint
         MyLine = batterStruct.Line
@@ -123,37 +123,37 @@ Friend Class KakeenCommand
             Dim values2 As String() = values(1).Split(".")
             Select Case values2(0)
                 Case "1"
-                    MyResult = Baseball.KakeenResult.Hit
+                    MyResult = Baseball.KakeenResult.Itiruida
                 Case "2"
-                    MyResult = Baseball.KakeenResult.Error
+                    MyResult = Baseball.KakeenResult.Sissaku
                 Case "3"
-                    MyResult = Baseball.KakeenResult.CatchMistake
+                    MyResult = Baseball.KakeenResult.Sissaku
                 Case "4"
-                    MyResult = Baseball.KakeenResult.Single
+                    MyResult = Baseball.KakeenResult.Itiruida
                 Case "5"
-                    MyResult = Baseball.KakeenResult.Double
+                    MyResult = Baseball.KakeenResult.Niruida
                 Case "6"
-                    MyResult = Baseball.KakeenResult.Triple
+                    MyResult = Baseball.KakeenResult.Sanruida
                 Case "7"
-                    MyResult = Baseball.KakeenResult.HomeRun
+                    MyResult = Baseball.KakeenResult.Honruida
                 Case "8"
-                    MyResult = Baseball.KakeenResult.SacrificeBunt
+                    MyResult = Baseball.KakeenResult.Gida
                 Case "9"
-                    MyResult = Baseball.KakeenResult.SacrificeHit
+                    MyResult = Baseball.KakeenResult.Gida
                 Case "10"
-                    MyResult = Baseball.KakeenResult.SacrificeFly
+                    MyResult = Baseball.KakeenResult.Gihi
                 Case "11"
-                    MyResult = Baseball.KakeenResult.Missing
+                    MyResult = Baseball.KakeenResult.Out
                 Case "12"
                     MyResult = Baseball.KakeenResult.Foul
                 Case "13"
-                    MyResult = Baseball.KakeenResult.Interference
+                    MyResult = Baseball.KakeenResult.Safe
                 Case "14"
-                    MyResult = Baseball.KakeenResult.RunnerInterference
+                    MyResult = Baseball.KakeenResult.Out
                 Case "15"
-                    MyResult = Baseball.KakeenResult.Obstruction
+                    MyResult = Baseball.KakeenResult.Safe
                 Case "0"
-                    MyResult = Baseball.KakeenResult.Other
+                    MyResult = Baseball.KakeenResult.Out
             End Select
             If values2.Length > 1 Then
                 Select Case values2(1)
@@ -162,7 +162,7 @@ Friend Class KakeenCommand
                 End Select
             End If
         Else
-            MyResult = Baseball.KakeenResult.Other
+            MyResult = Baseball.KakeenResult.Out
         End If
     End Sub
 
@@ -193,8 +193,8 @@ Friend Class KakeenCommand
             isHonruida = p_isHonruida
             Dim ret(8) As Integer
             Flow = ret
-            DropPoint = Baseball.DropPoint.p
-            Line = Baseball.BallLineType.Left
+            DropPoint = Baseball.DropPoint.Center
+            Line = Baseball.BallLineType.Grounder
             ErrorFlow = -1
             setFlow()
 
@@ -242,41 +242,41 @@ Friend Class KakeenCommand
                             Case 0
                                 Select Case cc
                                     Case "1"
-                                        Line = Baseball.BallLineType.Left
+                                        Line = Baseball.BallLineType.Grounder
                                     Case "2"
-                                        Line = Baseball.BallLineType.Center
+                                        Line = Baseball.BallLineType.Fly
                                     Case "3"
-                                        Line = Baseball.BallLineType.Right
+                                        Line = Baseball.BallLineType.Liner
                                 End Select
                             Case 1
                                 Select Case cc
                                     Case "1"
-                                        DropPoint = Baseball.DropPoint.p2
+                                        DropPoint = Baseball.DropPoint.LeftFront
                                     Case "2"
-                                        DropPoint = Baseball.DropPoint.p1
+                                        DropPoint = Baseball.DropPoint.Front
                                     Case "3"
-                                        DropPoint = Baseball.DropPoint.p3
+                                        DropPoint = Baseball.DropPoint.RightFront
                                     Case "4"
-                                        DropPoint = Baseball.DropPoint.c2
+                                        DropPoint = Baseball.DropPoint.Left
                                     Case "5"
-                                        DropPoint = Baseball.DropPoint.p
+                                        DropPoint = Baseball.DropPoint.Center
                                     Case "6"
-                                        DropPoint = Baseball.DropPoint.c
+                                        DropPoint = Baseball.DropPoint.Right
                                     Case "7"
-                                        DropPoint = Baseball.DropPoint.ss
+                                        DropPoint = Baseball.DropPoint.LeftOver
                                     Case "8"
-                                        DropPoint = Baseball.DropPoint.E
+                                        DropPoint = Baseball.DropPoint.Over
                                     Case "9"
-                                        DropPoint = Baseball.DropPoint.rf
+                                        DropPoint = Baseball.DropPoint.RightOver
                                 End Select
                             Case 2
                                 Select Case cc
                                     Case "0"
-                                        OutType = Baseball.OutType.None
+                                        OutType = Baseball.OutType.CatchOut
                                     Case "1"
-                                        OutType = Baseball.OutType.DoublePlay
+                                        OutType = Baseball.OutType.TouchOut
                                     Case "2"
-                                        OutType = Baseball.OutType.TriplePlay
+                                        OutType = Baseball.OutType.ForceOut
                                 End Select
                             Case 3
                                 Exit While

@@ -32,7 +32,7 @@ Friend Class KakeenForm
     ''' </summary>
     Private MyPass As Integer
     Private MyRunnerPinchFlows As List(Of RunnerPinchFlow)
-    Private _runnersStatus As Solrivel.Visco.Baseball.RunContext
+    Private _runnersStatus As Global.Solrivel.Visco.Baseball.RunContext
     Private MyInfieldFlag As Boolean
 
     Private MyVs As ViscoSettings
@@ -65,13 +65,13 @@ Friend Class KakeenForm
                     p.Flow(0) = p.Flow(0) - 7
             End Select
             p.ReturnFlow.AddRange(MyReturnFlow)
-            If MyResult = KakeenResult.HomeRun Then
+            If MyResult = KakeenResult.Honruida Then
                 ' A home run picked in this dialog is always stored as SiteiHomeRun.
-                p.Result = KakeenResult.SiteiHomeRun
+                p.Result = KakeenResult.Honruida_ExtraAdv
             Else
                 p.Result = MyResult
             End If
-            If MyResult = KakeenResult.Error Then
+            If MyResult = KakeenResult.Sissaku Then
                 p.ErrorFlow = MyErrorFlow
             Else
                 ' -1 marks "no error" whenever the result is not Error.
@@ -101,7 +101,7 @@ Friend Class KakeenForm
             '打球
             Dim p1 As PointF = getPointFFromPos(0)
             Dim p2 As PointF = getPointFFromPos(MyFlow(0))
-            drawParabola(g, pen, p1, p2, MyLine, MyResult = KakeenResult.HomeRun)
+            drawParabola(g, pen, p1, p2, MyLine, MyResult = KakeenResult.Honruida)
 
             '送球
             Dim i As Integer
@@ -178,7 +178,7 @@ Friend Class KakeenForm
             Case BallLineType.Liner
                 FirstV = 100 / s
                 SecondV = -(FirstV * 2) / s
-            Case BallLineType.InfieldFly
+            Case BallLineType.HomeRun
                 FirstV = 450 / s
                 SecondV = -(FirstV * 2) / s
             Case BallLineType.Pass
@@ -242,7 +242,7 @@ Friend Class KakeenForm
                     rabLineGrounder.Checked = True
                     rabFair.Checked = True
                 Case KakeenForm.DefaultSelectType.HomeRun
-                    MyResult = KakeenResult.HomeRun
+                    MyResult = KakeenResult.Honruida
                     rabHonruida.Checked = True
                     rabLineFly.Checked = True
                     rabFair.Checked = True
@@ -293,7 +293,7 @@ Friend Class KakeenForm
         '軌道のクリア
         Array.Clear(MyFlow, 0, 9)
         Array.Clear(MyReturnFlow, 0, 2)
-        MyDropPoint = DropPoint.Default
+        MyDropPoint = DropPoint.Center
         MyPass = 0
         MyRunnerPinchFlows = New List(Of RunnerPinchFlow)
 
@@ -303,13 +303,13 @@ Friend Class KakeenForm
         ' 15, a home run shows only 16 to 20, infield and bunt hits show only 1 to 6, a foul shows
         ' none, and all other results show fielders 1 to 9.
         Select Case MyResult
-            Case KakeenResult.Single, KakeenResult.Double, KakeenResult.Triple
+            Case KakeenResult.Itiruida, KakeenResult.Niruida, KakeenResult.Sanruida
                 setRadioButtonVisible(Picture, True, 1, 15)
                 setRadioButtonVisible(Picture, False, 16, 20)
-            Case KakeenResult.HomeRun
+            Case KakeenResult.Honruida
                 setRadioButtonVisible(Picture, False, 1, 15)
                 setRadioButtonVisible(Picture, True, 16, 20)
-            Case KakeenResult.InfieldHit, KakeenResult.BuntHit
+            Case KakeenResult.NaiyaAnda, KakeenResult.BuntHit
                 setRadioButtonVisible(Picture, True, 1, 6)
                 setRadioButtonVisible(Picture, False, 7, 20)
             Case KakeenResult.Foul
@@ -324,10 +324,10 @@ Friend Class KakeenForm
         End Select
 
         'エラーの場合の表示と選択のクリア foulFly、gidaGarami以外の場合はgidaGarami不可
-        grpError.Visible = (MyResult = Solrivel.Visco.Baseball.KakeenResult.Error)
+        grpError.Visible = (MyResult = Global.Solrivel.Visco.Baseball.KakeenResult.Sissaku)
         chkGidaGarami.Checked = False
         ' The sacrifice checkbox is enabled only for Error and FieldersChoice.
-        chkGidaGarami.Enabled = (MyResult = Solrivel.Visco.Baseball.KakeenResult.Error) Or (MyResult = Solrivel.Visco.Baseball.KakeenResult.FieldersChoice)
+        chkGidaGarami.Enabled = (MyResult = Global.Solrivel.Visco.Baseball.KakeenResult.Sissaku) Or (MyResult = Global.Solrivel.Visco.Baseball.KakeenResult.Yasen)
 
         '失策の選択(送球者選択不可 捕球者選択)
         rabError2.Checked = True
@@ -339,7 +339,7 @@ Friend Class KakeenForm
 
         '代走関連の表示
         Select Case MyResult
-            Case KakeenResult.Error, KakeenResult.Safe, KakeenResult.Out, KakeenResult.SacrificeFailed, KakeenResult.SacrificeFailedOut
+            Case KakeenResult.Sissaku, KakeenResult.Safe, KakeenResult.Out, KakeenResult.GidaSippai, KakeenResult.GidaSippaiOut
                 pnlPass.Visible = True
             Case Else
                 pnlPass.Visible = False
@@ -347,7 +347,7 @@ Friend Class KakeenForm
 
         'タッチアウト関連の表示
         Select Case MyResult
-            Case KakeenResult.SacrificeBunt, KakeenResult.SacrificeFly, KakeenResult.Out, KakeenResult.SacrificeFailedOut
+            Case KakeenResult.Gida, KakeenResult.Gihi, KakeenResult.Out, KakeenResult.GidaSippaiOut
                 ' The out-type panel appears only when at least one of the two settings is on.
                 If MyVs.TouchOut Or MyVs.ForceOut Then
                     grpTouchOut.Visible = True
@@ -385,9 +385,9 @@ Friend Class KakeenForm
                 If MyFlow(0) = 0 Then
                     canOK = False
                     Select Case MyResult
-                        Case KakeenResult.Single, KakeenResult.Double, KakeenResult.Triple
+                        Case KakeenResult.Itiruida, KakeenResult.Niruida, KakeenResult.Sanruida
                             sbMessage.Text = "捕球した野手、または打球の落下点を選択してください。"
-                        Case KakeenResult.HomeRun
+                        Case KakeenResult.Honruida
                             sbMessage.Text = "打球の落下点を選択してください。"
                         Case KakeenResult.Foul
                             sbMessage.Text = ""
@@ -396,7 +396,7 @@ Friend Class KakeenForm
                     End Select
 
                 ElseIf MyFlow(0) <= 9 Then
-                    If MyResult = KakeenResult.FoulFlyError Then
+                    If MyResult = KakeenResult.FoulError Then
                         sbMessage.Text = ""
                     Else
                         sbMessage.Text = "送球があった場合は、送球先の野手を選択してください。"
@@ -440,7 +440,7 @@ Friend Class KakeenForm
                 canOK = False
             End If
             s = s & ballLineString(MyLine)
-            If MyResult = KakeenResult.Error And MyErrorFlow = 1 And MyReturnFlow(0) = 0 And MyFlow(1) = 0 Then
+            If MyResult = KakeenResult.Sissaku And MyErrorFlow = 1 And MyReturnFlow(0) = 0 And MyFlow(1) = 0 Then
                 s = s & "Ｅ"
             End If
 
@@ -451,13 +451,13 @@ Friend Class KakeenForm
                         s = s & positionString(MyFlow(i))
                     End If
                 Else
-                    If MyResult = KakeenResult.Error And MyErrorFlow = 0 Then
+                    If MyResult = KakeenResult.Sissaku And MyErrorFlow = 0 Then
                         s = s & "Ｅ"
                     End If
                     ' Only the last throw gets the dash. An error mark goes before it when the
                     ' thrower erred and after it when the catcher did.
                     s = s & "－" & positionString(MyFlow(i))   '送球者
-                    If MyResult = KakeenResult.Error And MyErrorFlow = 1 Then
+                    If MyResult = KakeenResult.Sissaku And MyErrorFlow = 1 Then
                         s = s & "Ｅ"
                     End If
                 End If
@@ -467,7 +467,7 @@ Friend Class KakeenForm
             If MyPass > 0 Then
                 s = s & "～  "
                 s = s & positionString(MyReturnFlow(0))
-                If MyResult = KakeenResult.Error And MyErrorFlow = 0 Then
+                If MyResult = KakeenResult.Sissaku And MyErrorFlow = 0 Then
                     s = s & "Ｅ"
                 End If
                 If MyReturnFlow(0) > 0 Then
@@ -476,7 +476,7 @@ Friend Class KakeenForm
                     Else
                         s = s & "－"
                     End If
-                    If MyResult = KakeenResult.Error And MyErrorFlow = 1 Then
+                    If MyResult = KakeenResult.Sissaku And MyErrorFlow = 1 Then
                         s = s & "Ｅ"
                     End If
                 End If
@@ -485,9 +485,9 @@ Friend Class KakeenForm
             'タッチアウト描画
             If grpTouchOut.Visible Then
                 Select Case MyOutType
-                    Case OutType.Touch
+                    Case OutType.TouchOut
                         s = s & "タッチ"
-                    Case OutType.Seisatsu
+                    Case OutType.ForceOut
                         s = s & "封殺"
                 End Select
             End If
@@ -518,7 +518,7 @@ Friend Class KakeenForm
             End If
 
             '選択時のフローの選択クリア
-            If MyResult = KakeenResult.HomeRun Or MyResult = KakeenResult.Foul Then
+            If MyResult = KakeenResult.Honruida Or MyResult = KakeenResult.Foul Then
                 bFlowDeselect = True
             End If
 
@@ -526,15 +526,15 @@ Friend Class KakeenForm
             ' designer changes the recorded result.
             MyResult = rob.TabIndex
             Select Case MyResult
-                Case KakeenResult.HomeRun, KakeenResult.Foul
+                Case KakeenResult.Honruida, KakeenResult.Foul
                     bFlowDeselect = True
-                Case KakeenResult.InfieldHit, KakeenResult.BuntHit
+                Case KakeenResult.NaiyaAnda, KakeenResult.BuntHit
                     ' Infield and bunt hits allow only fielders 1 to 6, so any later pick forces a
                     ' reset.
                     If (MyFlow(0) > 6 Or MyFlow(1) > 6) Then
                         bFlowDeselect = True
                     End If
-                Case KakeenResult.Error, KakeenResult.FieldersChoice, KakeenResult.Safe, KakeenResult.SacrificeBunt, KakeenResult.SacrificeFly, KakeenResult.Out, KakeenResult.SacrificeFailed, KakeenResult.SacrificeFailedOut, KakeenResult.FoulFlyError
+                Case KakeenResult.Sissaku, KakeenResult.Yasen, KakeenResult.Safe, KakeenResult.Gida, KakeenResult.Gihi, KakeenResult.Out, KakeenResult.GidaSippai, KakeenResult.GidaSippaiOut, KakeenResult.FoulError
                     ' These results cannot start from a zone, so a zone as the first pick forces a
                     ' reset.
                     If MyFlow(0) > 9 Then
@@ -553,14 +553,14 @@ Friend Class KakeenForm
             Else
 
                 'エラーの場合の表示と選択のクリア foulFly、gidaGarami以外の場合はgidaGarami不可
-                grpError.Visible = (MyResult = Solrivel.Visco.Baseball.KakeenResult.Error)
+                grpError.Visible = (MyResult = Global.Solrivel.Visco.Baseball.KakeenResult.Sissaku)
                 chkGidaGarami.Checked = False
-                chkGidaGarami.Enabled = (MyResult = Solrivel.Visco.Baseball.KakeenResult.Error) Or (MyResult = Solrivel.Visco.Baseball.KakeenResult.FieldersChoice)
+                chkGidaGarami.Enabled = (MyResult = Global.Solrivel.Visco.Baseball.KakeenResult.Sissaku) Or (MyResult = Global.Solrivel.Visco.Baseball.KakeenResult.Yasen)
 
 
                 'ピンチプレイヤー入力に関する設定
                 Select Case MyResult
-                    Case KakeenResult.Error, KakeenResult.Safe, KakeenResult.Out, KakeenResult.SacrificeFailed, KakeenResult.SacrificeFailedOut
+                    Case KakeenResult.Sissaku, KakeenResult.Safe, KakeenResult.Out, KakeenResult.GidaSippai, KakeenResult.GidaSippaiOut
                         pnlPass.Enabled = (MyFlow(0) > 0) And (MyPass = 0)
                         pnlPass.Visible = True
                     Case Else
@@ -570,7 +570,7 @@ Friend Class KakeenForm
 
                 'タッチアウト関連の表示
                 Select Case MyResult
-                    Case KakeenResult.SacrificeBunt, KakeenResult.SacrificeFly, KakeenResult.Out, KakeenResult.SacrificeFailedOut
+                    Case KakeenResult.Gida, KakeenResult.Gihi, KakeenResult.Out, KakeenResult.GidaSippaiOut
                         If MyVs.TouchOut Or MyVs.ForceOut Then
                             grpTouchOut.Visible = True
                         End If
@@ -580,13 +580,13 @@ Friend Class KakeenForm
 
                 '野手の表示の調整 
                 Select Case MyResult
-                    Case KakeenResult.Single, KakeenResult.Double, KakeenResult.Triple
+                    Case KakeenResult.Itiruida, KakeenResult.Niruida, KakeenResult.Sanruida
                         ' Zones are shown again only if nothing is picked yet, so a chain in
                         ' progress keeps its reduced set.
                         If MyFlow(0) = 0 And MyFlow(1) = 0 Then
                             setRadioButtonVisible(Picture, True, 7, 15)
                         End If
-                    Case KakeenResult.InfieldHit, KakeenResult.BuntHit
+                    Case KakeenResult.NaiyaAnda, KakeenResult.BuntHit
                         setRadioButtonVisible(Picture, False, 7, 15)
                     Case Else
                         setRadioButtonVisible(Picture, False, 10, 15)
@@ -599,7 +599,7 @@ Friend Class KakeenForm
 
             '選択したRadioButtonにあわせて打球の種類を選択を初期化
             Select Case MyResult
-                Case KakeenResult.SacrificeFly, KakeenResult.FoulFlyError
+                Case KakeenResult.Gihi, KakeenResult.FoulError
                     ' These results imply a fly, so the ball line is forced to match.
                     rabLineFly.Checked = True
             End Select
@@ -633,7 +633,7 @@ Friend Class KakeenForm
                         ' command set.
                         If Not MyCommandInput Then
                             If MyVs.NotSelectDropPoint Then
-                                MyDropPoint = DropPoint.Default
+                                MyDropPoint = DropPoint.Center
                             Else
                                 Using frmD As New DropPointForm
                                     frmD.ShowDialog(Me)
@@ -643,16 +643,16 @@ Friend Class KakeenForm
                         End If
                     Else
                         ' Zones 14 to 20 are never asked for a drop point.
-                        MyDropPoint = DropPoint.InFieldHit
+                        MyDropPoint = DropPoint.Center
                     End If
 
                     ' A zone or a foul-fly error ends the chain, so no throw can follow.
-                    If MyFlow(0) > 9 Or MyResult = KakeenResult.FoulFlyError Then
+                    If MyFlow(0) > 9 Or MyResult = KakeenResult.FoulError Then
                         setRadioButtonVisible(Picture, False, 1, 20)
                     Else
                         'ピンチプレイヤー入力
                         setRadioButtonVisible(Picture, False, 10, 15)
-                        pnlPass.Enabled = (MyResult = KakeenResult.Out Or MyResult = KakeenResult.Safe Or MyResult = KakeenResult.Error Or MyResult = KakeenResult.SacrificeFailed Or MyResult = KakeenResult.SacrificeFailedOut)
+                        pnlPass.Enabled = (MyResult = KakeenResult.Out Or MyResult = KakeenResult.Safe Or MyResult = KakeenResult.Sissaku Or MyResult = KakeenResult.GidaSippai Or MyResult = KakeenResult.GidaSippaiOut)
                     End If
                 Else
                     ' Appends at the first empty slot. All position buttons share one container,
@@ -795,14 +795,14 @@ Friend Class KakeenForm
             MyFair = rob.Name.Equals("rabFair")
             If MyFair Then
                 lblSyuturui.Text = "■出塁"
-                If MyResult = KakeenResult.Foul Or MyResult = KakeenResult.FoulFlyError Then
+                If MyResult = KakeenResult.Foul Or MyResult = KakeenResult.FoulError Then
                     ' The result is moved to Out before visibility changes, because
                     ' setRadioButtonVisible never hides a checked button.
                     rabOut.Checked = True
                 End If
             Else
                 lblSyuturui.Text = "■ファウル"
-                If Not (MyResult = KakeenResult.SacrificeFly Or MyResult = KakeenResult.Out) Then
+                If Not (MyResult = KakeenResult.Gihi Or MyResult = KakeenResult.Out) Then
                     rabOut.Checked = True
                 End If
             End If
@@ -1041,22 +1041,22 @@ Friend Class KakeenForm
         End If
 
         Select Case d.Result
-            Case KakeenResult.Single : r = rabItiruida
-            Case KakeenResult.Double : r = rabNiruida
-            Case KakeenResult.Triple : r = rabSanruida
-            Case KakeenResult.HomeRun : r = rabHonruida
-            Case KakeenResult.InfieldHit : r = rabNaiyaAnda
+            Case KakeenResult.Itiruida : r = rabItiruida
+            Case KakeenResult.Niruida : r = rabNiruida
+            Case KakeenResult.Sanruida : r = rabSanruida
+            Case KakeenResult.Honruida : r = rabHonruida
+            Case KakeenResult.NaiyaAnda : r = rabNaiyaAnda
             Case KakeenResult.BuntHit : r = rabBuntHit
-            Case KakeenResult.Error : r = rabSissaku
-            Case KakeenResult.FieldersChoice : r = rabYasen
+            Case KakeenResult.Sissaku : r = rabSissaku
+            Case KakeenResult.Yasen : r = rabYasen
             Case KakeenResult.Safe : r = rabSafe
-            Case KakeenResult.SacrificeBunt : r = rabGida
-            Case KakeenResult.SacrificeFly : r = rabGihi
+            Case KakeenResult.Gida : r = rabGida
+            Case KakeenResult.Gihi : r = rabGihi
             Case KakeenResult.Out : r = rabOut
             Case KakeenResult.Foul : r = rabFoulResult
-            Case KakeenResult.SacrificeFailed : r = rabGidaSippai
-            Case KakeenResult.SacrificeFailedOut : r = rabGidaSippaiOut
-            Case KakeenResult.FoulFlyError : r = rabFoulError
+            Case KakeenResult.GidaSippai : r = rabGidaSippai
+            Case KakeenResult.GidaSippaiOut : r = rabGidaSippaiOut
+            Case KakeenResult.FoulError : r = rabFoulError
         End Select
         ' A result hidden by the fair or foul state is skipped without an error.
         If r.Visible Then
@@ -1082,9 +1082,9 @@ Friend Class KakeenForm
         End If
 
         Select Case d.OutType
-            Case OutType.None : rabTouch0.Checked = True
-            Case OutType.Touch : rabTouch1.Checked = True
-            Case OutType.Seisatsu : rabTouch2.Checked = True
+            Case OutType.CatchOut : rabTouch0.Checked = True
+            Case OutType.TouchOut : rabTouch1.Checked = True
+            Case OutType.ForceOut : rabTouch2.Checked = True
         End Select
 
         ' Each check fires rabPosition_CheckedChanged, which appends in order, so the command's

@@ -1,4 +1,4 @@
-Imports ViscoStencil
+Imports Solrivel.Visco.BaseballAddin.ViscoStencil
 Imports Solrivel.visCommon
 
 Friend Class LogHelper

@@ -6,6 +6,8 @@ Partial Class Masu
 
     Private MyShape As Visio.Shape
     Private MyInning As Inning
+    Private MyUsers As UserDefinedCells
+    Private MySheet As ShapeSheet
 
     Sub New(masuShape As Visio.Shape)
         If IsNothing(masuShape) = False Then            'マスシェイプが渡された場合
@@ -47,7 +49,7 @@ Partial Class Masu
         End Set
     End Property
 
-    Private Enum UserCell As Integer
+    Private Enum UserCell As Short
         ShapeKind
         Active
         Runner
@@ -218,7 +220,7 @@ Partial Class Masu
         ' Removes the control rows added by setControlHandle and setControlHandle_ForPR, which
         ' child text shapes were bound to.
         While Sheet.Controls.Count > 0
-            Sheet.Controls.DeleteRow(0)
+            Sheet.Controls.DeleteRow(0S)
         End While
     End Sub
 
@@ -238,7 +240,7 @@ Partial Class Masu
     ' ボールカウントのシェイプをボールカウント欄に直接描画する
     '------------------------------------------------------------------------------------------------------------
     Public Sub DropBallCount(kind As ViscoStencil.BallIDs)
-        DrawScoreMark(kind, DrawingPosition.BatterBox, ViscoStencil.StencilIDs.BatterBox)
+        DrawScoreMark(kind, DrawingPosition.AutoPosition, ViscoStencil.StencilIDs.BatterBox)
     End Sub
 
     '------------------------------------------------------------------------------------------------------------
@@ -256,28 +258,27 @@ Partial Class Masu
     Public Sub DrawBallCount(prm As DrawBallCount)
         'ボールカウントの作成
         Select Case prm.PlayRecordType
-            Case Baseball.PlayRecordType.BallFour          'ボールカウントから四球
-            Case Baseball.PlayRecordType.HitByPitch        'ボールカウントから死球
+            Case Baseball.PlayRecordType.Ball        'ボールカウントから死球
                 DrawScoreMark(32, DrawingPosition.BallCount)
-            Case Baseball.PlayRecordType.WalkForcedIn
+            Case Baseball.PlayRecordType.BallIntentional
                 DrawScoreMark(33, DrawingPosition.BallCount)
-            Case Baseball.PlayRecordType.HitByPitchForcedIn
+            Case Baseball.PlayRecordType.BuntFoul
                 DrawScoreMark(35, DrawingPosition.BallCount)
-            Case Baseball.PlayRecordType.GorilaForcedIn
+            Case Baseball.PlayRecordType.BuntSwing
                 DrawScoreMark(34, DrawingPosition.BallCount)
-            Case Baseball.PlayRecordType.Sonemieri
-                DrawScoreMark(19, DrawingPosition.Ones)
-            Case Baseball.PlayRecordType.AutoStrikeThreePLUS
+            Case Baseball.PlayRecordType.DeadBall
+                DrawScoreMark(19, DrawingPosition.First)
+            Case Baseball.PlayRecordType.Foul
                 DrawScoreMark(31, DrawingPosition.BallCount)
-            Case Baseball.PlayRecordType.StrikeOut
-                DrawScoreMark(36, DrawingPosition.Ones)
-            Case Baseball.PlayRecordType.Swing
-                DrawScoreMark(28, DrawingPosition.Ones)
-            Case Baseball.PlayRecordType.StrikeThreeMissPitch
-                DrawScoreMark(37, DrawingPosition.Ones)
-            Case Baseball.PlayRecordType.CalledStrike
+            Case Baseball.PlayRecordType.FoulAttack
+                DrawScoreMark(36, DrawingPosition.First)
+            Case Baseball.PlayRecordType.Interfere
+                DrawScoreMark(28, DrawingPosition.First)
+            Case Baseball.PlayRecordType.MissOrder
+                DrawScoreMark(37, DrawingPosition.First)
+            Case Baseball.PlayRecordType.StrikeLooking
                 DrawScoreMark(29, DrawingPosition.BallCount)
-            Case Baseball.PlayRecordType.SwingThird
+            Case Baseball.PlayRecordType.StrikeSwing
                 DrawScoreMark(30, DrawingPosition.BallCount)
         End Select
 
@@ -313,11 +314,11 @@ Partial Class Masu
         Dim visShape As Visio.Shape
 
         Select Case timing
-            Case OccasionCase.IsBasic            '放置すればタイミングをチェック時刻として採用される場合
+            Case OccasionCase.Pitching            '放置すればタイミングをチェック時刻として採用される場合
                 num += 1
                 visShape = tgtMasu.DrawScoreMark(22, DrawingPosition.BallCount)
                 visShape.Text = timingString(num)
-            Case OccasionCase.IsCarried          'タイミングを前項目から持ち越す場合
+            Case OccasionCase.BeforeAfter          'タイミングを前項目から持ち越す場合
                 ' With nothing stacked in this box yet, or when expansion is deferred, the carried
                 ' timing goes onto the inning's last active box instead of this one.
                 If NextPos = 0 Or isDeferExpanding = True Then
@@ -336,7 +337,7 @@ Partial Class Masu
                         visShape.Text = timingString(num)
                     End If
                 End If
-            Case OccasionCase.IsAlways           '他項目の有無に関わらず、必ず時刻が刻まれる場合
+            Case OccasionCase.Balk           '他項目の有無に関わらず、必ず時刻が刻まれる場合
                 num += 1
                 visShape = tgtMasu.DrawScoreMark(22, DrawingPosition.BallCount)
                 visShape.Text = timingString(num)
@@ -360,7 +361,7 @@ Partial Class Masu
         'ランナーを進塁させる
 
         Select Case advType
-            Case AdvanceType.Steal, AdvanceType.TieBreakerSteal
+            Case AdvanceType.Steal
                 ' One steal mark per base passed. The cast treats base numbers 1..4 as
                 ' DrawingPosition values. The mark is rotated (i-1)*90 degrees: 0, 90, 180 and 270
                 ' for bases 1 to 4.
@@ -368,7 +369,7 @@ Partial Class Masu
                     shp = DrawScoreMark(10, CType(i, DrawingPosition))
                     shp.Cells("Angle").FormulaForce = CStr((i - 1) * 90) + " deg"
                 Next
-            Case AdvanceType.ChangeNoDaten, AdvanceType.TieBreakerBase    '進塁なし　但し例外として打撃完了
+            Case AdvanceType.TieBreakRunner    '進塁なし　但し例外として打撃完了
                 '描画すべきものはない
             Case Else                                                        'シングルヒットなど、それ以外は無条件成功
                 ' Only advNum-1 segments are drawn here. Example: runner 0 and advNum 3 draw
@@ -398,9 +399,7 @@ Partial Class Masu
         Dim endPosition As DrawingPosition = CType(curRunner, DrawingPosition)
 
         Select Case advType
-            Case AdvanceType.Steal, AdvanceType.TieBreakerSteal
-                '描画すべきものはない
-            Case AdvanceType.InternalAffairs
+            Case AdvanceType.Anda, AdvanceType.NotAnda, AdvanceType.Push, AdvanceType.NormalAdvance
                 shp = DrawScoreMark(7, endPosition)
                 shp.Text = because.ToString
                 ' NoDaten and the circle are set only when the runner reaches home. The reason
@@ -413,25 +412,25 @@ Partial Class Masu
                         shp.Cells("User.Circle").ResultIUForce = 1
                     End If
                 End If
-            Case AdvanceType.TouchUp
+            Case AdvanceType.Steal
                 shp = DrawScoreMark(23, endPosition)
                 shp.Text = timingString(Me.Inning.CheckNum)
-            Case AdvanceType.Passed
+            Case AdvanceType.WildPitch, AdvanceType.WildPitchRunaway
                 shp = DrawScoreMark(24, endPosition)
                 shp.Text = timingString(Me.Inning.CheckNum)
-            Case AdvanceType.BattingOrder
+            Case AdvanceType.PassBall, AdvanceType.PassBallRunaway
                 shp = DrawScoreMark(25, endPosition)
                 shp.Text = timingString(Me.Inning.CheckNum)
-            Case AdvanceType.Obstruction
+            Case AdvanceType.Obstraction
                 shp = DrawScoreMark(27, endPosition)
                 shp.Text = "OB" + CInt(DirectCast(prm, PlayRecordAdvance).Fielder).ToString
-            Case AdvanceType.BunkatsuOverThrow, AdvanceType.BunkatsuThrow
+            Case AdvanceType.Sissaku, AdvanceType.Soukyuu
                 shp = DrawScoreMark(9, endPosition)
                 writeSissakuText(shp, DirectCast(prm, PlayRecordAdvance))
-            Case AdvanceType.Repeat
+            Case AdvanceType.Balk
                 shp = DrawScoreMark(26, endPosition)
                 shp.Text = timingString(Me.Inning.CheckNum)
-            Case AdvanceType.TieBreakerBase
+            Case AdvanceType.TieBreakRunner
                 shp = DrawScoreMark(48, endPosition)
                 shp.Text = DirectCast(prm, PlayRecordTiebreak).Mark
         End Select
@@ -440,7 +439,7 @@ Partial Class Masu
         If curRunner = 4 Then
             curRunner = 0
             '得点の描画（クリアが前提）
-            shp = DrawScoreMark(4, DrawingPosition.Score)                      '得点を描画
+            shp = DrawScoreMark(4, DrawingPosition.Center)                      '得点を描画
             ScoreRecordNo = Inning.RecordNum
             If earnedRun = True Then
                 ' Score shares one cell with the out count written by DrawOutCount. 6 marks an
@@ -552,7 +551,7 @@ Partial Class Masu
         Score = outCount
         ' An out ends the runner's progress, so Runner is reset to 0.
         Runner = 0
-        DrawScoreMark(outCount, DrawingPosition.Score)
+        DrawScoreMark(outCount, DrawingPosition.Center)
     End Sub
 
     '---------------------------------------------------------------------------------------------------------------
@@ -569,23 +568,23 @@ Partial Class Masu
 
         Select Case pos
             ' Batter-box marks drop at pin 0,0.
-            Case DrawingPosition.BatterBox
-            Case DrawingPosition.Ones
+            Case DrawingPosition.AutoPosition
+            Case DrawingPosition.First
                 pinX = 0.8267716535433072
                 pinY = 0.15748031496062992
-            Case DrawingPosition.Twos
+            Case DrawingPosition.Second
                 pinX = 0.8267716535433072
                 pinY = 0.6299212598425197
-            Case DrawingPosition.Threes
+            Case DrawingPosition.Third
                 pinX = 0.35433070866141736
                 pinY = 0.6299212598425197
-            Case DrawingPosition.Fours
+            Case DrawingPosition.Home
                 pinX = 0.35433070866141736
                 pinY = 0.15748031496062992
-            Case DrawingPosition.Score
+            Case DrawingPosition.Center
                 pinX = 0.5905511811023623
                 pinY = 0.3937007874015748
-            Case DrawingPosition.RightUnder
+            Case DrawingPosition.MemberChangeLine
                 pinX = 0.909448818897638
                 pinY = 0.07480314960629922
             Case DrawingPosition.BallCount
@@ -616,22 +615,22 @@ Partial Class Masu
                 ' DrawBallCountTimingMark reads 0 as "nothing stacked in this box yet".
                 Me.NextPos = posPrev + height                'ポジション保持の場合はその意を含む
 
-            Case DrawingPosition.ChangeMark                 '左下
+            Case DrawingPosition.Change                 '左下
                 pinX = 0.01968503937007874
                 pinY = 0.01968503937007874
-            Case DrawingPosition.FielderChange
+            Case DrawingPosition.FielderName
                 pinX = 0.1968503937007874
                 pinY = 0.7874015748031497
-            Case DrawingPosition.PinchHitter
+            Case DrawingPosition.BatterName
                 pinX = 0.01968503937007874
                 pinY = 0.05905511811023623
-            Case DrawingPosition.PinchRunner1
+            Case DrawingPosition.RunnerCircle1
                 pinX = 0.8070866141732284
                 pinY = 0.3937007874015748
-            Case DrawingPosition.PinchRunner2
+            Case DrawingPosition.RunnerCircle2
                 pinX = 0.5905511811023623
                 pinY = 0.610236220472441
-            Case DrawingPosition.PinchRunner3
+            Case DrawingPosition.RunnerCircle3
                 pinX = 0.37401574803149606
                 pinY = 0.3937007874015748
         End Select
@@ -656,7 +655,7 @@ Partial Class Masu
     '---------------------------------------------------------------------------------------------------------------
     Public Sub DrawBattingResult(prm As PlayRecordKakeen2)
         Dim i As Integer
-        Dim shp As Visio.Shape = DrawScoreMark(8, DrawingPosition.Ones)
+        Dim shp As Visio.Shape = DrawScoreMark(8, DrawingPosition.First)
         Dim sh As New ShapeSheet(shp)
         Dim cells As UserDefinedCells = sh.UserDefinedCells
 
@@ -681,7 +680,7 @@ Partial Class Masu
         End Select
         ' A single-fielder error (ErrorFlow 1, no return flow, no second fielder) puts E directly
         ' after the first fielder.
-        If prm.Result = KakeenResult.ErrorAdvance And prm.ErrorFlow = 1 And prm.ReturnFlow(0) = 0 And prm.Flow(1) = 0 Then
+        If prm.Result = KakeenResult.Sissaku And prm.ErrorFlow = 1 And prm.ReturnFlow(0) = 0 And prm.Flow(1) = 0 Then
             t1 += "E"
         End If
 
@@ -693,11 +692,11 @@ Partial Class Masu
             If i < flowNum - 1 Then
                 t1 += CStr(prm.Flow(i))
             Else
-                If prm.Result = KakeenResult.ErrorAdvance And prm.ErrorFlow = 0 Then
+                If prm.Result = KakeenResult.Sissaku And prm.ErrorFlow = 0 Then
                     t1 += "E"
                 End If
                 t2 = "-" + CStr(prm.Flow(i))
-                If prm.Result = KakeenResult.ErrorAdvance And prm.ErrorFlow = 1 Then
+                If prm.Result = KakeenResult.Sissaku And prm.ErrorFlow = 1 Then
                     t2 += "E"
                 End If
             End If
@@ -707,12 +706,12 @@ Partial Class Masu
         End If
         If prm.ReturnFlow(0) > 0 Then
             t3 = prm.ReturnFlow(0).ToString
-            If prm.Result = KakeenResult.ErrorAdvance And (prm.ErrorFlow = 0 Or prm.ReturnFlow(1) = 0) Then
+            If prm.Result = KakeenResult.Sissaku And (prm.ErrorFlow = 0 Or prm.ReturnFlow(1) = 0) Then
                 t3 += "E"
             End If
             If prm.ReturnFlow(1) > 0 Then
                 t3 += "-" + prm.ReturnFlow(1).ToString
-                If prm.Result = KakeenResult.ErrorAdvance And prm.ErrorFlow = 1 Then
+                If prm.Result = KakeenResult.Sissaku And prm.ErrorFlow = 1 Then
                     t3 += "E"
                 End If
             Else
@@ -727,7 +726,7 @@ Partial Class Masu
         cells.Row("Text1").SetValue(t1, True)
         cells.Row("Text2").SetValue(t2, True)
         cells.Row("Text3").SetValue(t3, True)
-        cells.Row("TextFC").SetValue(CBool(prm.Result = KakeenResult.Fc).ToString, True)
+        cells.Row("TextFC").SetValue(CBool(prm.Result = KakeenResult.Yasen).ToString, True)
         Dim objTO As UserDefinedCell = cells.Row("TO")
 
         If IsNothing(objTO) = False Then
@@ -739,9 +738,9 @@ Partial Class Masu
             End If
         End If
 
-        If prm.Result = KakeenResult.Fly Or prm.IsGidaGarami _
-            Or prm.Result = KakeenResult.Sacrifice _
-            Or prm.Result = KakeenResult.Dappou Then
+        If prm.Result = KakeenResult.Gihi Or prm.IsGidaGarami _
+            Or prm.Result = KakeenResult.Gida _
+            Or prm.Result = KakeenResult.GidaSippai Then
             ' 1 marks fly, entangled, sacrifice or Dappou results, and 2 a foul. Any other result
             ' leaves the cell as dropped.
             cells.Row("Sacrifice").SetValue(1)
@@ -753,10 +752,10 @@ Partial Class Masu
 
         'スコア以外の描画
         Select Case prm.Result
-            Case KakeenResult.HitByPitch
-                DrawScoreMark(12, DrawingPosition.Ones)                 '死球のマークを描画
-            Case KakeenResult.StrikeThree
-                DrawScoreMark(13, DrawingPosition.Ones)                 '三振(Ｋ)のマークを描画
+            Case KakeenResult.NaiyaAnda
+                DrawScoreMark(12, DrawingPosition.First)                 '死球のマークを描画
+            Case KakeenResult.BuntHit
+                DrawScoreMark(13, DrawingPosition.First)                 '三振(Ｋ)のマークを描画
         End Select
 
     End Sub
@@ -766,14 +765,14 @@ Partial Class Masu
     '---------------------------------------------------------------------------------------------------------------
     Public Sub DrawRunawayResult(prm As PlayRecordRunaway)
         Dim t As String = Nothing
-        Dim shp As Visio.Shape = DrawScoreMark(21, DrawingPosition.Ones)
+        Dim shp As Visio.Shape = DrawScoreMark(21, DrawingPosition.First)
 
         Select Case prm.Result
-            Case PlayRecordRunaway.ResultKind.Unsuccess                 'ランナー死亡
+            Case PlayRecordRunaway.ResultKind.Safe                 'ランナー死亡
                 Select Case prm.Reason
                     Case PlayRecordRunaway.ReasonKind.WildPitch
                         t = "KW"
-                    Case PlayRecordRunaway.ReasonKind.PassedBall
+                    Case PlayRecordRunaway.ReasonKind.PassBall
                         t = "KP"
                 End Select
                 shp.Text = t
@@ -791,7 +790,7 @@ Partial Class Masu
     ' 守備妨害(捕手・野手)結果をマスに描画するメソッド
     '---------------------------------------------------------------------------------------------------------------
     Public Sub DrawDefInterfere(prm As PlayRecordDefInterfere)
-        Dim shp As Visio.Shape = DrawScoreMark(9, DrawingPosition.Ones)
+        Dim shp As Visio.Shape = DrawScoreMark(9, DrawingPosition.First)
 
         shp.Text = "IP" + CStr(prm.FieldPlayer)
     End Sub
@@ -817,12 +816,12 @@ Partial Class Masu
             End If
             t += CStr(prm.BallFlow(num))
             ' E follows the fielder at ErrorFlowIndex, but only for a late pass.
-            If num = prm.ErrorFlowIndex And prm.Reason = AdvanceReason.LatePass Then
+            If num = prm.ErrorFlowIndex And prm.Reason = AdvanceReason.Sissaku Then
                 t += "E"
             End If
         Next
 
-        If prm.Reason = AdvanceReason.Catch Then
+        If prm.Reason = AdvanceReason.Soukyuu Then
             t = "(" + t + ")"
         End If
 
@@ -883,8 +882,8 @@ Partial Class Masu
                 ' A second pinch hitter in the same box is appended as a new line on the existing
                 ' name shape rather than drawn again.
                 If IsNothing(visShape) Then
-                    visText = DrawScoreMark(40, DrawingPosition.ChangeMark)    'この場ではマスシェイプの作成に留める
-                    visShape = DrawScoreMark(38, DrawingPosition.PinchHitter)
+                    visText = DrawScoreMark(40, DrawingPosition.Change)    'この場ではマスシェイプの作成に留める
+                    visShape = DrawScoreMark(38, DrawingPosition.BatterName)
                     visShape.Text = objPH.Name
                     setControlHandle(Me.Shape, visShape)
                 Else
@@ -897,19 +896,19 @@ Partial Class Masu
                         Exit For
                     End If
                 Next
-                Dim visText = DrawScoreMark(40, DrawingPosition.ChangeMark)    'この場ではマスシェイプの作成に留める
+                Dim visText = DrawScoreMark(40, DrawingPosition.Change)    'この場ではマスシェイプの作成に留める
                 ' Runner 1..3 maps onto PinchRunner1..3, so Runner must be at least 1 here.
-                Dim visShape = DrawScoreMark(42, CType(Me.Runner - 1 + DrawingPosition.PinchRunner1, DrawingPosition))             '凡退塁0起算 /１塁起算に変換
+                Dim visShape = DrawScoreMark(42, CType(Me.Runner - 1 + DrawingPosition.RunnerCircle1, DrawingPosition))             '凡退塁0起算 /１塁起算に変換
                 visShape.Text = objPR.Name
                 setControlHandle_ForPR(Me.Shape, visShape)
-            Case MemberChangeMode.Formations, MemberChangeMode.Kouhyou     '配置換・守備交代
+            Case MemberChangeMode.ChangeFielder, MemberChangeMode.ChangePitcher     '配置換・守備交代
                 Dim t As String = ""
                 Dim visText As Visio.Shape
                 Dim visShape As Visio.Shape
                 Dim objPC As PlayerBase
 
                 For Each objPC In prm.ChangingMembers
-                    If objPC.Position = PlayerPosition.DH Then
+                    If objPC.Position = PlayerPosition.DesignatedHitter Then
                         t += "DH"
                     Else
                         t += CStr(objPC.Position)
@@ -925,7 +924,7 @@ Partial Class Masu
                 ' Drops the trailing vbLf. An empty member list leaves t empty and Substring
                 ' throws.
                 t = t.Substring(0, t.Length - 1)
-                visText = DrawScoreMark(41, DrawingPosition.ChangeMark)
+                visText = DrawScoreMark(41, DrawingPosition.Change)
                 Dim posPrev As Double = Me.NextPos        '引き継がれたポジションは前マスの他マークとの接続のために必要
                 Dim posUnder As Double = 0.7874015748031497         '次のマス位置まで書く
                 Dim pinX As Double = 0.01968503937007874
@@ -947,7 +946,7 @@ Partial Class Masu
                 ' Moves the name above the lowest bottom edge of any existing fielder-change name,
                 ' so names do not overlap.
                 pinY = getPositionOfDropFielderName(Me.Shape, pinY)
-                visShape = DrawScoreMark(39, DrawingPosition.FielderChange)
+                visShape = DrawScoreMark(39, DrawingPosition.FielderName)
                 visShape.Text = t
                 ' The leader line's end follows the change mark's height plus 0.5 mm through a
                 ' formula, so it tracks that shape after edits.

@@ -142,7 +142,7 @@ Class MasuMenuController
                 ' GetCustomRecords in order and count, or names go to the wrong member or the row
                 ' index runs past the list.
                 For Each record As PlayRecord In records
-                    If record.Type = PlayRecordType.PlayerChanging Then
+                    If record.Type = PlayRecordType.MemberChange Then
                         Dim changeRecord As PlayRecordMemberChange = record
                         For Each member As ChangingMember In changeRecord.ChangingMembers
                             ' Column 0 holds the number and sub-item 1 holds the name.

@@ -28,7 +28,7 @@ End Sub
     ''' </summary>
     Private _pinchFlow() As FieldPlayer = New FieldPlayer(8) {}
     Private _checkTiming As OccasionCase
-    Private _outType As OutType = OutType.Normal         '通常プレー以外からであれば、フラグは立てておく
+    Private _outType As OutType = OutType.CatchOut         '通常プレー以外からであれば、フラグは立てておく
     Private _isFirstPlay As Boolean
 
     Public ReadOnly Property PlayRecord() As PlayRecordOut
@@ -62,7 +62,7 @@ End Sub
             End If
             'タイミングを取る守備プレーを選択した時
             Select Case reason
-                Case OutReason.Tagging, OutReason.ForceOut, OutReason.StealOut, OutReason.PickoffOut
+                Case OutReason.Touch, OutReason.OverRun, OutReason.StealOut, OutReason.PickoffOut
                     btnPinchPlay.Enabled = radio.Checked
                     If radio.Checked = True Then
                         ' OK stays disabled until a fielding sequence has been entered, that is,
@@ -71,7 +71,7 @@ End Sub
                     Else
                         btnOK.Enabled = True
                     End If
-                Case OutReason.DefenceInterfear
+                Case OutReason.DefInterfere
                     cboGrounder.Enabled = radio.Checked
             End Select
         Catch ex As Exception
@@ -140,7 +140,7 @@ End Sub
                         Return chkForm.CheckTiming
                     End Using
                 Case Else
-                    Return OccasionCase.Conflict
+                    Return OccasionCase.Action
             End Select
         End If
     End Function

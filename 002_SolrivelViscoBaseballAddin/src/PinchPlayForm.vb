@@ -46,12 +46,12 @@ Partial Friend Class PinchPlayForm
 
             For index As Integer = 0 To 8
                 flow(index) = cboPinch(index).SelectedIndex
-                If flow(index) = FieldPlayer.NotEndPreviousPlay Then       '未終了
+                If flow(index) = FieldPlayer.NONE Then       '未終了
                     Exit For
                 ElseIf flow(index) = FieldPlayer.PinchRunner Then   'ダミーネクスト、代走
                     ' A pinch-runner terminator is reported as NotEndPreviousPlay, so callers see
                     ' one kind of chain end.
-                    flow(index) = FieldPlayer.NotEndPreviousPlay
+                    flow(index) = FieldPlayer.NONE
                     Exit For
                 End If
             Next
@@ -67,7 +67,7 @@ Partial Friend Class PinchPlayForm
         Get
             Dim index As Integer
             For index = 0 To 8
-                If cboPinch(index).SelectedIndex = FieldPlayer.NotEndPreviousPlay Or cboPinch(index).SelectedIndex = FieldPlayer.PinchRunner Then
+                If cboPinch(index).SelectedIndex = FieldPlayer.NONE Or cboPinch(index).SelectedIndex = FieldPlayer.PinchRunner Then
                     If rabError0.Checked Then
                         Return index - 2
                     Else
@@ -182,7 +182,7 @@ Partial Friend Class PinchPlayForm
                 Case PinchType.Safe
                     Dim count As Integer
                     For count = 0 To 8
-                        If cboPinch(count).SelectedIndex = FieldPlayer.NotEndPreviousPlay Then
+                        If cboPinch(count).SelectedIndex = FieldPlayer.NONE Then
                             Exit For
                         End If
                     Next
@@ -333,7 +333,7 @@ Partial Friend Class PinchPlayForm
     Private Function lastFlow() As Integer
         Try
             For index As Integer = 0 To 8
-                If cboPinch(index).SelectedIndex = FieldPlayer.NotEndPreviousPlay Or cboPinch(index).SelectedIndex = FieldPlayer.PinchRunner Then
+                If cboPinch(index).SelectedIndex = FieldPlayer.NONE Or cboPinch(index).SelectedIndex = FieldPlayer.PinchRunner Then
                     Return cboPinch(index - 1).SelectedIndex
                 End If
             Next

@@ -35,21 +35,21 @@ Partial Friend Class PlayerForm
             AddHandler chkDH.CheckedChanged, AddressOf chkDH_CheckedChanged
 
             Select Case _param.Mode
-                Case MemberChangeMode.Entry
+                Case MemberChangeMode.StartingMember
                     Me.Text = "スタメン入力"
                 Case MemberChangeMode.PinchHitter
                     Me.Text = "代打"
                 Case MemberChangeMode.PinchRunner
                     Me.Text = "代走"
-                Case MemberChangeMode.PitcherChange
+                Case MemberChangeMode.ChangePitcher
                     Me.Text = "投手交代"
-                Case MemberChangeMode.PlayerChange
+                Case MemberChangeMode.ChangeFielder
                     Me.Text = "野手交代"
             End Select
 
             InitializePlayerList()
 
-            If _param.Mode = MemberChangeMode.Entry Then
+            If _param.Mode = MemberChangeMode.StartingMember Then
                 If _param.IsScored Then
                     btnSwitch.Enabled = False
                     chkDH.Enabled = False
@@ -168,7 +168,7 @@ Partial Friend Class PlayerForm
             txtNumber(i) = New TextBox
             txtNumber(i).BackColor = System.Drawing.SystemColors.Window
             ' Outside Entry mode, number and name stay locked until ChangeProc opens a row.
-            txtNumber(i).Enabled = _param.Mode = MemberChangeMode.Entry
+            txtNumber(i).Enabled = _param.Mode = MemberChangeMode.StartingMember
             txtNumber(i).ImeMode = System.Windows.Forms.ImeMode.Disable
             txtNumber(i).Location = New Point(CInt(100 * wkWidth), CInt((60 + i * 30) * wkHeight))
             txtNumber(i).Size = New Size(CInt(80 * wkWidth), CInt(30 * wkHeight))
@@ -177,7 +177,7 @@ Partial Friend Class PlayerForm
             txtNumber(i).Text = ""
             txtPlayer(i) = New TextBox
             txtPlayer(i).BackColor = SystemColors.Window
-            txtPlayer(i).Enabled = _param.Mode = MemberChangeMode.Entry
+            txtPlayer(i).Enabled = _param.Mode = MemberChangeMode.StartingMember
             txtPlayer(i).ImeMode = System.Windows.Forms.ImeMode.[On]
             txtPlayer(i).Location = New Point(CInt(184 * wkWidth), CInt((60 + i * 30) * wkHeight))
             txtPlayer(i).Size = New Size(CInt(200 * wkWidth), CInt(30 * wkHeight))
@@ -250,7 +250,7 @@ Partial Friend Class PlayerForm
                     TabChangedProc()
                 End If
                 ChangeProc(_param.BattingOrder - 1)
-            Case MemberChangeMode.PitcherChange
+            Case MemberChangeMode.ChangePitcher
                 If _param.IsTop Then
                     TabControl1.SelectedIndex = 1
                     TabPage0.Enabled = False
@@ -260,7 +260,7 @@ Partial Friend Class PlayerForm
                     TabPage1.Enabled = False
                     ChangeProc(PlayerLists(0).GetPitcher.Order - 1)
                 End If
-            Case MemberChangeMode.PlayerChange
+            Case MemberChangeMode.ChangeFielder
                 If _param.IsTop Then
                     TabControl1.SelectedIndex = 1
                     TabPage0.Enabled = False
@@ -809,7 +809,7 @@ Partial Friend Class PlayerForm
                     Me.txtNumber(9).Visible = False
                     Me.txtPlayer(9).Visible = False
                     Me.cboPosition(9).Visible = False
-                ElseIf _param.Mode = MemberChangeMode.Entry Then
+                ElseIf _param.Mode = MemberChangeMode.StartingMember Then
                     For i = 0 To 9
                         If i <> idx Then
                             Me.cboPosition(i).Items.Add(MyLastValue(idx))
@@ -844,7 +844,7 @@ Partial Friend Class PlayerForm
                         Me.txtPlayer(9).Enabled = True
                         Me.cboPosition(9).Enabled = True
                     End If
-                ElseIf _param.Mode = MemberChangeMode.Entry Then
+                ElseIf _param.Mode = MemberChangeMode.StartingMember Then
                     For i = 0 To 9
                         If i <> idx Then
                             Me.cboPosition(i).Items.Remove(MyLastValue(idx))

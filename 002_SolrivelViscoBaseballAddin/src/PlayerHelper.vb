@@ -46,9 +46,9 @@ Friend Class PlayerHelper
             ' to AllPlayers.
             For i As Integer = 0 To 9
                 Dim player = initialList(t).Player(i)
-                If player.Position <> Baseball.PlayerPosition.Unallocated Then
+                If player.Position <> Baseball.PlayerPosition.Undefined Then
                     lists(t).AllPlayers.Add(player)
-                    If player.Position <> Baseball.PlayerPosition.Dh Then player.FieldingStats.Siai = 1
+                    If player.Position <> Baseball.PlayerPosition.DesignatedHitter Then player.FieldingStats.Siai = 1
                 End If
             Next
         Next
@@ -73,7 +73,7 @@ Friend Class PlayerHelper
     Public Shared Function AllocateToOrderBox(allPlayers As List(Of Baseball.Player)) As OrderInfo
         Dim orderInfo As New OrderInfo
         For Each player In allPlayers
-            If player.Position = Baseball.PlayerPosition.TenthMember Then
+            If player.Position = Baseball.PlayerPosition.DesignatedHitter Then
                 orderInfo.OrderOfUsingTenthBox = 10
                 Exit For
             End If
@@ -146,11 +146,12 @@ Friend Class PlayerHelper
         Dim changeInfo As List(Of Baseball.ChangingMember)() = New List(Of Baseball.ChangingMember)() {New List(Of Baseball.ChangingMember), New List(Of Baseball.ChangingMember)}
         Dim teamIndex As Integer
         Select Case p.Mode
-            ' Our and Aite are relative to the team batting in the record's half-inning, so Our in
-            ' a top half is team 0. Any other mode leaves teamIndex at 0.
-            Case Baseball.MemberChangeMode.OurChange, Baseball.MemberChangeMode.OurSub
+            ' Pinch hitters and runners belong to the team batting in the record's half-inning (team 0
+            ' in a top half), pitcher and fielder changes to the other team. Any other mode leaves
+            ' teamIndex at 0.
+            Case Baseball.MemberChangeMode.PinchHitter, Baseball.MemberChangeMode.PinchRunner
                 If isTopInningRecord Then teamIndex = 0 Else teamIndex = 1
-            Case Baseball.MemberChangeMode.AiteChange, Baseball.MemberChangeMode.AiteSub
+            Case Baseball.MemberChangeMode.ChangePitcher, Baseball.MemberChangeMode.ChangeFielder
                 If isTopInningRecord Then teamIndex = 1 Else teamIndex = 0
         End Select
 

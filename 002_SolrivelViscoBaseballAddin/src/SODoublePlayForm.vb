@@ -8,7 +8,7 @@ Friend Class SODoublePlayForm
     ''' Nine fielding slots (indices 0 to 8); only slot 0 is preset, to the catcher.
     ''' </summary>
     Private _pinchFlow(8) As FieldPlayer
-    Private _outType As OutType = OutType.Standard
+    Private _outType As OutType = OutType.CatchOut
 
     Public Sub New(ByVal param As SODoublePlayFormParam)
         ' この呼び出しはデザイナーで必要です。
@@ -57,7 +57,7 @@ Friend Class SODoublePlayForm
                 rec1.Reason = OutReason.PickoffOut
             End If
             rec1.BallFlow.AddRange(_pinchFlow)
-            rec1.CheckTiming = OccasionCase.Start
+            rec1.CheckTiming = OccasionCase.Action
             rec1.OutType = _outType
             rec1.BattingOrder = CType(cboRunner.SelectedItem, MyComboItem(Of Integer)).Value
             records.Add(rec1)

@@ -214,7 +214,7 @@ Friend Class ScorePage
         Next
         ' The reset keeps only Order = 10. ShapeOrder and MemberType fall back to the defaults of
         ' a new Player.
-        If GetStartingMember.Player(9).Position = PlayerPosition.BeforeCheck Then
+        If GetStartingMember.Player(9).Position = PlayerPosition.Undefined Then
             GetStartingMember.Player(9) = New Player '後攻の１０番目が登録が無い場合、初期化を厳守。問題のパッチ
             GetStartingMember.Player(9).Order = 10
         End If
@@ -530,7 +530,7 @@ Friend Class ScorePage
 
             ' Two shape actions send InningMenu with id 0 or 1, for moving the score left or
             ' right.
-            Dim Action As Solrivel.visCommon.Action = shp.Actions().AddRow()
+            Dim Action As Global.Solrivel.visCommon.Action = shp.Actions().AddRow()
             Action.SetAction("RUNADDONWARGS(""QueueMarkerEvent"",""/sid=Solrivel.ViscoForBaseball2 /cmd=InningMenu /id=0"")")
             Action.SetMenu("スコアを左へ移動")
             Action.SetButtonFace("132")

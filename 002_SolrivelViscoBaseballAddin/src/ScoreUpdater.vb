@@ -43,33 +43,33 @@ Friend Class ScoreUpdater
     ''' </summary>
     Public Sub UpdateBattingScore(ByVal scoring As BattingStatsChangedEventArgs)
         Select Case scoring.Key
-            Case StatsKey.Dasekisuu
+            Case StatsKey.Daseki
                 _setter.AddDaseki(scoring.Player.Order)
-            Case StatsKey.AtBats
+            Case StatsKey.Dasuu
                 _setter.AddDasuu(scoring.Player.Order)
-            Case StatsKey.Runs
+            Case StatsKey.Tokuten
                 _setter.AddTokuten(scoring.Player.Order)
-            Case StatsKey.Hits
+            Case StatsKey.Anda
                 _setter.AddAnda(scoring.Player.Order)
-            Case StatsKey.Hit4
+            Case StatsKey.Honruida
                 _setter.AddHonruida(scoring.Player.Order)
-            Case StatsKey.TotalBases
+            Case StatsKey.Ruida
                 _setter.AddRuida(scoring.Player.Order, scoring.CountUp.Value)
-            Case StatsKey.RBIs
+            Case StatsKey.Daten
                 _setter.AddDaten(scoring.Player.Order)
-            Case StatsKey.Stolen
+            Case StatsKey.Tourui
                 _setter.AddTourui(scoring.Player.Order)
-            Case StatsKey.SacBunt
+            Case StatsKey.Gida
                 _setter.AddGida(scoring.Player.Order)
-            Case StatsKey.SacFly
+            Case StatsKey.Gihi
                 _setter.AddGihi(scoring.Player.Order)
             Case StatsKey.FourBall
                 _setter.AddFourBall(scoring.Player.Order)
             Case StatsKey.DeadBall
                 _setter.AddDeadBall(scoring.Player.Order)
-            Case StatsKey.Strikeout
+            Case StatsKey.Sansin
                 _setter.AddSansin(scoring.Player.Order)
-            Case StatsKey.LOB
+            Case StatsKey.Zanrui
                 _setter.AddZanrui(scoring.Player.Order)
         End Select
     End Sub
@@ -91,7 +91,7 @@ Friend Class ScoreUpdater
     ''' </summary>
     Public Sub UpdateHalfInningScore(ByVal scoring As HalfInningStatsChangedEventArgs)
         Select Case scoring.Key
-            Case StatsKey.Hits '安打
+            Case StatsKey.Anda '安打
                 _inning.InningTotal.AddAnda()
 
             Case StatsKey.FourBall '四球
@@ -103,10 +103,10 @@ Friend Class ScoreUpdater
             Case StatsKey.Sissaku
                 _inning.InningTotal.AddSissaku() '失策
 
-            Case StatsKey.Runs
+            Case StatsKey.Tokuten
                 _inning.InningTotal.AddTokuten()
 
-            Case StatsKey.TotalPitched
+            Case StatsKey.BallCount
                 _inning.InningTotal.AddBallCount()
 
         End Select

@@ -29,7 +29,7 @@ Friend Class TimingForm
   End Sub
 
   Private Sub btnBeforeNextPitch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBeforeNextPitch.Click
-    MyCheckTiming = OccasionCase.BeforeNextPitch
+    MyCheckTiming = OccasionCase.BeforeAfter
     Me.DialogResult = DialogResult.OK
     Me.Close()
   End Sub

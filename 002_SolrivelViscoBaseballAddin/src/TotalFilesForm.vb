@@ -1,4 +1,3 @@
-Imports Solrivel.Visco.Utilities
 
 
 ''' <summary>

@@ -1,6 +1,5 @@
 Imports Solrivel.Visco.Baseball
 Imports Solrivel.visCommon
-Imports Solrivel.VisioUtility
 
 Friend Class TotalHelper
     ''' <summary>
@@ -43,7 +42,7 @@ Friend Class TotalHelper
     ''' has a pinch hitter or pinch runner order above zero.
     ''' </summary>
     Public Shared Sub TotalWhenPlayAfter(ByVal inning As Inning, ByVal record As Baseball.PlayRecord)
-        If Not record.Type = PlayRecordType.ChangeMember Then
+        If Not record.Type = PlayRecordType.MemberChange Then
             If Globals2.g_Settings.RealTimeTotalize AndAlso _
             inning.RecordNumExcludeTieBreak = inning.RecordNumWithMemberChanges + 1 Then
                 Dim preInning As Inning = inning.PrevHalfInning

@@ -42,7 +42,7 @@ Friend Class TotalPage
 
         Dim shpBatters As Visio.Shape
         Dim team As Baseball.Team
-        Dim sCnt As Integer
+        Dim sCnt As Short
 
         'SetValueコマンドの集合
         Dim cmds As New SetManyValues(2918)
@@ -281,7 +281,7 @@ Friend Class TotalPage
 
             For c = 0 To sCnt - 1
                 Dim player As Baseball.Player = team.Players(30 + c)
-                child.Row(c).SetValue(Baseball.PlayerHelper.GetBatterTotalString(player), True)
+                child.Row(CShort(c)).SetValue(Baseball.PlayerHelper.GetBatterTotalString(player), True)
 
             Next
 
@@ -302,7 +302,7 @@ Friend Class TotalPage
 
             For c = 0 To sCnt - 1
                 Dim player As Baseball.Player = team.Pitchers(10 + c)
-                child.Row(c).SetValue(Baseball.PlayerHelper.GetPitcherTotalString(player), True)
+                child.Row(CShort(c)).SetValue(Baseball.PlayerHelper.GetPitcherTotalString(player), True)
 
             Next
 
@@ -604,7 +604,7 @@ Friend Class TotalPage
             ' 30 batters or 10 pitchers as when written.
             For c = 0 To ua.Count - 1
                 Dim player As New Baseball.Player
-                Baseball.PlayerHelper.SetBatterTotalString(player, ua.Row(c).GetValueFormula(True))
+                Baseball.PlayerHelper.SetBatterTotalString(player, ua.Row(CShort(c)).GetValueFormula(True))
 
                 total.Teams(z).Players.Add(player)
             Next
@@ -612,7 +612,7 @@ Friend Class TotalPage
             ua = New Global.Solrivel.visCommon.UserDefinedCells(childShape)
             For c = 0 To ua.Count - 1
                 Dim player As New Baseball.Player
-                Baseball.PlayerHelper.SetPitcherTotalString(player, ua.Row(c).GetValueFormula(True))
+                Baseball.PlayerHelper.SetPitcherTotalString(player, ua.Row(CShort(c)).GetValueFormula(True))
 
                 total.Teams(z).Pitchers.Add(player)
 

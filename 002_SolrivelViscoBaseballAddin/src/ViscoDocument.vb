@@ -3,9 +3,6 @@ Option Strict On
 Imports vb = Microsoft.VisualBasic
 Imports visio = Microsoft.Office.Interop.Visio
 Imports cv = Microsoft.Office.Core.MsoTriState
-Imports VSOS = Solrivel.visCommon.VSOStencil
-Imports VSOD = Solrivel.visCommon.VSODocument
-Imports VSO = Solrivel.visCommon.VSOShapeHelper
 
 Imports Solrivel.Visco.Baseball
 

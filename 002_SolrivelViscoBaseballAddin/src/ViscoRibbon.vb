@@ -133,7 +133,7 @@ Public Class ViscoRibbon
             ' command applies to.
             mEventCtx.SetDocument(mVisApp.ActiveDocument)
 
-            ' IDs with no case here, such as InningClear and the group IDs, queue nothing.
+            ' IDs with no case here, such as the group IDs, queue nothing.
             Select Case myRibbon.Id
                 Case "Solrivel_ViscoBBAddin_InputGameInfo"
                     mEventCtx.SetValue("cmd", "InputGameInfo")
@@ -155,6 +155,9 @@ Public Class ViscoRibbon
                     mVisApp.QueueMarkerEvent(mEventCtx.ToString)
                 Case "Solrivel_ViscoBBAddin_InningRevision"
                     mEventCtx.SetValue("cmd", "InningRevision")
+                    mVisApp.QueueMarkerEvent(mEventCtx.ToString)
+                Case "Solrivel_ViscoBBAddin_InningClear"
+                    mEventCtx.SetValue("cmd", "InningClear")
                     mVisApp.QueueMarkerEvent(mEventCtx.ToString)
                     '集計
                 Case "Solrivel_ViscoBBAddin_Totaling"

@@ -1,7 +1,4 @@
 Imports visio = Microsoft.Office.Interop.Visio
-Imports VSOS = Solrivel.visCommon.VSOStencil
-Imports VSOD = Solrivel.visCommon.VSODocument
-Imports VSO = Solrivel.visCommon.VSOShapeHelper
 
 Imports Solrivel.Visco.Baseball
 
@@ -346,7 +343,7 @@ Friend Class ViscoStencil
                 Return PlayRecordType.FoulAttack
             ' Interfere maps to StrikeLookingInterfere, not to a type of the same name.
             Case BallIDs.Interfere
-                Return PlayRecordType.StrikeLookingInterfere
+                Return PlayRecordType.Interfere
             Case BallIDs.MissOrder
                 Return PlayRecordType.MissOrder
             Case BallIDs.StrikeLooking

@@ -203,7 +203,12 @@ namespace Solrivel.Visco.Baseball
         Shortstop     = 6,
         LeftFielder   = 7,
         CenterFielder = 8,
-        RightFielder  = 9
+        RightFielder  = 9,
+        /// <summary>
+        /// The add-in's pinch-play list item after the nine fielders (a runner reached safely); it
+        /// ends a flow and is never stored in one.
+        /// </summary>
+        PinchRunner   = 10
     }
 
     public enum PlayKind
@@ -232,5 +237,10 @@ namespace Solrivel.Visco.Baseball
         Balk,
         Pitching,
         BeforeAfter,
+        /// <summary>
+        /// No timing is asked for (the first play, or a play whose timing is not checked): the add-in
+        /// draws no timing mark for it.
+        /// </summary>
+        Action,
     }
 }
