@@ -49,6 +49,7 @@ Module AppTools
         Dim keyName As String = "Path"
 
         curr = curr64.OpenSubKey(subKey, False)
+        If curr Is Nothing Then Return path
 
         Try
             ' If the Path value is missing, the default 1 is returned as the string "1".
