@@ -26,7 +26,7 @@ using Visio = Microsoft.Office.Interop.Visio;
 
 namespace VisioHost
 {
-    static class Program
+    public static class Program
     {
         const string ProgId = "Solrivel.ViscoBBAddin.Connect";
 
@@ -38,20 +38,9 @@ namespace VisioHost
                 Console.Error.WriteLine("usage: VISIO.exe <add-in assembly> [document or template]");
                 return 2;
             }
-            var app = new Visio.Application { StencilPaths = Path.GetDirectoryName(Path.GetFullPath(args[0])) };
-            var type = Assembly.LoadFrom(args[0]).GetTypes().First(t => t.GetCustomAttribute<ProgIdAttribute>()?.Value == ProgId);
-            var addIn = (IDTExtensibility2)Activator.CreateInstance(type);
-            using (var window = new HostWindow(app))
+            using (var window = Start(args[0]))
             {
-                app.WindowHandle32 = window.Handle.ToInt32();
-                Array custom = new object[0];
-                addIn.OnConnection(app, ext_ConnectMode.ext_cm_Startup, null, ref custom);
                 if (args.Length > 1) window.Run("open \"" + args[1] + "\"");
-                window.FormClosed += (s, e) =>
-                {
-                    foreach (Visio.Document doc in app.Documents) doc.Close();
-                    addIn.OnDisconnection(ext_DisconnectMode.ext_dm_HostShutdown, ref custom);
-                };
                 new Thread(() =>
                 {
                     string line;
@@ -62,12 +51,41 @@ namespace VisioHost
             }
             return 0;
         }
+
+        /// <summary>Creates the Application and its main window, and connects the add-in of the assembly as Visio
+        /// connects a registered COM add-in; closing the window closes the documents and disconnects it.</summary>
+        public static HostWindow Start(string addInAssembly)
+        {
+            var folder = Path.GetDirectoryName(Path.GetFullPath(addInAssembly));
+            var app = new Visio.Application { StencilPaths = folder };
+            // The add-in's own dependencies load from its folder, whatever version they are asked for under.
+            AppDomain.CurrentDomain.AssemblyResolve += (s, e) =>
+            {
+                var file = Path.Combine(folder, new AssemblyName(e.Name).Name + ".dll");
+                return File.Exists(file) ? Assembly.LoadFrom(file) : null;
+            };
+            var type = Assembly.LoadFrom(addInAssembly).GetTypes().First(t => t.GetCustomAttribute<ProgIdAttribute>()?.Value == ProgId);
+            var addIn = (IDTExtensibility2)Activator.CreateInstance(type);
+            var window = new HostWindow(app);
+            app.WindowHandle32 = window.Handle.ToInt32();
+            Array custom = new object[0];
+            addIn.OnConnection(app, ext_ConnectMode.ext_cm_Startup, null, ref custom);
+            window.FormClosed += (s, e) =>
+            {
+                foreach (Visio.Document doc in app.Documents) doc.Close();
+                addIn.OnDisconnection(ext_DisconnectMode.ext_dm_HostShutdown, ref custom);
+            };
+            return window;
+        }
     }
 
     /// <summary>Visio's main window: the registered ribbon tab, a command line and what the commands print.</summary>
-    class HostWindow : Form, IRibbonUI
+    public class HostWindow : Form, IRibbonUI
     {
         readonly Visio.Application app;
+        public Visio.Application App => app;
+        /// <summary>What the commands printed.</summary>
+        public string Output => output.Text;
         readonly ToolStrip ribbon = new ToolStrip { Dock = DockStyle.Top };
         readonly TextBox input = new TextBox { Dock = DockStyle.Bottom };
         readonly TextBox output = new TextBox { Dock = DockStyle.Fill, Multiline = true, ReadOnly = true, ScrollBars = ScrollBars.Both };
