@@ -52,8 +52,8 @@ Module AppTools
         If curr Is Nothing Then Return path
 
         Try
-            ' If the Path value is missing, the default 1 is returned as the string "1".
-            path = CStr(curr.GetValue(keyName, 1))
+            ' A missing Path value gives an empty path.
+            path = CStr(curr.GetValue(keyName, ""))
 
         Catch ex As System.Exception
             Throw ex

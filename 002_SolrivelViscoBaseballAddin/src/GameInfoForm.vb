@@ -363,6 +363,7 @@ Friend Class GameInfoForm
                 Dim pathOfDefaultFile As String = AppTools.GetSystemFolderPath() & "visco_Info.csv"
                 ' A missing default file makes Copy throw, which the handler below turns into a
                 ' False result.
+                System.IO.Directory.CreateDirectory(System.IO.Path.GetDirectoryName(filePath))
                 System.IO.File.Copy(pathOfDefaultFile, filePath)
             End If
 

@@ -163,8 +163,9 @@ Friend Class GameSetController
         Me.SetPitcherNames(param, pitcherNames)
 
         Dim winning As Integer
-        ' On a tie, winlossCheck stays False, so a saved result is always dropped.
+        ' A tie has no pitchers to check.
         If param.TopTeamTokuten = param.BottomTeamTokuten Then
+            winlossCheck = True
             winning = -1
         ElseIf param.TopTeamTokuten > param.BottomTeamTokuten Then
             If pitcherNames(0).Contains(param.GameSetInfo.WinningPitcher) And _

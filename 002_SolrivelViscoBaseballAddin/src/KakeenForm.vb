@@ -1059,7 +1059,7 @@ Friend Class KakeenForm
             Case KakeenResult.FoulError : r = rabFoulError
         End Select
         ' A result hidden by the fair or foul state is skipped without an error.
-        If r.Visible Then
+        If r IsNot Nothing AndAlso r.Visible Then
             r.Checked = True
         End If
 

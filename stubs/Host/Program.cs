@@ -4,7 +4,8 @@
 // Its one main window stands for Visio's window: the ribbon tab that the add-in registered (labels through the
 // add-in's getLabel callback, a click calls its onAction callback) and a command line. What a Visio user does with
 // the mouse is typed, one command a line, in that window or on standard input:
-//   drop <stencil> <master> <page> <shape path>   drop a stencil master onto a shape (path "3/5": shape 5 in group 3)
+//   drop <stencil> <master> <page> [shape path]   drop a stencil master onto a shape (path "3/5": shape 5 in group 3),
+//                                                 or without a path onto the page, 1 inch in from its lower left
 //   action <page> <shape path> <row or menu text> run a shape's right-click action
 //   select <page> <shape path>...                 select shapes (none: deselect all)
 //   page <name>                                   turn the page
@@ -148,6 +149,7 @@ namespace VisioHost
                 case "drop":
                     var stencil = OpenStencil(a[0]);
                     var master = int.TryParse(a[1], out var id) ? stencil.Masters.ItemFromID(id) : stencil.Masters[a[1]];
+                    if (a.Count < 4) { var p = app.ActiveDocument.Pages[a[2]]; Print("dropped " + master.Name + " as " + app.DropByUser(master, p, 1, 1).NameID); break; }
                     var target = FindShape(a[2], a[3]);
                     var dropped = app.DropByUser(master, target, target.Cells("Width").ResultIU / 2, target.Cells("Height").ResultIU / 2);
                     Print("dropped " + master.Name + " as " + dropped.NameID);

@@ -292,16 +292,17 @@ namespace Microsoft.Office.Interop.Visio
     {
         readonly Page page; readonly Window window;
         internal readonly List<Shape> items = new List<Shape>();
+        readonly HashSet<Shape> grouped = new HashSet<Shape>();   // shapes this selection grouped: still reported as its items
         internal Selection(Page p, Window w = null) { page = p; window = w; }
 
-        /// <summary>visSelModeSkipSub leaves sub-shapes out, visSelModeOnlySub keeps only them.</summary>
-        public int IterationMode { get; set; } = (int)VisSelectMode.visSelModeSkipSuper;
+        /// <summary>visSelModeSkipSub leaves sub-shapes out, visSelModeOnlySub keeps only them; as in Visio a selection starts with SkipSub + SkipSuper.</summary>
+        public int IterationMode { get; set; } = (int)(VisSelectMode.visSelModeSkipSuper | VisSelectMode.visSelModeSkipSub);
         public Page ContainingPage => window?.page ?? page;
         public Document Document => ContainingPage?.doc;
         public Application Application => Document?.app;
 
         IEnumerable<Shape> Shown => items.Where(s => !s.deleted
-            && ((IterationMode & (int)VisSelectMode.visSelModeSkipSub) == 0 || s.parent == null)
+            && ((IterationMode & (int)VisSelectMode.visSelModeSkipSub) == 0 || s.parent == null || grouped.Contains(s))
             && ((IterationMode & (int)VisSelectMode.visSelModeOnlySub) == 0 || s.parent != null));
         public int Count => Shown.Count();
         public Shape this[int Index] => Shown.ElementAtOrDefault(Index - 1) ?? throw Shape.Err("Selection index out of range: " + Index);
@@ -309,13 +310,14 @@ namespace Microsoft.Office.Interop.Visio
 
         public void Select(Shape SheetObject, short SelectAction)
         {
-            if ((SelectAction & (short)VisSelectArgs.visDeselectAll) != 0) items.Clear();
+            if ((SelectAction & (short)VisSelectArgs.visDeselectAll) != 0) DeselectAll();
             if ((SelectAction & (short)VisSelectArgs.visDeselect) != 0) items.Remove(SheetObject);
             if ((SelectAction & (short)VisSelectArgs.visSelect) != 0 && !items.Contains(SheetObject)) items.Add(SheetObject);
         }
-        public void DeselectAll() => items.Clear();
-        /// <summary>Groups the selected shapes (they stay selected, now as sub-shapes) and returns the group.</summary>
-        public Shape Group() => Shape.MakeGroup(items);
+        public void DeselectAll() { items.Clear(); grouped.Clear(); }
+        /// <summary>Groups the selected shapes (they stay selected, now as sub-shapes, and this selection still reports
+        /// them as its items, as createPage names them through it) and returns the group.</summary>
+        public Shape Group() { grouped.UnionWith(items); return Shape.MakeGroup(items); }
         public void Delete()
         {
             foreach (var s in items.ToList()) if (!s.deleted) s.Delete();

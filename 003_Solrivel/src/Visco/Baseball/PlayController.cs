@@ -195,7 +195,7 @@ namespace Solrivel.Visco.Baseball {
                 this.countUpDasuu();
 
                 this.DrawScoreMark(
-                    type == PlayRecordType.BuntFoul ? PlayMarkId.BuntFailure : PlayMarkId.StrikeSwing,
+                    type == PlayRecordType.BuntFoul ? PlayMarkId.BuntFailure : PlayMarkId.StruckOut,
                     DrawingPosition.First);
 
                 this.BatterOut();
