@@ -75,6 +75,39 @@ Friend NotInheritable Class AddinHost
         Return c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(All(x)))
     End Function
 
+    ''' <summary>A new score document whose starting members are entered as a user does in スタメン入力: each team's
+    ''' players of the sample CSV, then 確定; the dialogs it showed are cleared.</summary>
+    Public Shared Function Started() As AddinHost
+        Dim host As New AddinHost()
+        host.Answer(Sub(f)
+                        Click(f, "AddAllF")
+                        CType(Find(f, "TabControl1"), TabControl).SelectedIndex = 1
+                        Click(f, "AddAllF")
+                        Click(f, "btnOK")
+                    End Sub)
+        host.Run("click スタメン入力")
+        Wait(Function() host.Dialogs.Count > 0 AndAlso Application.OpenForms.Cast(Of Form)().All(Function(f) f Is host.Window OrElse Not f.Visible))
+        host.Dialogs.Clear()
+        Return host
+    End Function
+
+    Public Shared Function Find(f As Form, name As String) As Control
+        Return All(f).First(Function(c) c.Name = name)
+    End Function
+
+    Public Shared Sub Click(f As Form, name As String)
+        CType(Find(f, name), Button).PerformClick()
+    End Sub
+
+    ''' <summary>Lets the dialogs be answered until done, for 10 seconds at most.</summary>
+    Public Shared Sub Wait(done As Func(Of Boolean))
+        Dim t = Date.Now.AddSeconds(10)
+        While Not done() AndAlso Date.Now < t
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        End While
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         _timer.Stop()
         Window.Run("quit")

@@ -6,36 +6,6 @@ Imports Xunit
 Public Class InningTests
     Private Const Box As String = "drop Solrivel.ViscoBBAddin.バッターボックス.vss "
 
-    ''' <summary>スタメン入力 as a user fills it: each team's first nine of the sample CSV, then 確定.</summary>
-    Private Shared Function Started() As AddinHost
-        Dim host As New AddinHost()
-        host.Answer(Sub(f)
-                        Click(f, "AddAllF")
-                        CType(Find(f, "TabControl1"), TabControl).SelectedIndex = 1
-                        Click(f, "AddAllF")
-                        Click(f, "btnOK")
-                    End Sub)
-        host.Run("click スタメン入力")
-        Wait(Function() host.Dialogs.Count > 0)
-        Return host
-    End Function
-
-    Private Shared Function Find(f As Form, name As String) As Control
-        Return AddinHost.All(f).First(Function(c) c.Name = name)
-    End Function
-
-    Private Shared Sub Click(f As Form, name As String)
-        CType(Find(f, name), Button).PerformClick()
-    End Sub
-
-    Private Shared Sub Wait(done As Func(Of Boolean))
-        Dim t = Date.Now.AddSeconds(10)
-        While Not done() AndAlso Date.Now < t
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        End While
-    End Sub
-
     ''' <summary>n drops of a バッターボックス master on a masu ("1/2": inning 1, batter 2).</summary>
     Private Shared Sub Pitch(host As AddinHost, page As String, masu As String, master As Integer, n As Integer)
         For k = 1 To n

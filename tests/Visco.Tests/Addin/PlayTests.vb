@@ -7,37 +7,6 @@ Imports Xunit
 Public Class PlayTests
     Private Const Box As String = "drop Solrivel.ViscoBBAddin.バッターボックス.vss "
 
-    ''' <summary>スタメン入力 as a user fills it: each team's first nine of the sample CSV, then 確定.</summary>
-    Private Shared Function Started() As AddinHost
-        Dim host As New AddinHost()
-        host.Answer(Sub(f)
-                        Click(f, "AddAllF")
-                        CType(Find(f, "TabControl1"), TabControl).SelectedIndex = 1
-                        Click(f, "AddAllF")
-                        Click(f, "btnOK")
-                    End Sub)
-        host.Run("click スタメン入力")
-        Wait(host, Function() host.Dialogs.Count > 0 AndAlso Application.OpenForms.Cast(Of Form)().All(Function(f) f Is host.Window OrElse Not f.Visible))
-        host.Dialogs.Clear()
-        Return host
-    End Function
-
-    Private Shared Function Find(f As Form, name As String) As Control
-        Return AddinHost.All(f).First(Function(c) c.Name = name)
-    End Function
-
-    Private Shared Sub Click(f As Form, name As String)
-        CType(Find(f, name), Button).PerformClick()
-    End Sub
-
-    Private Shared Sub Wait(host As AddinHost, done As Func(Of Boolean))
-        Dim t = Date.Now.AddSeconds(10)
-        While Not done() AndAlso Date.Now < t
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        End While
-    End Sub
-
     Private Shared Function Records(inning As Microsoft.Office.Interop.Visio.Shape) As String()
         Return Enumerable.Range(1, CInt(Cell(inning, "User.RecordNum"))).Select(Function(i) Cell(inning, "User.Record" & i)).ToArray()
     End Function
@@ -335,7 +304,7 @@ Public Class PlayTests
         Dim navi As Form = Nothing
         host.Answer(Sub(f) navi = f)
         host.Run(Box & "1 " & masu)
-        Wait(host, Function() navi IsNot Nothing)
+        Wait(Function() navi IsNot Nothing)
         Return navi
     End Function
 

@@ -13,20 +13,6 @@ Public Class TotalTests
     Private Const Waiting As String = "Visco for Baseball: 集計しています。しばらくお待ちください..."
     Private Shared ReadOnly Sjis As Encoding = Encoding.GetEncoding(932)
 
-    ''' <summary>スタメン入力 as a user fills it: each team's players of the sample CSV, then 確定.</summary>
-    Private Shared Function Started() As AddinHost
-        Dim host As New AddinHost()
-        host.Answer(Sub(f)
-                        Click(f, "AddAllF")
-                        CType(Find(f, "TabControl1"), TabControl).SelectedIndex = 1
-                        Click(f, "AddAllF")
-                        Click(f, "btnOK")
-                    End Sub)
-        host.Run("click スタメン入力")
-        Wait(Function() host.Dialogs.Count > 0)
-        Return host
-    End Function
-
     ''' <summary>Runs a host command until a dialog that starts with the given text opened; returns the dialogs it opened.</summary>
     Private Shared Function RunTo(host As AddinHost, command As String, last As String) As List(Of String)
         Dim before = host.Dialogs.Count
@@ -34,22 +20,6 @@ Public Class TotalTests
         Wait(Function() host.Dialogs.Skip(before).Any(Function(d) d.StartsWith(last)))
         Return host.Dialogs.Skip(before).ToList()
     End Function
-
-    Private Shared Function Find(f As Form, name As String) As Control
-        Return AddinHost.All(f).First(Function(c) c.Name = name)
-    End Function
-
-    Private Shared Sub Click(f As Form, name As String)
-        CType(Find(f, name), Button).PerformClick()
-    End Sub
-
-    Private Shared Sub Wait(done As Func(Of Boolean))
-        Dim t = Date.Now.AddSeconds(10)
-        While Not done() AndAlso Date.Now < t
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        End While
-    End Sub
 
     ''' <summary>A file dialog answered as a user does: the file name typed, then Open or Save.</summary>
     Private Shared Function FileChosen(file As String) As Action(Of Form)
