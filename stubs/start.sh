@@ -6,8 +6,8 @@
 set -eu
 top=$(cd "$(dirname "$0")/.." && pwd)
 install="$top/002_SolrivelViscoBaseballAddin/src/bin/Debug/net48"
-key=/etc/mono/registry/LocalMachine/software/solrivel/viscoforbaseball
-[ -w /etc/mono/registry ] || key="$HOME/.mono/registry/LocalMachine/software/solrivel/viscoforbaseball"
+[ -w /etc/mono/registry ] || export MONO_REGISTRY_PATH="$HOME/.mono/registry"
+key="${MONO_REGISTRY_PATH:-/etc/mono/registry}/LocalMachine/software/solrivel/viscoforbaseball"
 mkdir -p "$key"
 printf '<values>\n<value name="Path"\ntype="string">%s/</value>\n</values>\n' "$install" > "$key/values.xml"
 export MONO_IOMAP=all
