@@ -300,6 +300,22 @@ Public Class PlayTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub HomeRunWithARunnerOnScoresBothRuns()
+        Using host = Started()
+            For k = 1 To 4
+                host.Run(Box & "5 先攻_1 1/1")
+            Next
+            host.Answer(Clicks("rab8", "btnOK"))
+            host.Run(Box & "8 先攻_1 1/2")
+            Dim inning = Sheet(host, "先攻_1").Shapes("1")
+            Assert.Equal({"1,19,0,3,False,,2,False", "2,19,100,4,False,,2,False"}, Records(inning).Skip(5))
+            Assert.Equal({"守備番号", "進塁矢印", "進塁矢印", "進塁矢印", "得点"}, Marks(inning.Shapes("2")))
+            Assert.Equal("得点", Marks(inning.Shapes("1")).Last())
+            Assert.Equal("2", Cell(Sheet(host, "後攻_1").Shapes("ScoreF1"), "Prop.Score"))
+        End Using
+    End Sub
+
     Private Shared Function OpenNavi(host As AddinHost, masu As String) As Form
         Dim navi As Form = Nothing
         host.Answer(Sub(f) navi = f)
