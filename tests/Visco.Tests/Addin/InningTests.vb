@@ -191,7 +191,8 @@ Public Class InningTests
             Assert.Contains("(前後のプレイに矛盾あり)", Rows(form))
             host.Dialogs.Clear()
             Click(form, "btnOK")
-            Assert.StartsWith("スコアの修正: プレイに矛盾があります。", host.Dialogs.Single())
+            ' the question comes first; the totals' waiting form may be seen after it
+            Assert.StartsWith("スコアの修正: プレイに矛盾があります。", host.Dialogs.First())
             Assert.True(form.IsDisposed)
             Assert.Equal("1,2", Cell(host, "先攻_1", "1", "User.Record1"))
             Assert.Equal("39423", Cell(host, "先攻_1", "InningNum1", "FillForegnd"))
