@@ -108,6 +108,21 @@ Friend NotInheritable Class AddinHost
         End While
     End Sub
 
+    ''' <summary>A shape by its path on the page ("1/5": masu 5 of inning 1).</summary>
+    Public Shared Function Shp(host As AddinHost, page As String, path As String) As Microsoft.Office.Interop.Visio.Shape
+        Dim names = path.Split("/"c)
+        Dim s = host.App.ActiveDocument.Pages(page).Shapes(names(0))
+        For Each n In names.Skip(1)
+            s = s.Shapes(n)
+        Next
+        Return s
+    End Function
+
+    ''' <summary>A cell's result on the shape at that path.</summary>
+    Public Shared Function Cell(host As AddinHost, page As String, path As String, name As String) As String
+        Return Shp(host, page, path).CellsU(name).ResultStr(0)
+    End Function
+
     Public Sub Dispose() Implements IDisposable.Dispose
         _timer.Stop()
         Window.Run("quit")

@@ -10,14 +10,6 @@ Public Class GameInfoTests
         Return AddinHost.All(f).OfType(Of T)().Single(Function(c) c.Name = name)
     End Function
 
-    Friend Shared Function Cell(host As AddinHost, page As String, path As String, name As String) As String
-        Dim shape = host.App.ActiveDocument.Pages(page).Shapes(path.Split("/"c)(0))
-        For Each part In path.Split("/"c).Skip(1)
-            shape = shape.Shapes(part)
-        Next
-        Return shape.Cells(name).ResultStr("")
-    End Function
-
     ''' <summary>Clicks a form's button once the current answer has returned (so a dialog it opens is answered too).</summary>
     Friend Shared Sub Later(f As Form, button As String)
         Dim t As New Timer With {.Interval = 100}

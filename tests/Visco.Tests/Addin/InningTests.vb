@@ -13,20 +13,6 @@ Public Class InningTests
         Next
     End Sub
 
-    ''' <summary>A shape by its path on the page ("1/5": masu 5 of inning 1).</summary>
-    Private Shared Function Shp(host As AddinHost, page As String, path As String) As Microsoft.Office.Interop.Visio.Shape
-        Dim names = path.Split("/"c)
-        Dim s = host.App.ActiveDocument.Pages(page).Shapes(names(0))
-        For Each n In names.Skip(1)
-            s = s.Shapes(n)
-        Next
-        Return s
-    End Function
-
-    Private Shared Function Cell(host As AddinHost, page As String, path As String, name As String) As String
-        Return Shp(host, page, path).CellsU(name).ResultStr(0)
-    End Function
-
     ''' <summary>The texts of the marks drawn in a masu.</summary>
     Private Shared Function Marks(host As AddinHost, page As String, path As String) As String
         Return String.Join(",", Shp(host, page, path).Shapes.Cast(Of Microsoft.Office.Interop.Visio.Shape)().Select(Function(m) m.Text))

@@ -17,7 +17,7 @@ Public Class StartingMemberTests
     Private Shared Function Order(host As AddinHost, page As String) As String
         Return String.Join(" ", Enumerable.Range(1, 10).Select(
             Function(n) String.Join(",", {"Name", "Number", "Position", "OrderText"}.Select(
-                Function(c) GameInfoTests.Cell(host, page, "Order" & n & "/OrderInfo0", "Prop." & c)))))
+                Function(c) Cell(host, page, "Order" & n & "/OrderInfo0", "Prop." & c)))))
     End Function
 
     <Fact>
