@@ -26,16 +26,17 @@ Public Class PlayTests
     <Fact>
     Public Sub DropBallCountRecordsEachPitchAndDrawsItsMark()
         Using host = Started()
-            For Each id In {2, 5, 4}
+            ' Each ball-count master draws its own mark; the bunt foul at two strikes is a strikeout.
+            For Each id In {5, 6, 2, 9, 4, 10}
                 host.Run(Box & id & " 先攻_1 1/1")
             Next
             Dim inning = Sheet(host, "先攻_1").Shapes("1")
-            Assert.Equal({"1,2", "1,5,", "1,4"}, Records(inning))
+            Assert.Equal({"1,5,", "1,6,", "1,2", "1,9", "1,4", "1,10"}, Records(inning))
             Dim m = inning.Shapes("1")
-            Assert.Equal({"ストライク（見逃し）", "ボール", "ファウル"}, Marks(m))
-            Assert.Equal({"True", "2", "1"}, {Cell(m, "User.Active"), Cell(m, "User.Strike"), Cell(m, "User.Ball")})
+            Assert.Equal({"ボール", "ボール（敬遠）", "ストライク（見逃し）", "バント失敗（空振り）", "ファウル", "バント失敗（ファウル）", "スリーバント失敗", "１アウト"}, Marks(m))
+            Assert.Equal({"3", "2", "True"}, {Cell(m, "User.Strike"), Cell(m, "User.Ball"), Cell(inning.Shapes("2"), "User.Active")})
             ' Pitches go to the inning's total (row 5).
-            Assert.Equal("3", Sheet(host, "先攻_1").Shapes("InningTotal1").CellsSRC(243, 5, 0).ResultStr(""))
+            Assert.Equal("6", Sheet(host, "先攻_1").Shapes("InningTotal1").CellsSRC(243, 5, 0).ResultStr(""))
             Assert.Empty(host.Dialogs)
         End Using
     End Sub
@@ -102,9 +103,7 @@ Public Class PlayTests
     <Fact>
     Public Sub ThirdOutLeavesTheRunnerAndMovesToTheNextHalfInning()
         Using host = Started()
-            For k = 1 To 4
-                host.Run(Box & "5 先攻_1 1/1")
-            Next
+            WalkTheFirstBatter(host)
             For b = 2 To 4
                 For k = 1 To 3
                     host.Run(Box & "3 先攻_1 1/" & b)
@@ -246,6 +245,37 @@ Public Class PlayTests
     End Sub
 
     <Fact>
+    Public Sub MasuMenuSendsAPinchRunnerSwapsTwoFieldersAndPutsTheRunnerOut()
+        Using host = Started()
+            WalkTheFirstBatter(host)
+            host.Answer(Fill(2, "31", "走 太郎"))
+            host.Run("action 先攻_1 1/1 代走")
+            ' The fielding team's first two rows change places (pitcher and catcher).
+            host.Answer(Sub(f) f.BeginInvoke(New MethodInvoker(
+                Sub()
+                    Dim rows = Find(f, "grpPlayerListF").Controls.OfType(Of ComboBox)().OrderBy(Function(c) c.TabIndex).ToList()
+                    Dim first = rows(0).SelectedItem
+                    rows(0).SelectedItem = rows(1).SelectedItem
+                    rows(1).SelectedItem = first
+                    Click(f, "btnOK")
+                End Sub)))
+            host.Run("action 先攻_1 1/2 守備交代")
+            ' Picked off, 1-3, at the pitch.
+            host.Answer(Clicks("rabPickoffOut", "btnPinchPlay", "btnOK"))
+            host.Answer(Flow(1, 3))
+            host.Answer(Clicks("btnPitching"))
+            host.Run("action 先攻_1 1/1 走者のアウト")
+            Dim inning = Sheet(host, "先攻_1").Shapes("1")
+            Assert.Equal({"1,21,2,1,11,31,走 太郎,1", "2,21,4,2,1,18,松本 浩二,2,2,22,井上 直樹,1", "1,20,3,1,3,0,0,0,0,0,0,0,1,2"}, Records(inning).Skip(4))
+            Dim runner = inning.Shapes("1"), batter = inning.Shapes("2")
+            Assert.Equal({"交代線青", "代走", "小さい守備番号", "１アウト"}, Marks(runner).Skip(6))
+            Assert.Equal({"走 太郎", "1"}, {runner.Shapes(9).Text, Cell(inning, "User.OutCount")})
+            Assert.Equal({"交代線赤", "投手交代", "タイミング"}, Marks(batter))
+            Assert.Equal("2 松本 浩二(1)" & vbLf & "1 井上 直樹(2)", batter.Shapes(3).Text)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub MasuMenuTogglesEarnedRunAndRbiOfARun()
         Using host = Started()
             For Each m In {"5 先攻_1 1/1", "5 先攻_1 1/1", "5 先攻_1 1/1", "5 先攻_1 1/1", "2 先攻_1 1/2"}
@@ -303,9 +333,7 @@ Public Class PlayTests
     <Fact>
     Public Sub HomeRunWithARunnerOnScoresBothRuns()
         Using host = Started()
-            For k = 1 To 4
-                host.Run(Box & "5 先攻_1 1/1")
-            Next
+            WalkTheFirstBatter(host)
             host.Answer(Clicks("rab8", "btnOK"))
             host.Run(Box & "8 先攻_1 1/2")
             Dim inning = Sheet(host, "先攻_1").Shapes("1")
@@ -314,6 +342,13 @@ Public Class PlayTests
             Assert.Equal("得点", Marks(inning.Shapes("1")).Last())
             Assert.Equal("2", Cell(Sheet(host, "後攻_1").Shapes("ScoreF1"), "Prop.Score"))
         End Using
+    End Sub
+
+    ' Four balls to the first batter of the top of the 1st: he is on first.
+    Private Shared Sub WalkTheFirstBatter(host As AddinHost)
+        For k = 1 To 4
+            host.Run(Box & "5 先攻_1 1/1")
+        Next
     End Sub
 
     Private Shared Function OpenNavi(host As AddinHost, masu As String) As Form
