@@ -13,6 +13,10 @@ Friend NotInheritable Class AddinHost
 
     Public Shared ReadOnly InstallFolder As String = Path.GetDirectoryName(GetType(Solrivel.Visco.BaseballAddin.Connect).Assembly.Location)
     Public Const Template As String = "Visco for Baseball.vstx"
+    ''' <summary>A drop of a バッターボックス master: Box & "2 先攻_1 1/1" drops master 2 on masu 1 of inning 1.</summary>
+    Public Const Box As String = "drop Solrivel.ViscoBBAddin.バッターボックス.vss "
+    ''' <summary>The totals' waiting form, as Dialogs lists it.</summary>
+    Public Const Waiting As String = "Visco for Baseball: 集計しています。しばらくお待ちください..."
 
     Public ReadOnly Window As VisioHost.HostWindow
     ''' <summary>Each dialog that opened: its caption and text (a message box's message, a form's labels).</summary>
@@ -27,7 +31,12 @@ Friend NotInheritable Class AddinHost
         End Using
         Window = VisioHost.Program.Start(Path.Combine(InstallFolder, "SolrivelViscoBaseballAddin.dll"))
         _timer.Start()
-        If document IsNot Nothing Then Run("open """ & Path.Combine(InstallFolder, document) & """")
+        If document IsNot Nothing Then Open(document)
+    End Sub
+
+    ''' <summary>Opens a document: a file of the install folder, or a full path.</summary>
+    Public Sub Open(document As String)
+        Run("open """ & Path.Combine(InstallFolder, document) & """")
     End Sub
 
     Public ReadOnly Property App As Microsoft.Office.Interop.Visio.Application
@@ -57,7 +66,7 @@ Friend NotInheritable Class AddinHost
             If _answers.Count > 0 Then
                 _answers.Dequeue()(f)
             ElseIf f.GetType().Name = "MessageBoxForm" Then
-                f.Controls.OfType(Of Button)().OrderBy(Function(b) b.Left).First().PerformClick()
+                Press(f)
             Else
                 f.Close()
             End If
@@ -75,16 +84,25 @@ Friend NotInheritable Class AddinHost
         Return c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(All(x)))
     End Function
 
-    ''' <summary>A new score document whose starting members are entered as a user does in スタメン入力: each team's
-    ''' players of the sample CSV, then 確定; the dialogs it showed are cleared.</summary>
+    ''' <summary>Presses a message box's button: the first (OK, Yes) or the last (No).</summary>
+    Public Shared Sub Press(m As Form, Optional last As Boolean = False)
+        Dim buttons = m.Controls.OfType(Of Button)().OrderBy(Function(b) b.Left)
+        If last Then buttons.Last().PerformClick() Else buttons.First().PerformClick()
+    End Sub
+
+    ''' <summary>スタメン入力 as a user fills it: both teams from the player list (visco_player.csv) with 全員追加, then OK.</summary>
+    Public Shared Sub EnterBothTeams(f As Form)
+        Click(f, "AddAllF")
+        Find(Of TabControl)(f, "TabControl1").SelectedIndex = 1
+        Click(f, "AddAllF")
+        Click(f, "btnOK")
+    End Sub
+
+    ''' <summary>A new score document whose starting members are entered (EnterBothTeams); the dialogs it showed are
+    ''' cleared.</summary>
     Public Shared Function Started() As AddinHost
         Dim host As New AddinHost()
-        host.Answer(Sub(f)
-                        Click(f, "AddAllF")
-                        CType(Find(f, "TabControl1"), TabControl).SelectedIndex = 1
-                        Click(f, "AddAllF")
-                        Click(f, "btnOK")
-                    End Sub)
+        host.Answer(AddressOf EnterBothTeams)
         host.Run("click スタメン入力")
         Wait(Function() host.Dialogs.Count > 0 AndAlso Application.OpenForms.Cast(Of Form)().All(Function(f) f Is host.Window OrElse Not f.Visible))
         host.Dialogs.Clear()
@@ -95,8 +113,41 @@ Friend NotInheritable Class AddinHost
         Return All(f).First(Function(c) c.Name = name)
     End Function
 
+    ''' <summary>The one control of that type and name.</summary>
+    Public Shared Function Find(Of T As Control)(f As Form, name As String) As T
+        Return All(f).OfType(Of T)().Single(Function(c) c.Name = name)
+    End Function
+
     Public Shared Sub Click(f As Form, name As String)
         CType(Find(f, name), Button).PerformClick()
+    End Sub
+
+    ''' <summary>Clicks the named controls of a form in order (radio buttons are checked), after the current answer has
+    ''' returned, so that a dialog opened by a click is answered in turn.</summary>
+    Public Shared Function Clicks(ParamArray names() As String) As Action(Of Form)
+        Return Sub(f) f.BeginInvoke(New MethodInvoker(
+            Sub()
+                For Each n In names
+                    Dim c = Find(f, n)
+                    If TypeOf c Is RadioButton Then CType(c, RadioButton).Checked = True Else CType(c, Button).PerformClick()
+                Next
+            End Sub))
+    End Function
+
+    ''' <summary>Runs a command and hands back the dialog it opened, kept open.</summary>
+    Public Shared Function Keep(host As AddinHost, command As String) As Form
+        Dim kept As Form = Nothing
+        host.Answer(Sub(f) kept = f)
+        host.Run(command)
+        Wait(Function() kept IsNot Nothing)
+        Return kept
+    End Function
+
+    ''' <summary>n drops of a バッターボックス master on a masu ("1/2": inning 1, batter 2).</summary>
+    Public Shared Sub Pitch(host As AddinHost, page As String, masu As String, master As Integer, n As Integer)
+        For k = 1 To n
+            host.Run(Box & master & " " & page & " " & masu)
+        Next
     End Sub
 
     ''' <summary>Lets the dialogs be answered until done, for 10 seconds at most.</summary>
@@ -120,7 +171,16 @@ Friend NotInheritable Class AddinHost
 
     ''' <summary>A cell's result on the shape at that path.</summary>
     Public Shared Function Cell(host As AddinHost, page As String, path As String, name As String) As String
-        Return Shp(host, page, path).CellsU(name).ResultStr(0)
+        Return Cell(Shp(host, page, path), name)
+    End Function
+
+    Public Shared Function Cell(s As Microsoft.Office.Interop.Visio.Shape, name As String) As String
+        Return s.CellsU(name).ResultStr(0)
+    End Function
+
+    ''' <summary>A new file name in the temp folder.</summary>
+    Public Shared Function TempFile(ext As String) As String
+        Return Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ext)
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose

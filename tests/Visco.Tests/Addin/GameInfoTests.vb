@@ -6,24 +6,15 @@ Imports Xunit
 ''' data window and the comment stencil.</summary>
 Public Class GameInfoTests
 
-    Friend Shared Function Field(Of T As Control)(f As Form, name As String) As T
-        Return AddinHost.All(f).OfType(Of T)().Single(Function(c) c.Name = name)
-    End Function
-
-    ''' <summary>Clicks a form's button once the current answer has returned (so a dialog it opens is answered too).</summary>
+    ''' <summary>Clicks a form's button once the current answer has returned and a message box it answered has closed
+    ''' (a timer: a BeginInvoke from a message box's answer runs while that box is still open).</summary>
     Friend Shared Sub Later(f As Form, button As String)
         Dim t As New Timer With {.Interval = 100}
         AddHandler t.Tick, Sub()
                                t.Dispose()
-                               Field(Of Button)(f, button).PerformClick()
+                               Click(f, button)
                            End Sub
         t.Start()
-    End Sub
-
-    ''' <summary>Presses a message box's button: the first (OK, Yes) or the last (No).</summary>
-    Friend Shared Sub Press(m As Form, Optional last As Boolean = False)
-        Dim buttons = m.Controls.OfType(Of Button)().OrderBy(Function(b) b.Left)
-        If last Then buttons.Last().PerformClick() Else buttons.First().PerformClick()
     End Sub
 
     ''' <summary>A fresh user profile for the duration of a test (Mono takes the AppData folder from XDG_CONFIG_HOME).</summary>
@@ -58,17 +49,17 @@ Public Class GameInfoTests
         Using profile As New FreshProfile(), host As New AddinHost()
             host.Answer(Sub(f)
                             ' visco_Info.csv, copied into the new AppData folder, gives the suggestions.
-                            seen.AddRange(Field(Of ComboBox)(f, "cboTaikai").Items.Cast(Of String)())
+                            seen.AddRange(Find(Of ComboBox)(f, "cboTaikai").Items.Cast(Of String)())
                             For i = 0 To texts.Length - 1
-                                Field(Of Control)(f, texts(i)).Text = values(i)
+                                Find(Of Control)(f, texts(i)).Text = values(i)
                             Next
-                            Field(Of RadioButton)(f, "rabOurTeam2").Checked = True
-                            Field(Of DateTimePicker)(f, "dtpKaisaibi").Value = New Date(2026, 4, 5)
-                            Field(Of NumericUpDown)(f, "nudStartHour").Value = 13
-                            Field(Of NumericUpDown)(f, "nudStartMinute").Value = 5
-                            Field(Of NumericUpDown)(f, "nudEndHour").Value = 15
-                            Field(Of NumericUpDown)(f, "nudEndMinute").Value = 40
-                            Field(Of Button)(f, "btnOK").PerformClick()
+                            Find(Of RadioButton)(f, "rabOurTeam2").Checked = True
+                            Find(Of DateTimePicker)(f, "dtpKaisaibi").Value = New Date(2026, 4, 5)
+                            Find(Of NumericUpDown)(f, "nudStartHour").Value = 13
+                            Find(Of NumericUpDown)(f, "nudStartMinute").Value = 5
+                            Find(Of NumericUpDown)(f, "nudEndHour").Value = 15
+                            Find(Of NumericUpDown)(f, "nudEndMinute").Value = 40
+                            Click(f, "btnOK")
                         End Sub)
             host.Run("click 試合情報入力")
 
@@ -84,11 +75,11 @@ Public Class GameInfoTests
 
             Dim again As New List(Of String)
             host.Answer(Sub(f)
-                            again.AddRange(texts.Select(Function(n) Field(Of Control)(f, n).Text))
-                            again.Add(Field(Of RadioButton)(f, "rabOurTeam2").Checked.ToString())
-                            again.Add(Field(Of DateTimePicker)(f, "dtpKaisaibi").Value.ToString("yyyy-MM-dd"))
+                            again.AddRange(texts.Select(Function(n) Find(Of Control)(f, n).Text))
+                            again.Add(Find(Of RadioButton)(f, "rabOurTeam2").Checked.ToString())
+                            again.Add(Find(Of DateTimePicker)(f, "dtpKaisaibi").Value.ToString("yyyy-MM-dd"))
                             again.Add(String.Join(":", {"nudStartHour", "nudStartMinute", "nudEndHour", "nudEndMinute"}.Select(
-                                      Function(n) Field(Of NumericUpDown)(f, n).Value.ToString())))
+                                      Function(n) Find(Of NumericUpDown)(f, n).Value.ToString())))
                             f.Close()
                         End Sub)
             host.Run("click 試合情報入力")
@@ -101,11 +92,11 @@ Public Class GameInfoTests
         Using host As New AddinHost()
             ' A button whose click opens another dialog is clicked after the answer returns, so that dialog is answered too.
             host.Answer(Sub(f)
-                            Field(Of Control)(f, "cboFirstTeam").Text = "A,B"
+                            Find(Of Control)(f, "cboFirstTeam").Text = "A,B"
                             host.Answer(Sub(m)
                                             Press(m)
-                                            Field(Of Control)(f, "cboFirstTeam").Text = "AB"
-                                            Field(Of Control)(f, "cboLocation").Text = "市民""球場"
+                                            Find(Of Control)(f, "cboFirstTeam").Text = "AB"
+                                            Find(Of Control)(f, "cboLocation").Text = "市民""球場"
                                             Later(f, "btnOK")
                                         End Sub)
                             host.Answer(Sub(m)
@@ -151,11 +142,11 @@ Public Class GameInfoTests
         Using profile As New FreshProfile()
             Using host As New AddinHost()
                 host.Answer(Sub(f)
-                                Field(Of CheckBox)(f, "chkAutoAdvance").Checked = False
-                                Field(Of TextBox)(f, "txtTouchOutMark").Text = "TO"
-                                Field(Of NumericUpDown)(f, "nudInningNum").Value = 7
-                                Field(Of RadioButton)(f, "rabK").Checked = True
-                                Field(Of Button)(f, "btnOK").PerformClick()
+                                Find(Of CheckBox)(f, "chkAutoAdvance").Checked = False
+                                Find(Of TextBox)(f, "txtTouchOutMark").Text = "TO"
+                                Find(Of NumericUpDown)(f, "nudInningNum").Value = 7
+                                Find(Of RadioButton)(f, "rabK").Checked = True
+                                Click(f, "btnOK")
                             End Sub)
                 host.Run("click 設定")
             End Using
@@ -163,8 +154,8 @@ Public Class GameInfoTests
 
             Using host As New AddinHost()
                 host.Answer(Sub(f)
-                                shown.AddRange({Field(Of CheckBox)(f, "chkAutoAdvance").Checked.ToString(), Field(Of TextBox)(f, "txtTouchOutMark").Text,
-                                                Field(Of NumericUpDown)(f, "nudInningNum").Value.ToString(), Field(Of RadioButton)(f, "rabK").Checked.ToString()})
+                                shown.AddRange({Find(Of CheckBox)(f, "chkAutoAdvance").Checked.ToString(), Find(Of TextBox)(f, "txtTouchOutMark").Text,
+                                                Find(Of NumericUpDown)(f, "nudInningNum").Value.ToString(), Find(Of RadioButton)(f, "rabK").Checked.ToString()})
                                 f.Close()
                             End Sub)
                 host.Run("click 設定")

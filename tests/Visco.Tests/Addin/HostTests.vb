@@ -29,12 +29,12 @@ Public Class HostTests
 
     <Fact>
     Public Sub OlderDocumentIsRefusedWithTheWarning()
-        Dim file = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".vsdx")
+        Dim file = TempFile(".vsdx")
         Using host As New AddinHost()
             host.App.ActiveDocument.DocumentSheet.CellsU("User.ViscoVersion").FormulaForce = """1.9.0"""
             host.Run("save """ & file & """")
             host.Run("close")
-            host.Run("open """ & file & """")
+            host.Open(file)
             Assert.Null(host.App.RibbonExtensibility)
             Assert.StartsWith("Visco for Baseball: この図面は、古いバージョンの Visco for Baseball で作成されています。", host.Dialogs.Single())
         End Using

@@ -4,27 +4,9 @@ Imports Xunit
 ''' <summary>Inning slide, tie-break, game set and score revision, behind the licence check (the "Play" collection).</summary>
 <Collection("Play")>
 Public Class InningTests
-    Private Const Box As String = "drop Solrivel.ViscoBBAddin.バッターボックス.vss "
-
-    ''' <summary>n drops of a バッターボックス master on a masu ("1/2": inning 1, batter 2).</summary>
-    Private Shared Sub Pitch(host As AddinHost, page As String, masu As String, master As Integer, n As Integer)
-        For k = 1 To n
-            host.Run(Box & master & " " & page & " " & masu)
-        Next
-    End Sub
-
     ''' <summary>The texts of the marks drawn in a masu.</summary>
     Private Shared Function Marks(host As AddinHost, page As String, path As String) As String
         Return String.Join(",", Shp(host, page, path).Shapes.Cast(Of Microsoft.Office.Interop.Visio.Shape)().Select(Function(m) m.Text))
-    End Function
-
-    ''' <summary>The next dialog is kept open and handed back.</summary>
-    Private Shared Function Keep(host As AddinHost, command As String) As Form
-        Dim kept As Form = Nothing
-        host.Answer(Sub(f) kept = f)
-        host.Run(command)
-        Wait(Function() kept IsNot Nothing)
-        Return kept
     End Function
 
     <Fact>
@@ -68,8 +50,9 @@ Public Class InningTests
                         End Sub)
             host.Run("click タイブレーク")
             Wait(Function() host.Dialogs.Count > 1)
-            Assert.Equal("24", Cell(host, "先攻_1", "1", "User.Record1").Split(","c)(1))
-            Assert.EndsWith("," & base2 & ",True," & mark, Cell(host, "先攻_1", "1", "User.Record1"))
+            Dim record = Cell(host, "先攻_1", "1", "User.Record1")
+            Assert.Equal("24", record.Split(","c)(1))
+            Assert.EndsWith("," & base2 & ",True," & mark, record)
             Assert.Contains("<TieBreakMark>" & mark & "</TieBreakMark>", IO.File.ReadAllText(IO.Path.Combine(
                 Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "Solrivel", "Visco for Baseball", "visco_setting.config")))
             ' the saved settings are the defaults of the next tie-break

@@ -5,7 +5,7 @@ Public Class LicenceCheckTests
     <Fact>
     Public Sub PitchEndsInTheAddinsErrorMessage()
         Using host As New AddinHost()
-            host.Run("drop Solrivel.ViscoBBAddin.バッターボックス.vss 2 先攻_1 1/1")
+            host.Run(Box & "2 先攻_1 1/1")
             Assert.StartsWith("Visco for Baseball: Visco for Baseball に必要な情報が変更されたか", host.Dialogs.Single())
         End Using
     End Sub

@@ -5,22 +5,9 @@ Imports Xunit
 ''' <summary>Pitches and plays on the sheet, behind the licence check (the "Play" collection).</summary>
 <Collection("Play")>
 Public Class PlayTests
-    Private Const Box As String = "drop Solrivel.ViscoBBAddin.バッターボックス.vss "
 
     Private Shared Function Records(inning As Microsoft.Office.Interop.Visio.Shape) As String()
         Return Enumerable.Range(1, CInt(Cell(inning, "User.RecordNum"))).Select(Function(i) Cell(inning, "User.Record" & i)).ToArray()
-    End Function
-
-    ' Clicks the named controls of a form in order (radio buttons are checked), after the answering timer's tick, so
-    ' that a dialog opened by a click is answered in turn.
-    Private Shared Function Clicks(ParamArray names() As String) As Action(Of Form)
-        Return Sub(f) f.BeginInvoke(New MethodInvoker(
-            Sub()
-                For Each n In names
-                    Dim c = Find(f, n)
-                    If TypeOf c Is RadioButton Then CType(c, RadioButton).Checked = True Else CType(c, Button).PerformClick()
-                Next
-            End Sub))
     End Function
 
     <Fact>
@@ -73,12 +60,7 @@ Public Class PlayTests
     <Fact>
     Public Sub BattedBallAsksTheDropPointWhenTheSettingSaysSo()
         Using host = Started()
-            host.Answer(Sub(f) f.BeginInvoke(New MethodInvoker(
-                Sub()
-                    CType(Find(f, "chkNotSelectDropPoint"), CheckBox).Checked = False
-                    Click(f, "btnOK")
-                End Sub)))
-            host.Run("click 設定")
+            SetNotSelectDropPoint(host, False)
             Try
                 host.Answer(Clicks("rabNiruida", "rab8", "btnOK"))
                 host.Answer(Clicks("rabOver", "btnOK"))
@@ -90,24 +72,27 @@ Public Class PlayTests
                 Assert.Equal({"守備番号", "進塁矢印", "打者番号"}, Marks(m))
                 Assert.Equal("2", Cell(m.Shapes(2), "User.DropPoint"))
             Finally
-                host.Answer(Sub(f) f.BeginInvoke(New MethodInvoker(
-                    Sub()
-                        CType(Find(f, "chkNotSelectDropPoint"), CheckBox).Checked = True
-                        Click(f, "btnOK")
-                    End Sub)))
-                host.Run("click 設定")
+                SetNotSelectDropPoint(host, True)
             End Try
         End Using
+    End Sub
+
+    ' 設定: the drop point is not asked for when this is checked (the default).
+    Private Shared Sub SetNotSelectDropPoint(host As AddinHost, checked As Boolean)
+        host.Answer(Sub(f) f.BeginInvoke(New MethodInvoker(
+            Sub()
+                Find(Of CheckBox)(f, "chkNotSelectDropPoint").Checked = checked
+                Click(f, "btnOK")
+            End Sub)))
+        host.Run("click 設定")
     End Sub
 
     <Fact>
     Public Sub ThirdOutLeavesTheRunnerAndMovesToTheNextHalfInning()
         Using host = Started()
-            WalkTheFirstBatter(host)
+            Pitch(host, "先攻_1", "1/1", 5, 4)
             For b = 2 To 4
-                For k = 1 To 3
-                    host.Run(Box & "3 先攻_1 1/" & b)
-                Next
+                Pitch(host, "先攻_1", "1/" & b, 3, 3)
             Next
             Dim inning = Sheet(host, "先攻_1").Shapes("1")
             Assert.Equal({"ボール", "ボール", "ボール", "ボール", "四球", "打者番号", "残塁"}, Marks(inning.Shapes("1")))
@@ -126,12 +111,7 @@ Public Class PlayTests
     <Fact>
     Public Sub OrderPastTheLastColumnBuildsTheNextPage()
         Using host = Started()
-            For i = 1 To 12
-                Dim inning = Sheet(host, "先攻_1").Shapes(CStr(i))
-                For k = 1 To 9
-                    host.Run(Box & "3 先攻_1 " & i & "/" & Math.Max(1, CInt(Cell(inning, "User.ActiveMasuID"))))
-                Next
-            Next
+            FillTheFirstPage(host, 3, 9)
             Dim page2 = Sheet(host, "先攻_2")
             Assert.Equal({"13", "14"}, {Cell(page2.Shapes("InningNum1"), "User.Inning"), Cell(page2.Shapes("InningNum2"), "User.Inning")})
             Assert.Equal("True", Cell(page2.Shapes("1").Shapes("1"), "User.Active"))
@@ -141,12 +121,7 @@ Public Class PlayTests
     <Fact>
     Public Sub TenthBatterBoxInTheLastColumnContinuesTheInningOnTheNextPage()
         Using host = Started()
-            For i = 1 To 12
-                Dim inning = Sheet(host, "先攻_1").Shapes(CStr(i))
-                For k = 1 To 9 * If(i < 12, 1, 4)
-                    host.Run(Box & If(i < 12, "3", "5") & " 先攻_1 " & i & "/" & Math.Max(1, CInt(Cell(inning, "User.ActiveMasuID"))))
-                Next
-            Next
+            FillTheFirstPage(host, 5, 36)
             ' Nine walks from the 7th batter: six runs, and the 7th batter's second box is on a new page, in a column
             ' that continues inning 12.
             Dim column = Sheet(host, "先攻_2").Shapes("1")
@@ -158,10 +133,21 @@ Public Class PlayTests
         End Using
     End Sub
 
+    ' Three strikeouts (nine swinging strikes) in each of the first page's top halves 1 to 11, then the master dropped
+    ' n times in the 12th, each on the active masu.
+    Private Shared Sub FillTheFirstPage(host As AddinHost, lastMaster As Integer, n As Integer)
+        For i = 1 To 12
+            Dim inning = Sheet(host, "先攻_1").Shapes(CStr(i))
+            For k = 1 To If(i < 12, 9, n)
+                host.Run(Box & If(i < 12, 3, lastMaster) & " 先攻_1 " & i & "/" & Math.Max(1, CInt(Cell(inning, "User.ActiveMasuID"))))
+            Next
+        Next
+    End Sub
+
     <Fact>
     Public Sub BattingNaviRecordsPitchesAndRunnerPlaysAndClosesWithTheDocument()
         Using host = Started()
-            Dim navi = OpenNavi(host, "先攻_1 1/1")
+            Dim navi = Keep(host, Box & "1 先攻_1 1/1")
             Assert.Equal({"打席ナビ", "False"}, {navi.Text, CStr(navi.Modal)})
             Assert.Same(host.Window, navi.Owner)
             For Each b In {"Button4", "Button4", "Button4", "Button4", "Button1"}
@@ -201,13 +187,13 @@ Public Class PlayTests
     <Fact>
     Public Sub BattingNaviClosesAtTheThirdOutAndOnCloseBatterForm()
         Using host = Started()
-            Dim navi = OpenNavi(host, "先攻_1 1/1")
+            Dim navi = Keep(host, Box & "1 先攻_1 1/1")
             For k = 1 To 9
                 Click(navi, "Button2")
                 Settle(host)
             Next
             Assert.True(navi.IsDisposed)
-            navi = OpenNavi(host, "後攻_1 1/1")
+            navi = Keep(host, Box & "1 後攻_1 1/1")
             host.App.QueueMarkerEvent("/sid=Solrivel.ViscoForBaseball2 /cmd=CloseBatterForm")
             Settle(host)
             Assert.True(navi.IsDisposed)
@@ -217,9 +203,8 @@ Public Class PlayTests
     <Fact>
     Public Sub MasuMenuAdvancesTheRunnerSendsAPinchHitterAndRenamesHim()
         Using host = Started()
-            For Each m In {"5 先攻_1 1/1", "5 先攻_1 1/1", "5 先攻_1 1/1", "5 先攻_1 1/1", "2 先攻_1 1/2"}
-                host.Run(Box & m)
-            Next
+            Pitch(host, "先攻_1", "1/1", 5, 4)
+            host.Run(Box & "2 先攻_1 1/2")
             host.Answer(Clicks("btnOK"))
             host.Answer(Clicks("btnPitching"))
             host.Run("action 先攻_1 1/1 走者の進塁")
@@ -230,7 +215,7 @@ Public Class PlayTests
             host.Answer(Sub(f) f.BeginInvoke(New MethodInvoker(
                 Sub()
                     Find(f, "txtName").Text = "吉田 勇二"
-                    CType(Find(f, "btnOK"), Button).PerformClick()
+                    Click(f, "btnOK")
                 End Sub)))
             host.Run("action 先攻_1 1/2 交代選手名の修正")
             Assert.Equal({"進塁", "タイミング選択", "代打", "選手名の修正"}, host.Dialogs.Select(Function(d) d.Split(":"c)(0)))
@@ -247,7 +232,7 @@ Public Class PlayTests
     <Fact>
     Public Sub MasuMenuSendsAPinchRunnerSwapsTwoFieldersAndPutsTheRunnerOut()
         Using host = Started()
-            WalkTheFirstBatter(host)
+            Pitch(host, "先攻_1", "1/1", 5, 4)
             host.Answer(Fill(2, "31", "走 太郎"))
             host.Run("action 先攻_1 1/1 代走")
             ' The fielding team's first two rows change places (pitcher and catcher).
@@ -278,15 +263,14 @@ Public Class PlayTests
     <Fact>
     Public Sub MasuMenuTogglesEarnedRunAndRbiOfARun()
         Using host = Started()
-            For Each m In {"5 先攻_1 1/1", "5 先攻_1 1/1", "5 先攻_1 1/1", "5 先攻_1 1/1", "2 先攻_1 1/2"}
-                host.Run(Box & m)
-            Next
+            Pitch(host, "先攻_1", "1/1", 5, 4)
+            host.Run(Box & "2 先攻_1 1/2")
             ' The runner comes home on the 2nd batter's play.
             host.Answer(Sub(f) f.BeginInvoke(New MethodInvoker(
                 Sub()
                     CType(Find(f, "rabNormalAdvance"), RadioButton).Checked = True
                     CType(Find(f, "nudAdvNum"), NumericUpDown).Value = 3
-                    CType(Find(f, "btnOK"), Button).PerformClick()
+                    Click(f, "btnOK")
                 End Sub)))
             host.Run("action 先攻_1 1/1 走者の進塁")
             Dim inning = Sheet(host, "先攻_1").Shapes("1"), runner = inning.Shapes("1")
@@ -316,7 +300,7 @@ Public Class PlayTests
             host.Answer(Sub(f) f.BeginInvoke(New MethodInvoker(
                 Sub()
                     CType(Find(f, "cboFielder"), ComboBox).SelectedIndex = 1
-                    CType(Find(f, "btnOK"), Button).PerformClick()
+                    Click(f, "btnOK")
                 End Sub)))
             host.Run(Box & "18 先攻_1 1/5")
             Dim inning = Sheet(host, "先攻_1").Shapes("1")
@@ -333,7 +317,7 @@ Public Class PlayTests
     <Fact>
     Public Sub HomeRunWithARunnerOnScoresBothRuns()
         Using host = Started()
-            WalkTheFirstBatter(host)
+            Pitch(host, "先攻_1", "1/1", 5, 4)
             host.Answer(Clicks("rab8", "btnOK"))
             host.Run(Box & "8 先攻_1 1/2")
             Dim inning = Sheet(host, "先攻_1").Shapes("1")
@@ -343,21 +327,6 @@ Public Class PlayTests
             Assert.Equal("2", Cell(Sheet(host, "後攻_1").Shapes("ScoreF1"), "Prop.Score"))
         End Using
     End Sub
-
-    ' Four balls to the first batter of the top of the 1st: he is on first.
-    Private Shared Sub WalkTheFirstBatter(host As AddinHost)
-        For k = 1 To 4
-            host.Run(Box & "5 先攻_1 1/1")
-        Next
-    End Sub
-
-    Private Shared Function OpenNavi(host As AddinHost, masu As String) As Form
-        Dim navi As Form = Nothing
-        host.Answer(Sub(f) navi = f)
-        host.Run(Box & "1 " & masu)
-        Wait(Function() navi IsNot Nothing)
-        Return navi
-    End Function
 
     ' What the host does when idle: delivers the markers queued meanwhile (RefreshLabel).
     Private Shared Sub Settle(host As AddinHost)
@@ -384,7 +353,7 @@ Public Class PlayTests
                 Dim boxes = Find(f, "grpPlayerListF").Controls.OfType(Of TextBox)()
                 boxes.Single(Function(t) t.TabIndex = tabIndex).Text = number
                 boxes.Single(Function(t) t.TabIndex = tabIndex + 1).Text = name
-                CType(Find(f, "btnOK"), Button).PerformClick()
+                Click(f, "btnOK")
             End Sub))
     End Function
 
@@ -396,7 +365,7 @@ Public Class PlayTests
                 For i = 0 To fielders.Length
                     rows(i).SelectedIndex = If(i < fielders.Length, fielders(i), 0)
                 Next
-                CType(Find(f, "btnOK"), Button).PerformClick()
+                Click(f, "btnOK")
             End Sub))
     End Function
 
@@ -411,9 +380,5 @@ Public Class PlayTests
     ' The marks dropped into a masu (its items past the body), by master name.
     Private Shared Function Marks(m As Microsoft.Office.Interop.Visio.Shape) As String()
         Return m.Shapes.Cast(Of Microsoft.Office.Interop.Visio.Shape)().Skip(1).Select(Function(s) s.Master.Name).ToArray()
-    End Function
-
-    Private Shared Function Cell(s As Microsoft.Office.Interop.Visio.Shape, name As String) As String
-        Return s.Cells(name).ResultStr("")
     End Function
 End Class

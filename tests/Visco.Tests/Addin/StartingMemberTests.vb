@@ -6,14 +6,6 @@ Imports Xunit
 <Collection("Play")>
 Public Class StartingMemberTests
 
-    ''' <summary>Fills both teams from the player list (visco_player.csv) as a user does with 全員追加, then OK.</summary>
-    Friend Shared Sub EnterBothTeams(f As Form)
-        GameInfoTests.Field(Of Button)(f, "AddAllF").PerformClick()
-        GameInfoTests.Field(Of TabControl)(f, "TabControl1").SelectedIndex = 1
-        GameInfoTests.Field(Of Button)(f, "AddAllF").PerformClick()
-        GameInfoTests.Field(Of Button)(f, "btnOK").PerformClick()
-    End Sub
-
     Private Shared Function Order(host As AddinHost, page As String) As String
         Return String.Join(" ", Enumerable.Range(1, 10).Select(
             Function(n) String.Join(",", {"Name", "Number", "Position", "OrderText"}.Select(
@@ -25,7 +17,7 @@ Public Class StartingMemberTests
         Dim switchable As Boolean
         Using profile As New GameInfoTests.FreshProfile(), host As New AddinHost()
             host.Answer(Sub(f)
-                            switchable = GameInfoTests.Field(Of Button)(f, "btnSwitch").Enabled
+                            switchable = Find(Of Button)(f, "btnSwitch").Enabled
                             EnterBothTeams(f)
                         End Sub)
             host.Run("click スタメン入力")
@@ -33,7 +25,7 @@ Public Class StartingMemberTests
             Assert.True(switchable)
             Assert.StartsWith("スタメン入力: ", host.Dialogs(0))
             ' Only the totals' waiting form (when it stays long enough to be seen), no error message.
-            Assert.All(host.Dialogs.Skip(1), Sub(d) Assert.Equal("Visco for Baseball: 集計しています。しばらくお待ちください...", d))
+            Assert.All(host.Dialogs.Skip(1), Sub(d) Assert.Equal(Waiting, d))
             Assert.True(File.Exists(Path.Combine(profile.AppData, "visco_player.csv")))
             ' Name, number, position from the list; the order text (the batting order) comes from the totals.
             Assert.Equal("山田 太郎,1,1,1 鈴木 一郎,2,2,2 佐藤 健,3,3,3 高橋 翔,4,4,4 田中 大輔,5,5,5 伊藤 拓也,6,6,6 " &
@@ -47,12 +39,10 @@ Public Class StartingMemberTests
     <Fact>
     Public Sub OnAScoredSheetTheTeamsCanNoLongerBeSwitched()
         Dim state As String = Nothing
-        Using host As New AddinHost()
-            host.Answer(AddressOf EnterBothTeams)
-            host.Run("click スタメン入力")
-            host.Run("drop Solrivel.ViscoBBAddin.バッターボックス.vss 2 先攻_1 1/1")
+        Using host = Started()
+            host.Run(Box & "2 先攻_1 1/1")
             host.Answer(Sub(f)
-                            state = String.Join(",", {"btnSwitch", "chkDH"}.Select(Function(n) GameInfoTests.Field(Of Control)(f, n).Enabled)) & "," &
+                            state = String.Join(",", {"btnSwitch", "chkDH"}.Select(Function(n) Find(Of Control)(f, n).Enabled)) & "," &
                                     AddinHost.All(f).OfType(Of TextBox)().Any(Function(t) t.Text = "山田 太郎").ToString()
                             f.Close()
                         End Sub)

@@ -9,8 +9,8 @@ Imports Xunit
 ''' </summary>
 <Collection("Play")>
 Public Class TotalTests
-    Private Const Strike As String = "drop Solrivel.ViscoBBAddin.バッターボックス.vss 2 先攻_1 1/1"
-    Private Const Waiting As String = "Visco for Baseball: 集計しています。しばらくお待ちください..."
+    Private Const Strike As String = Box & "2 先攻_1 1/1"
+    Private Const Output As String = "Visco for Baseball: 集計データを出力しました。"
     Private Shared ReadOnly Sjis As Encoding = Encoding.GetEncoding(932)
 
     ''' <summary>Runs a host command until a dialog that starts with the given text opened; returns the dialogs it opened.</summary>
@@ -32,12 +32,7 @@ Public Class TotalTests
     ''' <summary>複数ファイル集計 with the files added one by one through 集計するファイルを追加..., then 出力 to the total file.</summary>
     Private Shared Function FilesTotal(host As AddinHost, games As Integer, total As String, ParamArray files As String()) As List(Of String)
         ' Clicked after the answer returns: the file dialogs they open are answered in turn.
-        host.Answer(Sub(f) f.BeginInvoke(Sub()
-                                             For Each file In files
-                                                 Click(f, "btnAdd")
-                                             Next
-                                             Click(f, "btnOK")
-                                         End Sub))
+        host.Answer(Clicks(files.Select(Function(file) "btnAdd").Concat({"btnOK"}).ToArray()))
         For Each file In files
             host.Answer(FileChosen(file))
         Next
@@ -54,8 +49,16 @@ Public Class TotalTests
         Return shape.Cells(name).ResultStr("")
     End Function
 
-    Private Shared Function TempFile(ext As String) As String
-        Return Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ext)
+    ''' <summary>集計データ出力 to the file, with the named sections unchecked; returns the dialogs it opened.</summary>
+    Private Shared Function OutputData(host As AddinHost, file As String, ParamArray unchecked As String()) As List(Of String)
+        host.Answer(Sub(f)
+                        For Each section In unchecked
+                            Find(Of CheckBox)(f, section).Checked = False
+                        Next
+                        Find(Of TextBox)(f, "txtFile").Text = file
+                        Click(f, "btnOK")
+                    End Sub)
+        Return RunTo(host, "click 集計データ出力", Output)
     End Function
 
     <Fact>
@@ -115,13 +118,7 @@ Public Class TotalTests
         Using host = Started()
             host.Run(Strike)
             host.Run("click 記録の集計")
-            host.Answer(Sub(f)
-                            CType(Find(f, "chkTeamDefense"), CheckBox).Checked = False
-                            CType(Find(f, "chkDefense"), CheckBox).Checked = False
-                            CType(Find(f, "txtFile"), TextBox).Text = file
-                            Click(f, "btnOK")
-                        End Sub)
-            Assert.Equal("Visco for Baseball: 集計データを出力しました。", RunTo(host, "click 集計データ出力", "Visco for Baseball: 集計データを出力しました。").Last())
+            Assert.Equal(Output, OutputData(host, file, "chkTeamDefense", "chkDefense").Last())
         End Using
         Dim text = IO.File.ReadAllText(file, Sjis)
         Assert.Equal({"「チーム打撃成績」", "「個人打撃成績」", "「投手成績」"},
@@ -142,14 +139,10 @@ Public Class TotalTests
                         End Sub)
             host.Run("click 試合情報入力")
             host.Run("click 記録の集計")
-            host.Answer(Sub(f)
-                            CType(Find(f, "txtFile"), TextBox).Text = txt
-                            Click(f, "btnOK")
-                        End Sub)
-            RunTo(host, "click 集計データ出力", "Visco for Baseball: 集計データを出力しました。")
+            OutputData(host, txt)
             host.Run("save """ & vsdx & """")
             host.Run("close")
-            host.Run("open """ & Path.Combine(AddinHost.InstallFolder, AddinHost.Template) & """")
+            host.Open(AddinHost.Template)
 
             Dim dialogs = FilesTotal(host, 2, total, txt, vsdx)
             Assert.Equal({"複数ファイル集計: 集計するファイル名一覧:", "Visco for Baseball: 2試合分のデータを集計しました。"},
@@ -175,7 +168,7 @@ Public Class TotalTests
             Dim drawing = host.App.Documents.Add("")
             drawing.SaveAs(other)
             drawing.Close()
-            host.Run("open """ & Path.Combine(AddinHost.InstallFolder, AddinHost.Template) & """")
+            host.Open(AddinHost.Template)
             Assert.Equal({"Visco for Baseball: 以下のファイルを集計出来ませんでした。" & vbCrLf & vbCrLf & other,
                           "Visco for Baseball: 0試合分のデータを集計しました。"}, FilesTotal(host, 0, total, other).Skip(3))
         End Using
@@ -199,11 +192,7 @@ Public Class TotalTests
             host.Run("action 集計 TeamL このチームの成績を表示")
             Assert.Equal("打者30", Cell(host, "集計", "Batter30/1", "Prop.Row_1"))
             Assert.StartsWith("打者31,31;", Cell(host, "集計", "TeamAttackF/1", "User.Row_1"))
-            host.Answer(Sub(f)
-                            CType(Find(f, "txtFile"), TextBox).Text = file
-                            Click(f, "btnOK")
-                        End Sub)
-            RunTo(host, "click 集計データ出力", "Visco for Baseball: 集計データを出力しました。")
+            OutputData(host, file)
         End Using
         Dim lines = IO.File.ReadAllLines(file, Sjis)
         Assert.Equal(Enumerable.Range(1, 32).Select(Function(i) "打者" & i & "," & i),
