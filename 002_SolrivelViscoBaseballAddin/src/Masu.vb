@@ -258,7 +258,7 @@ Partial Class Masu
     Public Sub DrawBallCount(prm As DrawBallCount)
         'ボールカウントの作成
         Select Case prm.PlayRecordType
-            Case Baseball.PlayRecordType.Ball        'ボールカウントから死球
+            Case Baseball.PlayRecordType.Ball        'ボールカウントのボール
                 DrawScoreMark(32, DrawingPosition.BallCount)
             Case Baseball.PlayRecordType.BallIntentional
                 DrawScoreMark(33, DrawingPosition.BallCount)
@@ -753,9 +753,9 @@ Partial Class Masu
         'スコア以外の描画
         Select Case prm.Result
             Case KakeenResult.NaiyaAnda
-                DrawScoreMark(12, DrawingPosition.First)                 '死球のマークを描画
+                DrawScoreMark(12, DrawingPosition.First)                 '内野安打のマークを描画
             Case KakeenResult.BuntHit
-                DrawScoreMark(13, DrawingPosition.First)                 '三振(Ｋ)のマークを描画
+                DrawScoreMark(13, DrawingPosition.First)                 'バントヒットのマークを描画
         End Select
 
     End Sub
@@ -768,7 +768,7 @@ Partial Class Masu
         Dim shp As Visio.Shape = DrawScoreMark(21, DrawingPosition.First)
 
         Select Case prm.Result
-            Case PlayRecordRunaway.ResultKind.Safe                 'ランナー死亡
+            Case PlayRecordRunaway.ResultKind.Safe                 '振り逃げで出塁
                 Select Case prm.Reason
                     Case PlayRecordRunaway.ReasonKind.WildPitch
                         t = "KW"
