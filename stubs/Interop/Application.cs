@@ -113,7 +113,7 @@ namespace Microsoft.Office.Interop.Visio
         // ---- undo ----------------------------------------------------------------------------------------------
         public bool IsUndoingOrRedoing { get; private set; }
         /// <summary>How many undo steps are kept.</summary>
-        public int UndoLevels { get; set; } = 20;
+        const int UndoLevels = 20;
 
         public int BeginUndoScope(string bstrUndoScopeName)
         {
@@ -285,7 +285,6 @@ namespace Microsoft.Office.Interop.Visio
         }
         public void DeselectAll() => Selection.DeselectAll();
         public void Select(Shape SheetObject, short SelectAction) => Selection.Select(SheetObject, SelectAction);
-        public void Activate() => app.ActiveWindow = this;
     }
 
     public class Selection : IEnumerable

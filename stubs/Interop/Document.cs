@@ -155,7 +155,6 @@ namespace Microsoft.Office.Interop.Visio
             index is string s
                 ? doc.pages.FirstOrDefault(p => p.Name.Equals(s, StringComparison.OrdinalIgnoreCase)) ?? throw Shape.Err("Page not found: " + s)
                 : doc.pages[Convert.ToInt32(index) - 1];
-        public Page ItemU(object index) => this[index];
         public Page Add() { doc.Saved = false; return doc.AddPage(); }
         public IEnumerator GetEnumerator() => doc.pages.ToList().GetEnumerator();
     }
@@ -184,7 +183,7 @@ namespace Microsoft.Office.Interop.Visio
         public Layers Layers => new Layers(layers, this);
         public Shape PageSheet => pageSheet;
 
-        internal Shape FindById(int id) => kids.SelectMany(k => k.Deep()).FirstOrDefault(s => s.ID == id);
+        internal Shape FindById(int id) => this.AllShapes().FirstOrDefault(s => s.ID == id);
 
         /// <summary>Drops a copy of a master (or of a shape) with its pin at (x, y). A master from another
         /// document (a stencil) is first copied into this document's masters, as Visio does.</summary>
@@ -218,7 +217,7 @@ namespace Microsoft.Office.Interop.Visio
             if (m != null)
             {
                 top.master = m;
-                bool taken = host.Kids.SelectMany(k => k.Deep()).Any(o => o != top && string.Equals(o.name, m.NameU, StringComparison.OrdinalIgnoreCase));
+                bool taken = host.AllShapes().Any(o => o != top && string.Equals(o.name, m.NameU, StringComparison.OrdinalIgnoreCase));
                 top.name = taken ? m.NameU + "." + top.ID : m.NameU;
             }
             top.SetNum("PinX", x); top.SetNum("PinY", y);
@@ -233,7 +232,7 @@ namespace Microsoft.Office.Interop.Visio
         {
             string layer = Data is Layer l ? l.Name : Convert.ToString(Data);
             var sel = new Selection(this) { IterationMode = (int)IterationMode };
-            sel.items.AddRange(kids.SelectMany(k => k.Deep()).Where(s => s.layers.Any(n => n.Equals(layer, StringComparison.OrdinalIgnoreCase))));
+            sel.items.AddRange(this.AllShapes().Where(s => s.layers.Any(n => n.Equals(layer, StringComparison.OrdinalIgnoreCase))));
             return sel;
         }
 
@@ -266,7 +265,6 @@ namespace Microsoft.Office.Interop.Visio
             index is string s
                 ? doc.masters.FirstOrDefault(m => m.Name.Equals(s, StringComparison.OrdinalIgnoreCase) || m.NameU.Equals(s, StringComparison.OrdinalIgnoreCase)) ?? throw Shape.Err("Master not found: " + s)
                 : doc.masters[Convert.ToInt32(index) - 1];
-        public Master ItemU(object index) => this[index];
         public Master ItemFromID(int id) => doc.masters.FirstOrDefault(m => m.ID == id) ?? throw Shape.Err("Master not found: " + id);
         public IEnumerator GetEnumerator() => doc.masters.ToList().GetEnumerator();
     }
@@ -319,7 +317,7 @@ namespace Microsoft.Office.Interop.Visio
         internal Layer(IHost h, string name) { host = h; Name = name; }
         public string Name { get; set; }
         public short Index => (short)(host.LayerList.IndexOf(this) + 1);
-        IEnumerable<Shape> Members => host.Kids.SelectMany(k => k.Deep()).Where(s => s.layers.Contains(Name));
+        IEnumerable<Shape> Members => host.AllShapes().Where(s => s.layers.Contains(Name));
 
         /// <summary>fPresMems = 0 also puts the sub-shapes of a group on the layer.</summary>
         public void Add(Shape SheetObject, short fPresMems)

@@ -28,6 +28,8 @@ namespace Microsoft.Office.Interop.Visio
     internal sealed class Evaluator
     {
         [ThreadStatic] static int depth;
+        static readonly string[] Comparisons = { "<=", ">=", "<>", "=", "<", ">" };
+        static readonly (string, double)[] UnitFactors = { ("mm", 1 / 25.4), ("cm", 1 / 2.54), ("in.", 1.0), ("in", 1.0), ("pt", 1 / 72.0), ("deg", Math.PI / 180), ("rad", 1.0), ("%", 0.01) };
         readonly string f; readonly Shape self; int p; int skip;
         Evaluator(string formula, Shape shape) { f = formula; self = shape; }
 
@@ -54,7 +56,7 @@ namespace Microsoft.Office.Interop.Visio
         Val Compare()
         {
             var a = Add();
-            foreach (var op in new[] { "<=", ">=", "<>", "=", "<", ">" })
+            foreach (var op in Comparisons)
             {
                 if (!Eat(op)) continue;
                 var b = Add();
@@ -131,15 +133,18 @@ namespace Microsoft.Office.Interop.Visio
                 if (e < 0 || e + 1 >= f.Length || f[e + 1] != '!') throw Bad();
                 shapeName = f.Substring(p + 1, e - p - 1); p = e + 2;
             }
-            int st = p;
-            while (p < f.Length && (IdChar(f[p]) || f[p] == '[' || f[p] == ']')) p++;
-            string id = f.Substring(st, p - st);
+            string Ident()
+            {
+                int st = p;
+                while (p < f.Length && (IdChar(f[p]) || f[p] == '[' || f[p] == ']')) p++;
+                return f.Substring(st, p - st);
+            }
+            string id = Ident();
             if (id == "") throw Bad();
             if (shapeName == null && p < f.Length && f[p] == '!')
             {
-                shapeName = id; p++; st = p;
-                while (p < f.Length && (IdChar(f[p]) || f[p] == '[' || f[p] == ']')) p++;
-                id = f.Substring(st, p - st);
+                shapeName = id; p++;
+                id = Ident();
             }
             if (shapeName == null && Eat("(")) return Call(id.ToUpperInvariant());
             if (shapeName == null && id.Equals("TRUE", StringComparison.OrdinalIgnoreCase)) return Val.Num(1, VKind.Bool);
@@ -153,7 +158,7 @@ namespace Microsoft.Office.Interop.Visio
         double UnitSuffix(double n)
         {
             int s = p; Ws();
-            foreach (var (u, k) in new[] { ("mm", 1 / 25.4), ("cm", 1 / 2.54), ("in.", 1.0), ("in", 1.0), ("pt", 1 / 72.0), ("deg", Math.PI / 180), ("rad", 1.0), ("%", 0.01) })
+            foreach (var (u, k) in UnitFactors)
                 if (string.CompareOrdinal(f, p, u, 0, u.Length) == 0 && (p + u.Length >= f.Length || !char.IsLetter(f[p + u.Length])))
                 { p += u.Length; return n * k; }
             p = s;
@@ -163,7 +168,7 @@ namespace Microsoft.Office.Interop.Visio
         /// <summary>A shape on the same page or master, by NameID (Sheet.N) or name.</summary>
         Shape Find(string name)
         {
-            var all = self.Top.host?.Kids.SelectMany(k => k.Deep()).ToList() ?? self.Top.Deep().ToList();
+            var all = self.Top.host?.AllShapes() ?? self.Top.Deep();
             if (name.StartsWith("Sheet.", StringComparison.OrdinalIgnoreCase) && int.TryParse(name.Substring(6), out int id))
                 return all.FirstOrDefault(s => s.ID == id) ?? (self.ID == id ? self : null);
             return all.FirstOrDefault(s => string.Equals(s.Name, name, StringComparison.OrdinalIgnoreCase));

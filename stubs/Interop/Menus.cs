@@ -113,8 +113,7 @@ namespace Microsoft.Office.Interop.Visio
         public string AddOnArgs { get; set; } = "";
         public short CntrlType { get; set; }
         public int FaceID { get; set; }
-        /// <summary>The icon file last set with IconFileName.</summary>
-        public string IconFile { get; private set; } = "";
-        public void IconFileName(string IconFileName) => IconFile = IconFileName ?? "";
+        /// <summary>The host's toolbar shows no icons.</summary>
+        public void IconFileName(string IconFileName) { }
     }
 }

@@ -24,6 +24,12 @@ namespace Microsoft.Office.Interop.Visio
         int NewID();
     }
 
+    internal static class HostShapes
+    {
+        /// <summary>Every shape of a page or master, the members of groups included.</summary>
+        internal static IEnumerable<Shape> AllShapes(this IHost host) => host.Kids.SelectMany(k => k.Deep());
+    }
+
     internal static class Names
     {
         static string[] S(string s) => s.Split(' ');
@@ -98,14 +104,13 @@ namespace Microsoft.Office.Interop.Visio
             get
             {
                 if (!(index is string key)) return list[Convert.ToInt32(index) - 1];
-                var s = list.FirstOrDefault(x => string.Equals(x.Name, key, StringComparison.OrdinalIgnoreCase) || string.Equals(x.NameU, key, StringComparison.OrdinalIgnoreCase));
+                var s = list.FirstOrDefault(x => string.Equals(x.Name, key, StringComparison.OrdinalIgnoreCase));
                 var m = Regex.Match(key, @"^Sheet\.(\d+)$", RegexOptions.IgnoreCase);
                 if (s == null && m.Success)
                     s = owner is Page p ? p.FindById(int.Parse(m.Groups[1].Value)) : list.FirstOrDefault(x => x.ID == int.Parse(m.Groups[1].Value));
                 return s ?? throw Shape.Err("Object name not found: " + key);
             }
         }
-        public Shape ItemU(object index) => this[index];
         public Shape ItemFromID(int id) => list.FirstOrDefault(x => x.ID == id) ?? (owner as Page)?.FindById(id) ?? throw Shape.Err("No shape with ID " + id);
         public IEnumerator GetEnumerator() => list.ToList().GetEnumerator();
     }
@@ -177,8 +182,7 @@ namespace Microsoft.Office.Interop.Visio
             {
                 foreach (var r in Names.ObjectRows)
                 {
-                    int c = Array.IndexOf(r.Value, name.Trim());
-                    if (c < 0) c = Array.FindIndex(r.Value, x => x.Equals(name.Trim(), StringComparison.OrdinalIgnoreCase));
+                    int c = Array.FindIndex(r.Value, x => x.Equals(parts[0], StringComparison.OrdinalIgnoreCase));
                     if (c < 0) continue;
                     if (Array.IndexOf(Names.OptionalObjectRows, r.Key) >= 0 && !HasRow(1, r.Key))
                     {
@@ -566,7 +570,6 @@ namespace Microsoft.Office.Interop.Visio
         void SetFormula(string value) { f = value ?? ""; row.sec.shape?.Touch(); }
 
         public string Formula { get => f; set => SetFormula(value); }
-        public string FormulaU { get => f; set => SetFormula(value); }
         public string FormulaForce { get => f; set => SetFormula(value); }
         public double ResultIU { get => Value.N; set => SetFormula(Num(value)); }
         public double ResultIUForce { get => ResultIU; set => ResultIU = value; }

@@ -100,7 +100,7 @@ namespace Microsoft.Office.Interop.Visio
             foreach (var l in e.Elements("Layer")) h.LayerList.Add(new Layer(h, (string)l.Attribute("Name")));
             foreach (var s in e.Elements("Shape")) h.Kids.Add(ReadShape(s, h, null, d));
             int next = (int?)e.Attribute("NextID") ?? 1;
-            int max = h.Kids.SelectMany(k => k.Deep()).Select(k => k.ID).DefaultIfEmpty(0).Max();
+            int max = h.AllShapes().Select(k => k.ID).DefaultIfEmpty(0).Max();
             if (h is Page p) p.nextId = Math.Max(next, max + 1); else ((Master)h).nextId = Math.Max(next, max + 1);
         }
 
@@ -153,7 +153,7 @@ namespace Microsoft.Office.Interop.Visio
             Shape ms = null;
             var msAttr = ((string)e.Attribute("MS"))?.Split('/');
             if (msAttr != null)
-                ms = d.masters.First(m => m.ID == int.Parse(msAttr[0])).kids.SelectMany(k => k.Deep()).First(k => k.ID == int.Parse(msAttr[1]));
+                ms = d.masters.First(m => m.ID == int.Parse(msAttr[0])).AllShapes().First(k => k.ID == int.Parse(msAttr[1]));
             var s = new Shape { host = h, parent = parent, masterShape = ms, ID = (int)e.Attribute("ID") };
             if (ms != null)
             {
