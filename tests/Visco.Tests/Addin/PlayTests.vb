@@ -201,6 +201,28 @@ Public Class PlayTests
     End Sub
 
     <Fact>
+    Public Sub BattingNaviKakeenPlaysItsAnimationThenRecordsTheHit()
+        Using host = Started()
+            Dim navi = Keep(host, Box & "1 先攻_1 1/1")
+            host.Answer(Clicks("rabItiruida", "rab7", "btnOK"))
+            ' Bounded: should the animation's frames never come, its wait is ended after 20 s and the test fails.
+            Dim hung = False
+            Using watchdog As New Timer With {.Interval = 20000}
+                AddHandler watchdog.Tick, Sub()
+                                              watchdog.Stop()
+                                              hung = True
+                                              navi.GetType().GetField("activeCnt", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(navi, Integer.MaxValue)
+                                          End Sub
+                watchdog.Start()
+                Click(navi, "Button8")
+            End Using
+            Assert.False(hung)
+            Assert.Equal("カキーン入力", host.Dialogs.Last().Split(":"c)(0))
+            Assert.StartsWith("1,22,0,7,", Records(Sheet(host, "先攻_1").Shapes("1")).Single())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub MasuMenuAdvancesTheRunnerSendsAPinchHitterAndRenamesHim()
         Using host = Started()
             Pitch(host, "先攻_1", "1/1", 5, 4)
