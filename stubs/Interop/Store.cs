@@ -61,7 +61,7 @@ namespace Microsoft.Office.Interop.Visio
             return root;
         }
 
-        /// <summary>Puts a document back to a snapshot, keeping its Page, Master and sheet objects.</summary>
+        /// <summary>Puts a document back to a snapshot, keeping its Page, Master, Shape, Section, Row and Cell objects.</summary>
         internal static void Restore(Document d, XElement root)
         {
             Fill(d, root);
@@ -94,11 +94,14 @@ namespace Microsoft.Office.Interop.Visio
             }
         }
 
+        /// <summary>Fills a page or master; its Shape objects are kept by ID, as Visio's outlive an undo.</summary>
         static void FillHost(IHost h, XElement e, Document d)
         {
+            var old = h.AllShapes().ToDictionary(k => k.ID);
             h.Kids.Clear(); h.LayerList.Clear();
             foreach (var l in e.Elements("Layer")) h.LayerList.Add(new Layer(h, (string)l.Attribute("Name")));
-            foreach (var s in e.Elements("Shape")) h.Kids.Add(ReadShape(s, h, null, d));
+            foreach (var s in e.Elements("Shape")) h.Kids.Add(ReadShape(s, h, null, d, old));
+            foreach (var gone in old.Values) gone.deleted = true;
             int next = (int?)e.Attribute("NextID") ?? 1;
             int max = h.AllShapes().Select(k => k.ID).DefaultIfEmpty(0).Max();
             if (h is Page p) p.nextId = Math.Max(next, max + 1); else ((Master)h).nextId = Math.Max(next, max + 1);
@@ -148,13 +151,23 @@ namespace Microsoft.Office.Interop.Visio
             return e;
         }
 
-        static Shape ReadShape(XElement e, IHost h, Shape parent, Document d)
+        static Shape ReadShape(XElement e, IHost h, Shape parent, Document d, Dictionary<int, Shape> old)
         {
             Shape ms = null;
             var msAttr = ((string)e.Attribute("MS"))?.Split('/');
             if (msAttr != null)
                 ms = d.masters.First(m => m.ID == int.Parse(msAttr[0])).AllShapes().First(k => k.ID == int.Parse(msAttr[1]));
-            var s = new Shape { host = h, parent = parent, masterShape = ms, ID = (int)e.Attribute("ID") };
+            int id = (int)e.Attribute("ID");
+            Dictionary<short, Section> before = null;
+            if (old.TryGetValue(id, out var s))
+            {
+                old.Remove(id);
+                before = new Dictionary<short, Section>(s.secs);
+                s.kids.Clear(); s.secs.Clear(); s.layers = new List<string>(); s.master = null;
+                s.name = null; s.text = s.Data1 = s.Data2 = s.Data3 = ""; s.type = 3; s.deleted = false;
+            }
+            else s = new Shape { ID = id };
+            s.host = h; s.parent = parent; s.masterShape = ms;
             if (ms != null)
             {
                 s.type = ms.type; s.text = ms.text; s.Data1 = ms.Data1; s.Data2 = ms.Data2; s.Data3 = ms.Data3; s.layers = new List<string>(ms.layers);
@@ -163,15 +176,16 @@ namespace Microsoft.Office.Interop.Visio
             if (e.Attribute("Type") != null) s.type = (short)(int)e.Attribute("Type");
             if (e.Attribute("Master") != null) s.master = d.masters.First(m => m.ID == (int)e.Attribute("Master"));
             if (e.Attribute("Layers") != null) s.layers = ((string)e.Attribute("Layers")).Split(new[] { ';' }, StringSplitOptions.RemoveEmptyEntries).ToList();
-            ReadInto(s, e, d, false);
-            foreach (var k in e.Elements("Shape")) s.kids.Add(ReadShape(k, h, s, d));
+            ReadInto(s, e, d, false, before);
+            foreach (var k in e.Elements("Shape")) s.kids.Add(ReadShape(k, h, s, d, old));
             return s;
         }
 
-        /// <summary>Reads name, text, data and sections into a shape (or a document or page sheet).</summary>
-        static void ReadInto(Shape s, XElement e, Document d, bool clear = true)
+        /// <summary>Reads name, text, data and sections into a shape (or a document or page sheet); the sections it had
+        /// before (cleared ones, or those given) take the new content.</summary>
+        static void ReadInto(Shape s, XElement e, Document d, bool clear = true, Dictionary<short, Section> before = null)
         {
-            if (clear) s.secs.Clear();
+            if (clear) { before = new Dictionary<short, Section>(s.secs); s.secs.Clear(); }
             if (e == null) return;
             s.name = (string)e.Attribute("Name") ?? (s.sheetDoc != null ? "TheDoc" : s.sheetPage != null ? "ThePage" : null);
             if (e.Attribute("Text") != null) s.text = (string)e.Attribute("Text");
@@ -200,6 +214,29 @@ namespace Microsoft.Office.Interop.Visio
             }
             foreach (var ce in e.Elements("Cell"))
                 (s.FindCell((string)ce.Attribute("N"), true) ?? throw Shape.Err("Unknown cell " + ce.Attribute("N"))).f = (string)ce.Attribute("F") ?? "";
+            if (before != null) Adopt(s, before);
+        }
+
+        /// <summary>Visio's Section, Row and Cell objects outlive an undo as its Shape objects do: each restored section
+        /// goes back into the Section object of that index, its rows and cells into those of the same index.</summary>
+        static void Adopt(Shape s, Dictionary<short, Section> before)
+        {
+            foreach (var n in s.secs.Values.ToList())
+            {
+                if (!before.TryGetValue(n.index, out var o)) continue;
+                var rows = n.rows.Select((r, i) =>
+                {
+                    if (r == null) return null;
+                    var or = (i < o.rows.Count ? o.rows[i] : null) ?? new Row(o);
+                    or.name = r.name; or.tag = r.tag;
+                    var cells = r.cells.Values.Select(c => { var oc = or.Cell(c.col); oc.f = c.f; return oc; }).ToList();
+                    or.cells.Clear();
+                    foreach (var c in cells) or.cells[c.col] = c;
+                    return or;
+                }).ToList();
+                o.rows.Clear(); o.rows.AddRange(rows);
+                s.secs[n.index] = o;
+            }
         }
     }
 }

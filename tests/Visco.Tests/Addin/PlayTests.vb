@@ -223,6 +223,23 @@ Public Class PlayTests
     End Sub
 
     <Fact>
+    Public Sub BattingNaviOpenedBeforeAnUndoRecordsOntoTheSheet()
+        Using host = Started()
+            Dim navi = Keep(host, Box & "1 先攻_1 1/1")
+            ' A ball dropped from the stencil, one from the navigator (an undo step), undone; the navigator goes on
+            ' with the restored sheet.
+            Pitch(host, "先攻_1", "1/1", 5, 1)
+            Click(navi, "Button4")
+            Settle(host)
+            host.Run("undo")
+            Click(navi, "Button4")
+            Settle(host)
+            Assert.Equal({"1,5,", "1,5,"}, Records(Sheet(host, "先攻_1").Shapes("1")))
+            Assert.Equal("B ●●", Find(navi, "lblBall").Text)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub MasuMenuAdvancesTheRunnerSendsAPinchHitterAndRenamesHim()
         Using host = Started()
             Pitch(host, "先攻_1", "1/1", 5, 4)
