@@ -164,7 +164,7 @@ namespace Microsoft.Office.Interop.Visio
                 old.Remove(id);
                 before = new Dictionary<short, Section>(s.secs);
                 s.kids.Clear(); s.secs.Clear(); s.layers = new List<string>(); s.master = null;
-                s.name = null; s.text = s.Data1 = s.Data2 = s.Data3 = ""; s.type = 3; s.deleted = false;
+                s.name = null; s.text = s.Data1 = s.Data2 = s.Data3 = ""; s.type = 3;
             }
             else s = new Shape { ID = id };
             s.host = h; s.parent = parent; s.masterShape = ms;
