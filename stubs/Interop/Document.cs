@@ -131,13 +131,17 @@ namespace Microsoft.Office.Interop.Visio
             return p;
         }
 
-        /// <summary>The master of this document with the master's name, copied here first if needed.</summary>
+        /// <summary>The master of this document copied from the same source master (as Visio matches masters by
+        /// unique ID, not by name), copied here first if needed; a new one whose name is taken gets NameU + "." + ID.</summary>
         internal Master OwnMaster(Master m)
         {
             if (m.doc == this) return m;
-            var own = masters.FirstOrDefault(x => x.NameU.Equals(m.NameU, StringComparison.OrdinalIgnoreCase));
+            string from = m.from ?? m.doc.Name + "/" + m.ID;
+            var own = masters.FirstOrDefault(x => x.from == from);
             if (own != null) return own;
-            own = new Master(this) { ID = masters.Count == 0 ? 1 : masters.Max(x => x.ID) + 1, Name = m.Name, NameU = m.NameU };
+            int id = masters.Count == 0 ? 1 : masters.Max(x => x.ID) + 1;
+            string suffix = masters.Any(x => x.NameU.Equals(m.NameU, StringComparison.OrdinalIgnoreCase)) ? "." + id : "";
+            own = new Master(this) { ID = id, Name = m.Name + suffix, NameU = m.NameU + suffix, from = from };
             var map = new Dictionary<int, int>();
             foreach (var k in m.kids) own.kids.Add(k.CopyTo(own, null, map, false));
             foreach (var k in own.kids) k.Remap(map);
@@ -275,6 +279,7 @@ namespace Microsoft.Office.Interop.Visio
         internal readonly List<Shape> kids = new List<Shape>();
         internal readonly List<Layer> layers = new List<Layer>();
         internal int nextId = 1;
+        internal string from;                    // the source master ("stencil.vss/ID") this one was copied from
         internal Master(Document d) { doc = d; }
 
         List<Shape> IHost.Kids => kids;

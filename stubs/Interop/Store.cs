@@ -3,7 +3,8 @@
 //
 // <VisioDocument Kind="drawing|template|stencil">
 //   <DocumentSheet Name="..." Data1="..." ...> sections and cells, as in a Shape </DocumentSheet>
-//   <Master ID="7" Name="マス" NameU="マス" NextID="9">   a master: its layers and top-level shapes
+//   <Master ID="7" Name="マス" NameU="マス" NextID="9">   a master: its layers and top-level shapes; From="x.vss/3":
+//                                                       copied from master 3 of stencil x.vss
 //     <Layer Name="..."/> <Shape .../> ...
 //   </Master>
 //   <Page Name="先攻_1" NextID="120">                    a page: page sheet, layers, top-level shapes
@@ -54,7 +55,7 @@ namespace Microsoft.Office.Interop.Visio
             var root = new XElement("VisioDocument", new XAttribute("Kind", Kinds[d.kind]), WriteShape(d.docSheet, "DocumentSheet"));
             foreach (var m in d.masters)
                 root.Add(new XElement("Master", new XAttribute("ID", m.ID), new XAttribute("Name", m.Name), new XAttribute("NameU", m.NameU),
-                    new XAttribute("NextID", m.nextId), m.layers.Select(WriteLayer), m.kids.Select(k => WriteShape(k))));
+                    new XAttribute("NextID", m.nextId), m.from == null ? null : new XAttribute("From", m.from), m.layers.Select(WriteLayer), m.kids.Select(k => WriteShape(k))));
             foreach (var p in d.pages)
                 root.Add(new XElement("Page", new XAttribute("Name", p.name), new XAttribute("NextID", p.nextId),
                     WriteShape(p.PageSheet, "PageSheet"), p.layers.Select(WriteLayer), p.kids.Select(k => WriteShape(k))));
@@ -78,7 +79,7 @@ namespace Microsoft.Office.Interop.Visio
             {
                 int id = (int)me.Attribute("ID");
                 var m = masters.FirstOrDefault(x => x.ID == id) ?? new Master(d) { ID = id };
-                m.Name = (string)me.Attribute("Name") ?? ""; m.NameU = (string)me.Attribute("NameU") ?? m.Name;
+                m.Name = (string)me.Attribute("Name") ?? ""; m.NameU = (string)me.Attribute("NameU") ?? m.Name; m.from = (string)me.Attribute("From");
                 d.masters.Add(m);
             }
             foreach (var me in root.Elements("Master"))

@@ -240,6 +240,18 @@ Public Class PlayTests
     End Sub
 
     <Fact>
+    Public Sub BattingNaviBallThenAStencilBallAreBothRecorded()
+        Using host = Started()
+            ' The navigator's mark brings スコア記号's ボール into the document; the stencil's ボール is another master.
+            Dim navi = Keep(host, Box & "1 先攻_1 1/1")
+            Click(navi, "Button4")
+            Settle(host)
+            Pitch(host, "先攻_1", "1/1", 5, 1)
+            Assert.Equal({"1,5,", "1,5,"}, Records(Sheet(host, "先攻_1").Shapes("1")))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub MasuMenuAdvancesTheRunnerSendsAPinchHitterAndRenamesHim()
         Using host = Started()
             Pitch(host, "先攻_1", "1/1", 5, 4)
@@ -363,6 +375,8 @@ Public Class PlayTests
             Assert.Equal({"1,19,0,3,False,,2,False", "2,19,100,4,False,,2,False"}, Records(inning).Skip(5))
             Assert.Equal({"守備番号", "進塁矢印", "進塁矢印", "進塁矢印", "得点"}, Marks(inning.Shapes("2")))
             Assert.Equal("得点", Marks(inning.Shapes("1")).Last())
+            ' スコア記号's run mark, not the template's scoreboard master of the same name.
+            Assert.Equal("得点", inning.Shapes("1").Shapes(inning.Shapes("1").Shapes.Count).Text)
             Assert.Equal("2", Cell(Sheet(host, "後攻_1").Shapes("ScoreF1"), "Prop.Score"))
         End Using
     End Sub
@@ -416,8 +430,8 @@ Public Class PlayTests
         Return host.App.ActiveDocument.Pages(page)
     End Function
 
-    ' The marks dropped into a masu (its items past the body), by master name.
+    ' The marks dropped into a masu (its items past the body), by master name (without the ".ID" of a second master of that name).
     Private Shared Function Marks(m As Microsoft.Office.Interop.Visio.Shape) As String()
-        Return m.Shapes.Cast(Of Microsoft.Office.Interop.Visio.Shape)().Skip(1).Select(Function(s) s.Master.Name).ToArray()
+        Return m.Shapes.Cast(Of Microsoft.Office.Interop.Visio.Shape)().Skip(1).Select(Function(s) s.Master.Name.Split("."c)(0)).ToArray()
     End Function
 End Class
