@@ -123,7 +123,7 @@ namespace Solrivel.Visco.Baseball
         {
             get
             {
-                return ReturnFlow.Count > 0;
+                return ReturnFlow.Any(x => x != 0);
             }
         }
 
