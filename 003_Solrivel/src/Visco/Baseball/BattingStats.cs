@@ -1,5 +1,6 @@
 using System;
 using System.Text;
+using System.Globalization;
 
 namespace Solrivel.Visco.Baseball {
 	/// <summary>
@@ -132,12 +133,12 @@ namespace Solrivel.Visco.Baseball {
 			sb.Append(c).Append(Sansin);
 			sb.Append(c).Append(Heisatuda);
 			sb.Append(c).Append(Zanrui);
-			// The doubles are written in the current culture, so a culture with a comma decimal
-			// separator would add extra fields.
-			sb.Append(c).Append(DaRitu);
-			sb.Append(c).Append(TyoudaRitu);
-			sb.Append(c).Append(SyuturuiRitu);
-			sb.Append(c).Append(TokutenkendaRitu);
+			// The doubles are written in the invariant culture, so the decimal separator never
+			// adds extra fields.
+			sb.Append(c).Append(DaRitu.ToString(CultureInfo.InvariantCulture));
+			sb.Append(c).Append(TyoudaRitu.ToString(CultureInfo.InvariantCulture));
+			sb.Append(c).Append(SyuturuiRitu.ToString(CultureInfo.InvariantCulture));
+			sb.Append(c).Append(TokutenkendaRitu.ToString(CultureInfo.InvariantCulture));
 			sb.Append(c).Append(TokutenkenDasuu);
 			sb.Append(c).Append(TokutenkenAnda);
 			return sb.ToString();
@@ -167,10 +168,10 @@ namespace Solrivel.Visco.Baseball {
 			Sansin = int.Parse(value[17]);
 			Heisatuda = int.Parse(value[18]);
 			Zanrui = int.Parse(value[19]);
-			DaRitu = double.Parse(value[20]);
-			TyoudaRitu = double.Parse(value[21]);
-			SyuturuiRitu = double.Parse(value[22]);
-			TokutenkendaRitu = double.Parse(value[23]);
+			DaRitu = double.Parse(value[20], CultureInfo.InvariantCulture);
+			TyoudaRitu = double.Parse(value[21], CultureInfo.InvariantCulture);
+			SyuturuiRitu = double.Parse(value[22], CultureInfo.InvariantCulture);
+			TokutenkendaRitu = double.Parse(value[23], CultureInfo.InvariantCulture);
 			TokutenkenDasuu = int.Parse(value[24]);
 			TokutenkenAnda = int.Parse(value[25]);
 		}
