@@ -231,7 +231,7 @@ namespace Solrivel.Visco.Baseball
                         // Reads entries 6–14 and then the error index at 15. Both this reason and
                         // the next need at least 15 fields.
                         initializeBallFlow(recordValues, 6, 9);//6~14
-                        ErrorFlowIndex = int.Parse(recordValues[15]);//15
+                        ErrorFlowIndex = recordValues[15].Length == 0 ? (int?)null : int.Parse(recordValues[15]);//15
                         break;
                     case AdvanceReason.Soukyuu:
                         initializeBallFlow(recordValues, 6, 9);
