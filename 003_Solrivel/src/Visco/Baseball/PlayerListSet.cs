@@ -57,7 +57,8 @@ namespace Solrivel.Visco.Baseball
             Player oldMember = this.Current.Player[member.Order - 1];
 
             // A matching name means the same player changing position, not a new player; the
-            // lineup slot and AllPlayers stay as they are.
+            // lineup slot stays as it is, and AllPlayers gains the player only when an undefined
+            // position becomes a real one.
             if (oldMember.Name == changingMember.Name)
             {
                 // 守備位置の変更なら、リストには追加しない
@@ -74,6 +75,10 @@ namespace Solrivel.Visco.Baseball
                     else if (oldMember.FieldingStats.Siai != 0 || forceShowPreviousPosition)
                     {
                         oldMember.PreviousPositions.Add(oldMember.Position);
+                    }
+                    if (oldMember.Position == PlayerPosition.Undefined && !this.AllPlayers.Contains(oldMember))
+                    {
+                        this.AllPlayers.Add(oldMember);
                     }
                     // The player object in the lineup is updated in place, so every reference to
                     // it sees the new position.
@@ -132,6 +137,16 @@ namespace Solrivel.Visco.Baseball
             foreach (Player p in this.AllPlayers)
             {
                 cloned.AllPlayers.Add(p.Clone());
+            }
+            int slot = 0;
+            foreach (Player p in this.Current.Player)
+            {
+                int idx = this.AllPlayers.FindIndex(x => ReferenceEquals(x, p));
+                if (idx >= 0)
+                {
+                    cloned.Current.Player[slot] = cloned.AllPlayers[idx];
+                }
+                slot++;
             }
             return cloned;
         }
