@@ -160,7 +160,7 @@ namespace Solrivel.Visco.Baseball
                     // values set just above. A relief win also counts as a save point.
                     if (addSavePoint)
                     {
-                        if (pitStats.Save == 1 || (pitStats.SiaiTousyo == 0 && pitStats.Syouri == 1))
+                        if (pitStats.Save == 1 || (pitStats.SiaiTousyo == 0 && pitStats.Kantou == 0 && pitStats.Syouri == 1))
                         {
                             pitStats.SavePoint = 1;
                         }
