@@ -1,5 +1,6 @@
 using System;
 using System.Text;
+using System.Globalization;
 
 namespace Solrivel.Visco.Baseball {
 	/// <summary>
@@ -57,7 +58,7 @@ namespace Solrivel.Visco.Baseball {
 			sb.Append(c).Append(Sissaku);
 			sb.Append(c).Append(Hoitu);
 			sb.Append(c).Append(Sankaninzuu);
-			sb.Append(c).Append(SyubiRitu);
+			sb.Append(c).Append(SyubiRitu.ToString(CultureInfo.InvariantCulture));
 			return sb.ToString();
 		}
 
@@ -70,7 +71,7 @@ namespace Solrivel.Visco.Baseball {
 			Sissaku = int.Parse(value[4]);
 			Hoitu = int.Parse(value[5]);
 			Sankaninzuu = int.Parse(value[6]);
-			SyubiRitu = double.Parse(value[7]);
+			SyubiRitu = double.Parse(value[7], CultureInfo.InvariantCulture);
 		}
 	}
 }

@@ -1,6 +1,7 @@
 using System;
 using System.Linq;
 using System.Text;
+using System.Globalization;
 
 namespace Solrivel.Visco.Baseball
 {
@@ -147,9 +148,9 @@ namespace Solrivel.Visco.Baseball
             sb.Append(split).Append(Balk);
             sb.Append(split).Append(Sitten);
             sb.Append(split).Append(Zisekiten);
-            // The rate goes last, at index 28. It is written with the current culture's number
-            // format, the same format double.Parse reads back.
-            sb.Append(split).Append(BougyoRitu);
+            // The rate goes last, at index 28. It is written in the invariant culture, the same
+            // format double.Parse reads back.
+            sb.Append(split).Append(BougyoRitu.ToString(CultureInfo.InvariantCulture));
             return sb.ToString();
         }
 
@@ -188,7 +189,7 @@ namespace Solrivel.Visco.Baseball
             Boutou = int.Parse(values[24]);
             Balk = int.Parse(values[25]);
             Sitten = int.Parse(values[26]);
-            Zisekiten = int.Parse(values[27]);BougyoRitu = double.Parse(values[28]);
+            Zisekiten = int.Parse(values[27]);BougyoRitu = double.Parse(values[28], CultureInfo.InvariantCulture);
         }
     }
 }

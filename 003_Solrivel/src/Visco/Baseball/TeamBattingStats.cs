@@ -1,6 +1,7 @@
 using System;
 using System.Linq;
 using System.Text;
+using System.Globalization;
 
 namespace Solrivel.Visco.Baseball
 {
@@ -86,7 +87,7 @@ namespace Solrivel.Visco.Baseball
             sb.Append(split).Append(DeadBall);
             sb.Append(split).Append(Sansin);
             sb.Append(split).Append(Zanrui);
-            sb.Append(split).Append(DaRitu);
+            sb.Append(split).Append(DaRitu.ToString(CultureInfo.InvariantCulture));
             return sb.ToString();
         }
 
@@ -111,7 +112,7 @@ namespace Solrivel.Visco.Baseball
             FourBall = int.Parse(values[11]);
             DeadBall = int.Parse(values[12]);
             Sansin = int.Parse(values[13]);
-            Zanrui = int.Parse(values[14]);DaRitu = double.Parse(values[15]);
+            Zanrui = int.Parse(values[14]);DaRitu = double.Parse(values[15], CultureInfo.InvariantCulture);
         }
     }
 }

@@ -1,6 +1,7 @@
 using System;
 using System.Linq;
 using System.Text;
+using System.Globalization;
 
 namespace Solrivel.Visco.Baseball
 {
@@ -57,7 +58,7 @@ namespace Solrivel.Visco.Baseball
             sb.Append(split).Append(Boutou);
             sb.Append(split).Append(Hoitu);
             sb.Append(split).Append(Heisatu);
-            sb.Append(split).Append(SyubiRitu);
+            sb.Append(split).Append(SyubiRitu.ToString(CultureInfo.InvariantCulture));
             return sb.ToString();
         }
 
@@ -70,7 +71,7 @@ namespace Solrivel.Visco.Baseball
             Sissaku = int.Parse(values[2]);
             Boutou = int.Parse(values[3]);
             Hoitu = int.Parse(values[4]);
-            Heisatu = int.Parse(values[5]);SyubiRitu = double.Parse(values[6]);
+            Heisatu = int.Parse(values[5]);SyubiRitu = double.Parse(values[6], CultureInfo.InvariantCulture);
         }
     }
 }
