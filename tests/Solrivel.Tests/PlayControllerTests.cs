@@ -78,7 +78,7 @@ namespace Solrivel.Tests
             Assert.Empty(next.Drawings);
         }
 
-        // core-gaps §5.1: two clean runner force-outs, then the batter safe on an error in the
+        // Two clean runner force-outs, then the batter safe on an error in the
         // return throw. The double play was drawn twice.
         [Fact]
         public void DoublePlayBeforeAnErrorIsDrawnOnce()
@@ -102,7 +102,7 @@ namespace Solrivel.Tests
             Assert.Equal((2, 1), (context.Out, context.Run.GetNumOfBase(3)));
         }
 
-        // core-gaps §5.2: after a plain home run the next pitch was refused as "home running".
+        // After a plain home run the next pitch was refused as "home running".
         [Fact]
         public void PlainHomeRunDoesNotHoldBackTheNextPitch()
         {

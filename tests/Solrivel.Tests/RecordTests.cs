@@ -37,7 +37,7 @@ namespace Solrivel.Tests
                 (k.Result, k.Pass, k.RunnerPinchFlows[0].OutType, k.RunnerPinchFlows[0].PinchFlow[1]));
         }
 
-        // core-gaps §2 item 7: a runner's advance after a hit is linked to the hit's row.
+        // A runner's advance after a hit is linked to the hit's row.
         [Fact]
         public void ViewLinksTheRunnerAdvanceToTheHit()
         {
