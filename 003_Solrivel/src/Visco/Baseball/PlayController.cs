@@ -158,10 +158,10 @@ namespace Solrivel.Visco.Baseball {
             {
                 // SetFieldingStats writes only when the value changes, so calling it on every play
                 // marks each fielder as having played without counting more than once.
-                for (int order = 1; order <= 9; order++)
+                for (int position = 1; position <= 9; position++)
                 {
                     this.SetFieldingStats(StatsKey.Siai,
-                        this._context.Fielder(order), 1);
+                        this._context.Fielder(position), 1);
                 }
             }
         }
@@ -422,10 +422,10 @@ namespace Solrivel.Visco.Baseball {
 
             List<RunnerPinchFlow> outRpfs;
             this.operateKakeenProc_parseOutFlow(prm, advNum, out outRpfs);
-            this.operateKekeenProc_doublePlay(prm, outRpfs);
+            this.operateKakeenProc_doublePlay(prm, outRpfs);
 
             bool selectDefense, batterOut;
-            this.operateKekeenProc_pinchFlow(prm, outRpfs,
+            this.operateKakeenProc_pinchFlow(prm, outRpfs,
                 out selectDefense, out batterOut);
 
             if (advNum > 0)
@@ -648,7 +648,7 @@ namespace Solrivel.Visco.Baseball {
             }
         }
 
-        private void operateKekeenProc_doublePlay(PlayRecordKakeen2 prm, List<RunnerPinchFlow> outRpfs)
+        private void operateKakeenProc_doublePlay(PlayRecordKakeen2 prm, List<RunnerPinchFlow> outRpfs)
         {
             var tmpOutRpfs = new List<RunnerPinchFlow>();
             var battingOrders = new List<int>();
@@ -760,7 +760,7 @@ namespace Solrivel.Visco.Baseball {
             }
         }
 
-        private void operateKekeenProc_pinchFlow(PlayRecordKakeen2 prm, List<RunnerPinchFlow> outRpfs,
+        private void operateKakeenProc_pinchFlow(PlayRecordKakeen2 prm, List<RunnerPinchFlow> outRpfs,
             out bool selectDefense, out bool batterOut)
         {
             selectDefense = false;
@@ -950,7 +950,7 @@ namespace Solrivel.Visco.Baseball {
             }
 
             // Touch outs are skipped here because the Kakeen pinch-flow path creates them, and
-            // operateKekeenProc_doublePlay has already trimmed the queue for those.
+            // operateKakeenProc_doublePlay has already trimmed the queue for those.
             if (prm.Reason != OutReason.Touch && this._earnedRun.EarnedPitchers.Count > 0)
             {
                 this._earnedRun.EarnedPitchers.RemoveAt(0);
@@ -1092,30 +1092,30 @@ namespace Solrivel.Visco.Baseball {
             this._context.Out = prm.OutCount;
             // Tie-break runners are taken from the batters just before the batting order, one
             // further back for each filled base.
-            int avNum = 1;
+            int prevCount = 1;
 
             if (prm.Base1)
             {
                 this.AddAdvance(
-                    this._context.FieldingPlayers.GetPreviousPlayer(prm.BattingOrder, avNum),
+                    this._context.FieldingPlayers.GetPreviousPlayer(prm.BattingOrder, prevCount),
                     AdvanceType.TieBreakRunner, advNum: 1, record: prm);
-                avNum++;
+                prevCount++;
             }
 
             if (prm.Base2)
             {
                 this.AddAdvance(
-                    this._context.FieldingPlayers.GetPreviousPlayer(prm.BattingOrder, avNum),
+                    this._context.FieldingPlayers.GetPreviousPlayer(prm.BattingOrder, prevCount),
                     AdvanceType.TieBreakRunner, advNum: 2, record: prm);
-                avNum++;
+                prevCount++;
             }
 
             if (prm.Base3)
             {
                 this.AddAdvance(
-                    this._context.FieldingPlayers.GetPreviousPlayer(prm.BattingOrder, avNum),
+                    this._context.FieldingPlayers.GetPreviousPlayer(prm.BattingOrder, prevCount),
                     AdvanceType.TieBreakRunner, advNum: 3, record: prm);
-                avNum++;
+                prevCount++;
             }
         }
 
@@ -1367,8 +1367,8 @@ namespace Solrivel.Visco.Baseball {
                     // runners, so they run only after those checks pass.
                     if (va.Count == 0)
                     {
-                        var recordKakken2 = record as PlayRecordKakeen2;
-                        va.AddIfNotNull(PlayVarianceHelper.NoRunnerInKakeenPass(this._context, recordKakken2));
+                        var recordKakeen2 = record as PlayRecordKakeen2;
+                        va.AddIfNotNull(PlayVarianceHelper.NoRunnerInKakeenPass(this._context, recordKakeen2));
                     }
                     break;
 
@@ -1506,7 +1506,7 @@ namespace Solrivel.Visco.Baseball {
         {
             // A base number of 0 means the batter. For example, a runner on 2 who advances 2
             // reaches 4, which means he scores and his base is reset to 0.
-            int resultOrder = this._run.GetNumOfBase(runner.Order) + advNum;
+            int resultBase = this._run.GetNumOfBase(runner.Order) + advNum;
 
             bool? earnedRun = false;
 
@@ -1519,9 +1519,9 @@ namespace Solrivel.Visco.Baseball {
 
             // The code checks only for a value of exactly 4, so the caller has to keep base plus
             // advance within 4.
-            if (resultOrder == 4)       // 得点
+            if (resultBase == 4)       // 得点
             {
-                resultOrder = 0;
+                resultBase = 0;
 
                 if (!noDaten)
                 {
@@ -1565,7 +1565,7 @@ namespace Solrivel.Visco.Baseball {
                 this._earnedRun.SetRunnerOutChance(runner.Order, false);
             }
 
-            this._run.SetNumOfBase(runner.Order, resultOrder);
+            this._run.SetNumOfBase(runner.Order, resultBase);
 
             this.DrawRunnerAdvance(record, runner, advType, advNum, becauseBatter,
                 earnedRun.Value, noDaten);
