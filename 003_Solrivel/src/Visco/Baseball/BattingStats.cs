@@ -79,9 +79,9 @@ namespace Solrivel.Visco.Baseball {
 				// Rounded half up to three places, for example 7 hits in 22 at-bats gives 0.318181
 				// and then 0.318.
 				DaRitu = (double)Anda / (double)Dasuu;
-				DaRitu = (double)Math.Truncate(DaRitu * 1000 + 0.5) / 1000;
+				DaRitu = Math.Truncate(DaRitu * 1000 + 0.5) / 1000;
 				TyoudaRitu = (double)Ruida / (double)Dasuu;
-				TyoudaRitu = (double)Math.Truncate(TyoudaRitu * 1000 + 0.5) / 1000;
+				TyoudaRitu = Math.Truncate(TyoudaRitu * 1000 + 0.5) / 1000;
 			} else {
 				DaRitu = 0;
 				TyoudaRitu = 0;
@@ -91,7 +91,7 @@ namespace Solrivel.Visco.Baseball {
 			if (syuturuistd > 0) {
 				// For example 10 hits, 3 walks and 1 hit-by-pitch over 30+3+1+1=35 gives 0.4.
 				SyuturuiRitu = (double)(Anda + FourBall + DeadBall) / (double)syuturuistd;
-				SyuturuiRitu = (double)Math.Truncate(SyuturuiRitu * 1000 + 0.5) / 1000;
+				SyuturuiRitu = Math.Truncate(SyuturuiRitu * 1000 + 0.5) / 1000;
 			} else {
 				SyuturuiRitu = 0;
 			}
@@ -99,7 +99,7 @@ namespace Solrivel.Visco.Baseball {
 			//特点圏打率
 			if (TokutenkenDasuu > 0) {
 				TokutenkendaRitu = (double)TokutenkenAnda / (double)TokutenkenDasuu;
-				TokutenkendaRitu = (double)Math.Truncate(TokutenkendaRitu * 1000 + 0.5) / 1000;
+				TokutenkendaRitu = Math.Truncate(TokutenkendaRitu * 1000 + 0.5) / 1000;
 			} else {
 				TokutenkendaRitu = 0;
 			}

@@ -37,7 +37,7 @@ namespace Solrivel.Visco.Baseball {
 			//守備率
 			if (Sisatu + Hosatu + Sissaku > 0) {
 				SyubiRitu = (double)(Sisatu + Hosatu) / (double)(Sisatu + Hosatu + Sissaku);
-				SyubiRitu = (double)Math.Truncate(SyubiRitu * 1000 + 0.5) / 1000;
+				SyubiRitu = Math.Truncate(SyubiRitu * 1000 + 0.5) / 1000;
 			}
 			else {
 				SyubiRitu = 0;
