@@ -200,13 +200,13 @@ namespace Solrivel.Visco.Baseball
                         throw new InvalidOperationException("Faild to initialize.");
                     break;
                 case OutReason.DefInterfere:
-                    // Interference records get nine zero slots so BallFlow always has nine
-                    // entries; zero matches no FieldPlayer member.
+                    // Interference records get nine empty slots so BallFlow always has nine
+                    // entries; all nine start as FieldPlayer.NONE.
                     this.BallFlow = new List<FieldPlayer>()
                     {
-                        (FieldPlayer)0, (FieldPlayer)0, (FieldPlayer)0,
-                        (FieldPlayer)0, (FieldPlayer)0, (FieldPlayer)0,
-                        (FieldPlayer)0, (FieldPlayer)0, (FieldPlayer)0,
+                        FieldPlayer.NONE, FieldPlayer.NONE, FieldPlayer.NONE,
+                        FieldPlayer.NONE, FieldPlayer.NONE, FieldPlayer.NONE,
+                        FieldPlayer.NONE, FieldPlayer.NONE, FieldPlayer.NONE,
                     };
                     if (recordValues.Length > 3)
                         this.Fielder = (FieldPlayer)int.Parse(recordValues[3]);

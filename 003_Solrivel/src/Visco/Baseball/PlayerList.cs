@@ -78,7 +78,7 @@ namespace Solrivel.Visco.Baseball
         /// <returns></returns>
         public Player GetPitcher()
         {
-            return GetPlayerFromPosition(1);
+            return GetPlayerFromPosition((int)PlayerPosition.Pitcher);
         }
 
         /// <summary>
@@ -87,7 +87,7 @@ namespace Solrivel.Visco.Baseball
         /// <returns></returns>
         public Player GetCatcher()
         {
-            return GetPlayerFromPosition(2);
+            return GetPlayerFromPosition((int)PlayerPosition.Catcher);
         }
 
         /// <summary>
@@ -129,8 +129,7 @@ namespace Solrivel.Visco.Baseball
         public PlayerList Clone()
         {
             PlayerList clone = new PlayerList();
-            // Copies all ten slots, the bound matching NUM_OF_PLAYERS.
-            for (int i = 0; i <= 9; i++)
+            for (int i = 0; i < NUM_OF_PLAYERS; i++)
             {
                 clone.Player[i] = this.Player[i].Clone();
             }
@@ -144,7 +143,7 @@ namespace Solrivel.Visco.Baseball
         /// <returns></returns>
         public bool Equals(PlayerList pl)
         {
-            for (int i = 0; i <= 9; i++)
+            for (int i = 0; i < NUM_OF_PLAYERS; i++)
             {
                 if (!this.Player[i].Equals(pl.Player[i])) return false;
             }
