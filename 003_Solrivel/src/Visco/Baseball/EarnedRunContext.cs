@@ -44,7 +44,7 @@ namespace Solrivel.Visco.Baseball
         public int NumOfOutChance { get; set; }
         
         /// <summary>
-        /// プロパティ: 送球エラー時のフラグ
+        /// プロパティ: ファウルフライ落球時のフラグ
         /// </summary>
         public bool FoulErrorFlag { get; set; }
 
