@@ -1,4 +1,4 @@
-Imports Visio = Microsoft.Office.Interop
+Imports Visio = Microsoft.Office.Interop.Visio
 
 'Properties of UserDefined Cell
 ' -0 Value
@@ -8,14 +8,14 @@ Public Class UserDefinedCell
     ''' Every member reads or writes through this row. After Delete it is Nothing, and any
     ''' further call on this instance raises NullReferenceException.
     ''' </summary>
-    Private MyVisioRow As Visio.Visio.Row   'The VISIO Row object
+    Private MyVisioRow As Visio.Row   'The VISIO Row object
 
 #Region "Methods"
 
     ''' <summary>
     ''' The row is stored unchecked, so passing Nothing only fails at the first later call.
     ''' </summary>
-    Public Sub New(ByRef row As Visio.Visio.Row)
+    Public Sub New(ByRef row As Visio.Row)
         MyVisioRow = row
     End Sub
 
@@ -30,12 +30,12 @@ Public Class UserDefinedCell
 
     Public Function GetValueResult() As Double
         'Returns the value resulting of the calculated formula, in inches
-        Return CDbl(GetCellResult(MyVisioRow.Cell(Visio.Visio.VisCellIndices.visUserValue)))
+        Return CDbl(GetCellResult(MyVisioRow.Cell(Visio.VisCellIndices.visUserValue)))
     End Function
 
-    Public Function GetValueResult(ByVal unitCode As Visio.Visio.VisUnitCodes) As Double
+    Public Function GetValueResult(ByVal unitCode As Visio.VisUnitCodes) As Double
         'Returns the value resulting of the calculated formula, in specified units
-        Return CDbl(GetCellResult(MyVisioRow.Cell(Visio.Visio.VisCellIndices.visUserValue), unitCode))
+        Return CDbl(GetCellResult(MyVisioRow.Cell(Visio.VisCellIndices.visUserValue), unitCode))
     End Function
 
     ''' <summary>
@@ -45,20 +45,20 @@ Public Class UserDefinedCell
     Public Function GetValueFormula(Optional ByVal valueIsText As Boolean = True) As String
         'Returns the formula of the Value
         If valueIsText = True Then
-            Return GetCellText(MyVisioRow.Cell(Visio.Visio.VisCellIndices.visUserValue))
+            Return GetCellText(MyVisioRow.Cell(Visio.VisCellIndices.visUserValue))
         Else
-            Return GetCellFormula(MyVisioRow.Cell(Visio.Visio.VisCellIndices.visUserValue))
+            Return GetCellFormula(MyVisioRow.Cell(Visio.VisCellIndices.visUserValue))
         End If
     End Function
 
     Public Sub SetValue(ByVal value As Double)
         'Sets the Value to a result value, in inches
-        SetCellResult(MyVisioRow.Cell(Visio.Visio.VisCellIndices.visUserValue), value)
+        SetCellResult(MyVisioRow.Cell(Visio.VisCellIndices.visUserValue), value)
     End Sub
 
-    Public Sub SetValue(ByVal value As Double, ByVal unitCode As Visio.Visio.VisUnitCodes)
+    Public Sub SetValue(ByVal value As Double, ByVal unitCode As Visio.VisUnitCodes)
         'Sets the Value to a result value, in the specified unit
-        SetCellResult(MyVisioRow.Cell(Visio.Visio.VisCellIndices.visUserValue), value, unitCode)
+        SetCellResult(MyVisioRow.Cell(Visio.VisCellIndices.visUserValue), value, unitCode)
     End Sub
 
     ''' <summary>
@@ -68,20 +68,20 @@ Public Class UserDefinedCell
     Public Sub SetValue(ByVal value As String, Optional ByVal valueIsText As Boolean = True)
         'Sets the Value to a formula
         If valueIsText = True Then
-            SetCellText(MyVisioRow.Cell(Visio.Visio.VisCellIndices.visUserValue), value)
+            SetCellText(MyVisioRow.Cell(Visio.VisCellIndices.visUserValue), value)
         Else
-            SetCellFormula(MyVisioRow.Cell(Visio.Visio.VisCellIndices.visUserValue), value)
+            SetCellFormula(MyVisioRow.Cell(Visio.VisCellIndices.visUserValue), value)
         End If
     End Sub
 
     Public Function GetPrompt() As String
         'Returns the Prompt
-        Return GetCellText(MyVisioRow.Cell(Visio.Visio.VisCellIndices.visUserPrompt))
+        Return GetCellText(MyVisioRow.Cell(Visio.VisCellIndices.visUserPrompt))
     End Function
 
     Public Sub SetPrompt(ByVal value As String)
         'Sets the Prompt
-        SetCellText(MyVisioRow.Cell(Visio.Visio.VisCellIndices.visUserPrompt), value)
+        SetCellText(MyVisioRow.Cell(Visio.VisCellIndices.visUserPrompt), value)
     End Sub
 
     ''' <summary>
@@ -90,7 +90,7 @@ Public Class UserDefinedCell
     ''' </summary>
     Public Sub Delete()
         'Deletes itself from it's collection
-        MyVisioRow.Shape.DeleteRow(Visio.Visio.VisSectionIndices.visSectionUser, MyVisioRow.Index)
+        MyVisioRow.Shape.DeleteRow(Visio.VisSectionIndices.visSectionUser, MyVisioRow.Index)
         ' Clearing the reference makes any later call on this instance raise
         ' NullReferenceException.
         MyVisioRow = Nothing
@@ -115,12 +115,12 @@ Public Class CustomProperty
     ''' Every member reads or writes through this row. After Delete it is Nothing, and further
     ''' calls on this instance fail.
     ''' </summary>
-    Private MyVisioRow As Visio.Visio.Row   'The VISIO Row object
+    Private MyVisioRow As Visio.Row   'The VISIO Row object
 
 
 #Region "Methods"
 
-    Public Sub New(ByRef row As Visio.Visio.Row)
+    Public Sub New(ByRef row As Visio.Row)
         MyVisioRow = row
     End Sub
 
@@ -135,12 +135,12 @@ Public Class CustomProperty
 
     Public Function GetValueResult() As Double
         'Returns the value resulting of the calculated formula, in inches
-        Return CDbl(GetCellResult(MyVisioRow.Cell(Visio.Visio.VisCellIndices.visCustPropsValue)))
+        Return CDbl(GetCellResult(MyVisioRow.Cell(Visio.VisCellIndices.visCustPropsValue)))
     End Function
 
-    Public Function GetValueResult(ByVal unitCode As Visio.Visio.VisUnitCodes) As Double
+    Public Function GetValueResult(ByVal unitCode As Visio.VisUnitCodes) As Double
         'Returns the value resulting of the calculated formula, in specified units
-        Return CDbl(GetCellResult(MyVisioRow.Cell(Visio.Visio.VisCellIndices.visCustPropsValue), unitCode))
+        Return CDbl(GetCellResult(MyVisioRow.Cell(Visio.VisCellIndices.visCustPropsValue), unitCode))
     End Function
 
     ''' <summary>
@@ -150,20 +150,20 @@ Public Class CustomProperty
     Public Function GetValueFormula(Optional ByVal valueIsText As Boolean = True) As String
         'Returns the formula of the Value
         If valueIsText = True Then
-            Return GetCellText(MyVisioRow.Cell(Visio.Visio.VisCellIndices.visCustPropsValue))
+            Return GetCellText(MyVisioRow.Cell(Visio.VisCellIndices.visCustPropsValue))
         Else
-            Return GetCellFormula(MyVisioRow.Cell(Visio.Visio.VisCellIndices.visCustPropsValue))
+            Return GetCellFormula(MyVisioRow.Cell(Visio.VisCellIndices.visCustPropsValue))
         End If
     End Function
 
     Public Sub SetValue(ByVal value As Double)
         'Sets the Value to a result value, in inches
-        SetCellResult(MyVisioRow.Cell(Visio.Visio.VisCellIndices.visCustPropsValue), value)
+        SetCellResult(MyVisioRow.Cell(Visio.VisCellIndices.visCustPropsValue), value)
     End Sub
 
-    Public Sub SetValue(ByVal value As Double, ByVal unitCode As Visio.Visio.VisUnitCodes)
+    Public Sub SetValue(ByVal value As Double, ByVal unitCode As Visio.VisUnitCodes)
         'Sets the Value to a result value, in the specified unit
-        SetCellResult(MyVisioRow.Cell(Visio.Visio.VisCellIndices.visCustPropsValue), value, unitCode)
+        SetCellResult(MyVisioRow.Cell(Visio.VisCellIndices.visCustPropsValue), value, unitCode)
     End Sub
 
     ''' <summary>
@@ -173,50 +173,50 @@ Public Class CustomProperty
     Public Sub SetValue(ByVal value As String, Optional ByVal valueIsText As Boolean = True)
         'Sets the Value to a formula
         If valueIsText = True Then
-            SetCellText(MyVisioRow.Cell(Visio.Visio.VisCellIndices.visCustPropsValue), value)
+            SetCellText(MyVisioRow.Cell(Visio.VisCellIndices.visCustPropsValue), value)
         Else
-            SetCellFormula(MyVisioRow.Cell(Visio.Visio.VisCellIndices.visCustPropsValue), value)
+            SetCellFormula(MyVisioRow.Cell(Visio.VisCellIndices.visCustPropsValue), value)
         End If
     End Sub
 
     Public Function GetPrompt() As String
         'Returns the Prompt
-        Return GetCellText(MyVisioRow.Cell(Visio.Visio.VisCellIndices.visCustPropsPrompt))
+        Return GetCellText(MyVisioRow.Cell(Visio.VisCellIndices.visCustPropsPrompt))
     End Function
 
     Public Sub SetPrompt(ByVal value As String)
         'Sets the Prompt
-        SetCellText(MyVisioRow.Cell(Visio.Visio.VisCellIndices.visCustPropsPrompt), value)
+        SetCellText(MyVisioRow.Cell(Visio.VisCellIndices.visCustPropsPrompt), value)
     End Sub
 
     Public Function GetLabel() As String
         'Returns the Label
-        Return GetCellText(MyVisioRow.Cell(Visio.Visio.VisCellIndices.visCustPropsLabel))
+        Return GetCellText(MyVisioRow.Cell(Visio.VisCellIndices.visCustPropsLabel))
     End Function
 
     Public Sub SetLabel(ByVal value As String)
         'Sets the Label
-        SetCellText(MyVisioRow.Cell(Visio.Visio.VisCellIndices.visCustPropsLabel), value)
+        SetCellText(MyVisioRow.Cell(Visio.VisCellIndices.visCustPropsLabel), value)
     End Sub
 
     Public Function GetFormat() As String
         'Returns the format
-        Return GetCellText(MyVisioRow.Cell(Visio.Visio.VisCellIndices.visCustPropsFormat))
+        Return GetCellText(MyVisioRow.Cell(Visio.VisCellIndices.visCustPropsFormat))
     End Function
 
     Public Sub SetFormat(ByVal value As String)
         'Sets the Format
-        SetCellText(MyVisioRow.Cell(Visio.Visio.VisCellIndices.visCustPropsFormat), value)
+        SetCellText(MyVisioRow.Cell(Visio.VisCellIndices.visCustPropsFormat), value)
     End Sub
 
     Public Function GetSortKey() As String
         'Returns the Sort key
-        Return GetCellText(MyVisioRow.Cell(Visio.Visio.VisCellIndices.visCustPropsSortKey))
+        Return GetCellText(MyVisioRow.Cell(Visio.VisCellIndices.visCustPropsSortKey))
     End Function
 
     Public Sub SetSortKey(ByVal value As String)
         'Sets the Sort Key
-        SetCellText(MyVisioRow.Cell(Visio.Visio.VisCellIndices.visCustPropsSortKey), value)
+        SetCellText(MyVisioRow.Cell(Visio.VisCellIndices.visCustPropsSortKey), value)
     End Sub
 
     ''' <summary>
@@ -225,12 +225,12 @@ Public Class CustomProperty
     ''' </summary>
     Public Function GetTypeResult() As Int16
         'Returns the Type
-        Return CShort(GetCellResult(MyVisioRow.Cell(Visio.Visio.VisCellIndices.visCustPropsType)))
+        Return CShort(GetCellResult(MyVisioRow.Cell(Visio.VisCellIndices.visCustPropsType)))
     End Function
 
     Public Function GetTypeFormula() As String
         'Returns the Type
-        Return GetCellFormula(MyVisioRow.Cell(Visio.Visio.VisCellIndices.visCustPropsType))
+        Return GetCellFormula(MyVisioRow.Cell(Visio.VisCellIndices.visCustPropsType))
     End Function
 
     ''' <summary>
@@ -239,12 +239,12 @@ Public Class CustomProperty
     ''' </summary>
     Public Sub SetType(ByVal value As Int16)
         'Sets the Type
-        SetCellResult(MyVisioRow.Cell(Visio.Visio.VisCellIndices.visCustPropsType), value)
+        SetCellResult(MyVisioRow.Cell(Visio.VisCellIndices.visCustPropsType), value)
     End Sub
 
     Public Sub SetType(ByVal value As String)
         'Sets the Type
-        SetCellFormula(MyVisioRow.Cell(Visio.Visio.VisCellIndices.visCustPropsType), value)
+        SetCellFormula(MyVisioRow.Cell(Visio.VisCellIndices.visCustPropsType), value)
     End Sub
 
     ''' <summary>
@@ -252,17 +252,17 @@ Public Class CustomProperty
     ''' </summary>
     Public Function GetInvisibleResult() As Boolean
         'Returns the Invisible flag
-        Return CBool(GetCellResult(MyVisioRow.Cell(Visio.Visio.VisCellIndices.visCustPropsInvisible)))
+        Return CBool(GetCellResult(MyVisioRow.Cell(Visio.VisCellIndices.visCustPropsInvisible)))
     End Function
 
     Public Function GetInvisibleFormula() As String
         'Returns the Invisible flag
-        Return GetCellFormula(MyVisioRow.Cell(Visio.Visio.VisCellIndices.visCustPropsInvisible))
+        Return GetCellFormula(MyVisioRow.Cell(Visio.VisCellIndices.visCustPropsInvisible))
     End Function
 
     Public Sub SetInvisible(ByVal value As Boolean)
         'Sets the Invisible flag
-        SetCellResult(MyVisioRow.Cell(Visio.Visio.VisCellIndices.visCustPropsInvisible), value)
+        SetCellResult(MyVisioRow.Cell(Visio.VisCellIndices.visCustPropsInvisible), value)
     End Sub
 
     ''' <summary>
@@ -270,27 +270,27 @@ Public Class CustomProperty
     ''' </summary>
     Public Sub SetInvisible(ByVal value As String)
         'Sets the Invisible flag
-        SetCellFormula(MyVisioRow.Cell(Visio.Visio.VisCellIndices.visCustPropsInvisible), value)
+        SetCellFormula(MyVisioRow.Cell(Visio.VisCellIndices.visCustPropsInvisible), value)
     End Sub
 
     Public Function GetAskResult() As Boolean
         'Returns the Ask flag
-        Return CBool(GetCellResult(MyVisioRow.Cell(Visio.Visio.VisCellIndices.visCustPropsAsk)))
+        Return CBool(GetCellResult(MyVisioRow.Cell(Visio.VisCellIndices.visCustPropsAsk)))
     End Function
 
     Public Function GetAskFormula() As String
         'Returns the Ask flag
-        Return GetCellFormula(MyVisioRow.Cell(Visio.Visio.VisCellIndices.visCustPropsAsk))
+        Return GetCellFormula(MyVisioRow.Cell(Visio.VisCellIndices.visCustPropsAsk))
     End Function
 
     Public Sub SetAsk(ByVal value As Boolean)
         'Sets the Ask flag
-        SetCellResult(MyVisioRow.Cell(Visio.Visio.VisCellIndices.visCustPropsAsk), value)
+        SetCellResult(MyVisioRow.Cell(Visio.VisCellIndices.visCustPropsAsk), value)
     End Sub
 
     Public Sub SetAsk(ByVal value As String)
         'Sets the Ask flag
-        SetCellFormula(MyVisioRow.Cell(Visio.Visio.VisCellIndices.visCustPropsAsk), value)
+        SetCellFormula(MyVisioRow.Cell(Visio.VisCellIndices.visCustPropsAsk), value)
     End Sub
 
     ''' <summary>
@@ -299,22 +299,22 @@ Public Class CustomProperty
     ''' </summary>
     Public Function GetLangIDResult() As Int16
         'Returns the LangID
-        Return CShort(GetCellResult(MyVisioRow.Cell(Visio.Visio.VisCellIndices.visCustPropsLangID)))
+        Return CShort(GetCellResult(MyVisioRow.Cell(Visio.VisCellIndices.visCustPropsLangID)))
     End Function
 
     Public Function GetLangIDFormula() As String
         'Returns the LangID
-        Return GetCellFormula(MyVisioRow.Cell(Visio.Visio.VisCellIndices.visCustPropsLangID))
+        Return GetCellFormula(MyVisioRow.Cell(Visio.VisCellIndices.visCustPropsLangID))
     End Function
 
     Public Sub SetLangID(ByVal value As Int16)
         'Sets the LangID
-        SetCellResult(MyVisioRow.Cell(Visio.Visio.VisCellIndices.visCustPropsLangID), value)
+        SetCellResult(MyVisioRow.Cell(Visio.VisCellIndices.visCustPropsLangID), value)
     End Sub
 
     Public Sub SetLangID(ByVal value As String)
         'Sets the LangID
-        SetCellFormula(MyVisioRow.Cell(Visio.Visio.VisCellIndices.visCustPropsLangID), value)
+        SetCellFormula(MyVisioRow.Cell(Visio.VisCellIndices.visCustPropsLangID), value)
     End Sub
 
     ''' <summary>
@@ -323,22 +323,22 @@ Public Class CustomProperty
     ''' </summary>
     Public Function GetCalendarResult() As Byte
         'Returns the Calendar
-        Return CByte(GetCellResult(MyVisioRow.Cell(Visio.Visio.VisCellIndices.visCustPropsCalendar)))
+        Return CByte(GetCellResult(MyVisioRow.Cell(Visio.VisCellIndices.visCustPropsCalendar)))
     End Function
 
     Public Function GetCalendarFormula() As String
         'Returns the Calendar
-        Return GetCellFormula(MyVisioRow.Cell(Visio.Visio.VisCellIndices.visCustPropsCalendar))
+        Return GetCellFormula(MyVisioRow.Cell(Visio.VisCellIndices.visCustPropsCalendar))
     End Function
 
     Public Sub SetCalendar(ByVal value As Byte)
         'Sets the Calendar
-        SetCellResult(MyVisioRow.Cell(Visio.Visio.VisCellIndices.visCustPropsCalendar), value)
+        SetCellResult(MyVisioRow.Cell(Visio.VisCellIndices.visCustPropsCalendar), value)
     End Sub
 
     Public Sub SetCalendar(ByVal value As String)
         'Sets the Calendar
-        SetCellFormula(MyVisioRow.Cell(Visio.Visio.VisCellIndices.visCustPropsCalendar), value)
+        SetCellFormula(MyVisioRow.Cell(Visio.VisCellIndices.visCustPropsCalendar), value)
     End Sub
 
     ''' <summary>
@@ -346,7 +346,7 @@ Public Class CustomProperty
     ''' </summary>
     Public Sub Delete()
         'Deletes itself from it's collection
-        MyVisioRow.Shape.DeleteRow(Visio.Visio.VisSectionIndices.visSectionProp, MyVisioRow.Index)
+        MyVisioRow.Shape.DeleteRow(Visio.VisSectionIndices.visSectionProp, MyVisioRow.Index)
         ' Clearing the reference makes any later call on this instance raise
         ' NullReferenceException.
         MyVisioRow = Nothing

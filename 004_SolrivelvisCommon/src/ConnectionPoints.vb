@@ -1,7 +1,7 @@
-Imports Visio = Microsoft.Office.Interop
+Imports Visio = Microsoft.Office.Interop.Visio
 
 Public Class ConnectionPoints
-    Private MyVisioSection As Visio.Visio.Section 'Declare the Section Object
+    Private MyVisioSection As Visio.Section 'Declare the Section Object
 
 #Region "Methods"
 
@@ -9,12 +9,12 @@ Public Class ConnectionPoints
     ''' Constructing this adds a connection point section to the shape when it has none. A
     ''' section inherited from a master counts as existing, so none is added locally then.
     ''' </summary>
-    Public Sub New(ByRef visShape As Visio.Visio.Shape)
+    Public Sub New(ByRef visShape As Visio.Shape)
         'Add the section object to the class, when the class is initiated
-        If Not visShape.SectionExists(Visio.Visio.VisSectionIndices.visSectionConnectionPts, Visio.Visio.VisExistsFlags.visExistsAnywhere) Then
-            visShape.AddSection(Visio.Visio.VisSectionIndices.visSectionConnectionPts)
+        If Not visShape.SectionExists(Visio.VisSectionIndices.visSectionConnectionPts, Visio.VisExistsFlags.visExistsAnywhere) Then
+            visShape.AddSection(Visio.VisSectionIndices.visSectionConnectionPts)
         End If
-        MyVisioSection = visShape.Section(Visio.Visio.VisSectionIndices.visSectionConnectionPts)
+        MyVisioSection = visShape.Section(Visio.VisSectionIndices.visSectionConnectionPts)
     End Sub
 
     ''' <summary>
@@ -59,7 +59,7 @@ Public Class ConnectionPoints
     Public Function AddRow() As ConnectionPoint
         'Adds a row and returns the row object
         Dim index As Int16
-        index = MyVisioSection.Shape.AddRow(Visio.Visio.VisSectionIndices.visSectionConnectionPts, Visio.Visio.VisRowIndices.visRowLast, Visio.Visio.VisRowTags.visTagDefault)
+        index = MyVisioSection.Shape.AddRow(Visio.VisSectionIndices.visSectionConnectionPts, Visio.VisRowIndices.visRowLast, Visio.VisRowTags.visTagDefault)
         Return New ConnectionPoint(MyVisioSection.Row(index))
     End Function
 
@@ -68,7 +68,7 @@ Public Class ConnectionPoints
     ''' </summary>
     Public Function AddNamedRow(ByVal name As String) As ConnectionPoint
         'Adds a row with the specified name and returns the row object
-        Dim row As Visio.Visio.Row
+        Dim row As Visio.Row
         row = AddNamedRowTry(MyVisioSection, name)
         If Not IsNothing(row) Then
             Return New ConnectionPoint(row)
@@ -81,7 +81,7 @@ Public Class ConnectionPoints
     Public Sub DeleteRow(ByVal index As Int16)
         'Deletes a row specified by index
         If 0 <= index And index <= MyVisioSection.Count - 1 Then
-            MyVisioSection.Shape.DeleteRow(Visio.Visio.VisSectionIndices.visSectionConnectionPts, index)
+            MyVisioSection.Shape.DeleteRow(Visio.VisSectionIndices.visSectionConnectionPts, index)
         End If
     End Sub
 
@@ -93,7 +93,7 @@ Public Class ConnectionPoints
         'Deletes all rows that match the specified name
         For i As Int16 = CShort(MyVisioSection.Count - 1) To 0 Step -1
             If MyVisioSection.Row(i).Name.Equals(name) Then
-                MyVisioSection.Shape.DeleteRow(Visio.Visio.VisSectionIndices.visSectionConnectionPts, i)
+                MyVisioSection.Shape.DeleteRow(Visio.VisSectionIndices.visSectionConnectionPts, i)
             End If
         Next
     End Sub

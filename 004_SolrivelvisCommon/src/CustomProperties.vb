@@ -1,7 +1,7 @@
-Imports Visio = Microsoft.Office.Interop
+Imports Visio = Microsoft.Office.Interop.Visio
 
 Public Class CustomProperties
-    Private MyVisioSection As Visio.Visio.Section 'Declare the Section Object
+    Private MyVisioSection As Visio.Section 'Declare the Section Object
 
 #Region "Methods"
 
@@ -10,12 +10,12 @@ Public Class CustomProperties
     ''' visExistsAnywhere also counts a section inherited from a master, and then no local
     ''' section is added.
     ''' </summary>
-    Public Sub New(ByRef visShape As Visio.Visio.Shape)
+    Public Sub New(ByRef visShape As Visio.Shape)
         'Add the section object to the class, when the class is initiated
-        If Not visShape.SectionExists(Visio.Visio.VisSectionIndices.visSectionProp, Visio.Visio.VisExistsFlags.visExistsAnywhere) Then
-            visShape.AddSection(Visio.Visio.VisSectionIndices.visSectionProp)
+        If Not visShape.SectionExists(Visio.VisSectionIndices.visSectionProp, Visio.VisExistsFlags.visExistsAnywhere) Then
+            visShape.AddSection(Visio.VisSectionIndices.visSectionProp)
         End If
-        MyVisioSection = visShape.Section(Visio.Visio.VisSectionIndices.visSectionProp)
+        MyVisioSection = visShape.Section(Visio.VisSectionIndices.visSectionProp)
     End Sub
 
     ''' <summary>
@@ -60,7 +60,7 @@ Public Class CustomProperties
     Public Function AddRow() As CustomProperty
         'Adds a row and returns the row object
         Dim index As Int16
-        index = MyVisioSection.Shape.AddRow(Visio.Visio.VisSectionIndices.visSectionProp, Visio.Visio.VisRowIndices.visRowLast, Visio.Visio.VisRowTags.visTagDefault)
+        index = MyVisioSection.Shape.AddRow(Visio.VisSectionIndices.visSectionProp, Visio.VisRowIndices.visRowLast, Visio.VisRowTags.visTagDefault)
         Return New CustomProperty(MyVisioSection.Row(index))
     End Function
 
@@ -68,7 +68,7 @@ Public Class CustomProperties
     ''' Returns Nothing when AddNamedRowTry yields no row.
     ''' </summary>
     Public Function AddNamedRow(ByVal name As String) As CustomProperty
-        Dim row As Visio.Visio.Row
+        Dim row As Visio.Row
         'Adds a row with the specified name and returns the row object
         row = AddNamedRowTry(MyVisioSection, name)
         If Not IsNothing(row) Then
@@ -82,7 +82,7 @@ Public Class CustomProperties
     Public Sub DeleteRow(ByVal index As Int16)
         'Deletes a row specified by index
         If 0 <= index And index <= MyVisioSection.Count - 1 Then
-            MyVisioSection.Shape.DeleteRow(Visio.Visio.VisSectionIndices.visSectionProp, index)
+            MyVisioSection.Shape.DeleteRow(Visio.VisSectionIndices.visSectionProp, index)
         End If
     End Sub
 
@@ -94,7 +94,7 @@ Public Class CustomProperties
         'Deletes all rows that match the specified name
         For i As Int16 = CShort(MyVisioSection.Count - 1) To 0 Step -1
             If MyVisioSection.Row(i).Name.Equals(name) Then
-                MyVisioSection.Shape.DeleteRow(Visio.Visio.VisSectionIndices.visSectionProp, i)
+                MyVisioSection.Shape.DeleteRow(Visio.VisSectionIndices.visSectionProp, i)
             End If
         Next
     End Sub
