@@ -19,13 +19,13 @@ Friend Class AllPlayRecordSet
         Next
 
         Dim myInning As InningRecordStruct
-        Dim ExitFlgs As Boolean = True
+        Dim hasMore As Boolean = True
 
         ' Each pass appends at most one inning per side and stops only when both sides return
         ' Nothing, so the two lists can end with different lengths.
-        Do While ExitFlgs
+        Do While hasMore
 
-            ExitFlgs = False
+            hasMore = False
             For iTopBtmInning As Integer = 0 To 1
 
                 If Not IsNothing(InningArray(iTopBtmInning)) Then
@@ -40,7 +40,7 @@ Friend Class AllPlayRecordSet
                     ' be added forever.
                     InningArray(iTopBtmInning) = InningArray(iTopBtmInning).NextInning(False)
 
-                    ExitFlgs = True
+                    hasMore = True
 
                 End If
 

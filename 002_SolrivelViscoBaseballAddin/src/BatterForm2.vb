@@ -598,18 +598,18 @@ Friend Class BatterForm2
     ''' <param name="order">対象打順</param>
     Private Sub InputMemberChange(menuID As MasuMenuType, order As Integer)
         Dim controller = New InputController(_param.PlayContext)
-        Dim temp As PlayRecord
+        Dim memberChange As PlayRecord
         ' A Nothing result means the substitution dialog was cancelled, and nothing is recorded.
-        temp = controller.InputMemberChange(order, menuID, _param.PlayerFormSetting, 0)
+        memberChange = controller.InputMemberChange(order, menuID, _param.PlayerFormSetting, 0)
 
         'キャンセル以外の場合
-        If Not temp Is Nothing Then
+        If Not memberChange Is Nothing Then
             ' Called before the records are replaced, so PlayRecords still holds the previous
             ' input at this point.
             If Not MemberChangedAction Is Nothing Then
                 MemberChangedAction.Invoke(Me)
             End If
-            setInputResult(temp)
+            setInputResult(memberChange)
         End If
     End Sub
 

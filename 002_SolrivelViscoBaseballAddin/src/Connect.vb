@@ -242,7 +242,7 @@ Public Class Connect
     ''' </summary>
     Private Sub procCommand(ByVal context As MarkerEventContext, ByVal doc As Visio.Document)
         Dim shp As Visio.Shape
-        Dim d0 As DroppedBattingNaviController
+        Dim battingNaviDrop As DroppedBattingNaviController
 
         Select Case context.GetValue("cmd")
             Case Constants.Commands.DropBallCount
@@ -264,8 +264,8 @@ Public Class Connect
                 shp = getShapeFromContext(context)
                 ' The shared navigation controller is passed in so one set of forms is reused
                 ' across drops.
-                d0 = New DroppedBattingNaviController(shp)
-                d0.DropProc(_battingNaviController)
+                battingNaviDrop = New DroppedBattingNaviController(shp)
+                battingNaviDrop.DropProc(_battingNaviController)
 
             Case Constants.Commands.MasuMenu
                 shp = getShapeFromContext(context)

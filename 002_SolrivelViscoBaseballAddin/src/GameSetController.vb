@@ -222,8 +222,8 @@ Friend Class GameSetController
 
         Dim visShape As Microsoft.Office.Interop.Visio.Shape = _
             bottomScorePage.Page.Shapes("ScoreL" & inningNum)
-        Dim nonScore As Integer
-        nonScore = CInt(visShape.CellsSRC(Microsoft.Office.Interop.Visio.VisSectionIndices.visSectionProp, _
+        Dim inningScore As Integer
+        inningScore = CInt(visShape.CellsSRC(Microsoft.Office.Interop.Visio.VisSectionIndices.visSectionProp, _
                                         Microsoft.Office.Interop.Visio.VisRowIndices.visRowProp, _
                                         Microsoft.Office.Interop.Visio.VisCellIndices.visCustPropsValue).ResultIU)
 
@@ -238,7 +238,7 @@ Friend Class GameSetController
                 Case Is >= "2.0.0"
                     ' Master 44 is used when the inning's score property is above zero, and
                     ' master 45 otherwise.
-                    If nonScore > 0 Then
+                    If inningScore > 0 Then
                         okijiShape = mst.MasterShape(44)
                         ' Positions are in inches. Each inning column is 10 mm, which is
                         ' 10/25.4 = 0.3937 in, so inning 3 sits 0.787 in right of inning 1.
@@ -250,7 +250,7 @@ Friend Class GameSetController
                         yPos = 10.635826771653543
                     End If
                 Case Else
-                    If nonScore > 0 Then
+                    If inningScore > 0 Then
                         okijiShape = mst.MasterShape(44)
                         ' In older documents the column is 8.5 mm and the offset counts from
                         ' inning 0. For example, inning 1 adds 0.3346 in.

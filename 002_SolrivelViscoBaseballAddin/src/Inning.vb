@@ -773,7 +773,7 @@ Partial Friend Class Inning
         End If
     End Function
     Public Function HotMasu(id As Integer, Optional isDeferExpanding As Boolean = False) As Masu
-        Dim bingo As Boolean = False
+        Dim isOnThisColumn As Boolean = False
         If Me.Front Then
             Return Me.frontInning.HotMasu(id, isDeferExpanding)
         Else
@@ -786,24 +786,24 @@ Partial Friend Class Inning
                 If startId <= activeId Then
                     If startId <= id And id <= activeId Then
                         '継続中
-                        bingo = True
+                        isOnThisColumn = True
                     Else
-                        bingo = False
+                        isOnThisColumn = False
                     End If
                 Else
                     If activeId < id And id < startId Then
                         '継続中
-                        bingo = False
+                        isOnThisColumn = False
                     Else
-                        bingo = True
+                        isOnThisColumn = True
                     End If
                 End If
             Else
-                bingo = True
+                isOnThisColumn = True
             End If
         End If
 
-        If bingo Then
+        If isOnThisColumn Then
             Return Me.Masu(id)
         Else
             Return Me.backInning.Masu(id)
@@ -998,8 +998,8 @@ Partial Friend Class Inning
     Public Function PrevHalfInning() As Inning
         Dim inningNum As Integer
         Dim pageType As ScorePageTypes
-        Dim spNext As ScorePage
-        Dim nextInning As Inning
+        Dim spPrev As ScorePage
+        Dim prevInning As Inning
         If Me.ScorePage.IsFirst Then
             pageType = ScorePageTypes.LastPage
             inningNum = Me.InningNum - 1
@@ -1007,17 +1007,17 @@ Partial Friend Class Inning
             pageType = ScorePageTypes.FirstPage
             inningNum = Me.InningNum
         End If
-        spNext = New ScorePage(MyShape.Document, pageType)
+        spPrev = New ScorePage(MyShape.Document, pageType)
         ' Inning 0 means there is no half inning before the first top.
         If inningNum = 0 Then Return Nothing
 
-        nextInning = spNext.Inning(1)
-        While nextInning.InningNum < inningNum
-            With nextInning.EndInning()
-                nextInning = .ScorePage.Inning(.ID + 1)
+        prevInning = spPrev.Inning(1)
+        While prevInning.InningNum < inningNum
+            With prevInning.EndInning()
+                prevInning = .ScorePage.Inning(.ID + 1)
             End With
         End While
-        Return nextInning
+        Return prevInning
     End Function
     Public Sub DrawDoublePlay(outMasus As List(Of Masu))
         Dim ssStencil As New ViscoStencil(Me.Shape.Application, ViscoStencil.StencilIDs.Etc)

@@ -187,10 +187,10 @@ Friend Class KakeenCommand
         Public ErrorFlow As Integer
         Public OutType As Baseball.OutType
         Public cmd As String
-        Public isHonruida As Boolean
-        Public Sub New(ByVal p_cmd As String, ByVal p_isHonruida As Boolean)
+        Public isItiruida As Boolean
+        Public Sub New(ByVal p_cmd As String, ByVal p_isItiruida As Boolean)
             cmd = p_cmd
-            isHonruida = p_isHonruida
+            isItiruida = p_isItiruida
             Dim ret(8) As Integer
             Flow = ret
             DropPoint = Baseball.DropPoint.Center
@@ -295,7 +295,7 @@ Friend Class KakeenCommand
 
         ''' <summary>
         ''' Digits 1 to 9 map to themselves. "0" with 4, 6, 7 or 9 gives 10 to 13, and "0" with
-        ''' anything else gives 0. When isHonruida is set, 7 to 9 become 14 to 16 and 12 to 13
+        ''' anything else gives 0. When isItiruida is set, 7 to 9 become 14 to 16 and 12 to 13
         ''' become 17 to 18.
         ''' </summary>
         Private Function getPositionFromCmd(ByVal currentCmd As String, Optional subCmd As String = "") As Integer
@@ -314,7 +314,7 @@ Friend Class KakeenCommand
                         Return ret
                 End Select
             End If
-            If isHonruida Then
+            If isItiruida Then
                 Select Case ret
                     Case 7, 8, 9
                         ret = ret + 7

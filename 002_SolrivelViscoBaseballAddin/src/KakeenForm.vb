@@ -1172,7 +1172,7 @@ Friend Class KakeenForm
         labelClickToRadioButton(rab15)
     End Sub
 
-    Private Sub lbl20_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lbl14.Click
+    Private Sub lbl14_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lbl14.Click
         labelClickToRadioButton(rab14)
     End Sub
 
@@ -1200,7 +1200,7 @@ Friend Class KakeenForm
         labelClickToRadioButton(rab17)
     End Sub
 
-    Private Sub lbl20_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lbl20.Click
+    Private Sub lbl20_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lbl20.Click
         labelClickToRadioButton(rab20)
     End Sub
 

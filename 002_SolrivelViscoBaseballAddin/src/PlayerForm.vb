@@ -896,12 +896,12 @@ Partial Friend Class PlayerForm
                 ' The visible tab is saved first. After the swap the same tab is redrawn, now
                 ' holding the other team.
                 GetPlayersFromForm(PlayerLists(idx), idx)
-                Dim w5 As Object = PlayerLists(0)
+                Dim firstList As PlayerList = PlayerLists(0)
                 PlayerLists(0) = PlayerLists(1)
-                PlayerLists(1) = CType(w5, PlayerList)
+                PlayerLists(1) = firstList
                 Dim lst As List(Of Player) = MyPlayerInfo(0)
                 MyPlayerInfo(0) = MyPlayerInfo(1)
-                MyPlayerInfo(1) = CType(lst, List(Of Player))
+                MyPlayerInfo(1) = lst
                 ' The flag is written to the setting on OK and decides which roster section
                 ' ReadPlayerFile gives each team.
                 _teamIsSwitched = Not _teamIsSwitched

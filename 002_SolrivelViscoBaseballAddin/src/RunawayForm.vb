@@ -1,4 +1,4 @@
-Imports MSUI = Solrivel.Visco.Baseball
+Imports Baseball = Solrivel.Visco.Baseball
 Imports System.ComponentModel
 
 Friend Class RunawayForm
@@ -19,21 +19,21 @@ Friend Class RunawayForm
         End Try
     End Sub
 
-    Public ReadOnly Property PlayRecord() As MSUI.PlayRecordRunaway
+    Public ReadOnly Property PlayRecord() As Baseball.PlayRecordRunaway
         Get
 
-            Dim Record As New MSUI.PlayRecordRunaway
+            Dim Record As New Baseball.PlayRecordRunaway
 
             If rabWildPitch.Checked Then
-                Record.Reason = MSUI.PlayRecordRunaway.ReasonKind.WildPitch
+                Record.Reason = Baseball.PlayRecordRunaway.ReasonKind.WildPitch
             Else
-                Record.Reason = MSUI.PlayRecordRunaway.ReasonKind.PassBall
+                Record.Reason = Baseball.PlayRecordRunaway.ReasonKind.PassBall
             End If
 
             If rabSafe.Checked Then
-                Record.Result = MSUI.PlayRecordRunaway.ResultKind.Safe
+                Record.Result = Baseball.PlayRecordRunaway.ResultKind.Safe
             Else
-                Record.Result = MSUI.PlayRecordRunaway.ResultKind.Out
+                Record.Result = Baseball.PlayRecordRunaway.ResultKind.Out
                 ' Item 0 of the first list is fielder 1, so adding 1 gives the position number;
                 ' the default index 1 records 2, the catcher.
                 Record.BallFlow.Add(cboPinch0.SelectedIndex + 1)

@@ -220,19 +220,17 @@ Public Class ViscoSettings
         Dim sw As System.IO.StreamWriter = Nothing
 
         Try
-            ' folder holds the full file path, not a directory, which is why GetDirectoryName
-            ' is taken before the directory is created. The file name must match the one in
-            ' LoadAppSettings.
-            Dim folder As String = Path.Combine(AppTools.GetLocalAppDataFolder(), _
+            ' The file name must match the one in LoadAppSettings.
+            Dim settingsFilePath As String = Path.Combine(AppTools.GetLocalAppDataFolder(), _
                                                  "visco_setting.config")
-            If Not Directory.Exists(Path.GetDirectoryName(folder)) Then
-                Directory.CreateDirectory(Path.GetDirectoryName(folder))
+            If Not Directory.Exists(Path.GetDirectoryName(settingsFilePath)) Then
+                Directory.CreateDirectory(Path.GetDirectoryName(settingsFilePath))
             End If
             xmlsso = New System.Xml.Serialization.XmlSerializer(GetType(ViscoSettings))
 
             ' False overwrites the file rather than appending to it, so each save writes a
             ' complete document.
-            sw = New System.IO.StreamWriter(folder, False)
+            sw = New System.IO.StreamWriter(settingsFilePath, False)
 
             xmlsso.Serialize(sw, Me)
 
@@ -270,9 +268,9 @@ Public Class ViscoSettings
 
                 ' Deserialize builds a separate instance, and its values are copied into this
                 ' one so that existing references to this object see them.
-                Dim app As ViscoSettings = CType(xmlsso.Deserialize(sr), Global.Solrivel.Visco.BaseballAddin.ViscoSettings)
+                Dim loaded As ViscoSettings = CType(xmlsso.Deserialize(sr), Global.Solrivel.Visco.BaseballAddin.ViscoSettings)
 
-                With app
+                With loaded
 
                     ' Every setting needs its own copy line here. Without one, a new property
                     ' is saved but never loaded back.

@@ -46,12 +46,12 @@ Namespace Solrivel.VisioLib.Event
                         ' numeric. The error number in args(1) is never read or passed on.
                         Dim nScopeID As Integer = Convert.ToInt32(args(0))
                         ' A description that itself contains ';' is cut at its first ';'.
-                        Dim bardescription As String = args(2)
+                        Dim description As String = args(2)
 
                         boolArg = False
                         ' The handler can set the ByRef flag, and whatever it leaves there goes
                         ' back to Visio as the return value.
-                        RaiseEvent ExitScope(CType(pSubjectObj, Visio.Application), nScopeID, bardescription, boolArg)
+                        RaiseEvent ExitScope(CType(pSubjectObj, Visio.Application), nScopeID, description, boolArg)
                         Return boolArg
 
                     Case VisEventCode.ConnectionAdded

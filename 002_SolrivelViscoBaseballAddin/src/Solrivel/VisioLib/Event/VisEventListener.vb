@@ -45,15 +45,15 @@ Namespace Solrivel.VisioLib.Event
         ''' </summary>
         Private Sub Dispose(ByVal disposing As Boolean)
 
-            Dim vxtEvent As Visio.Event
+            Dim visEvent As Visio.Event
 
             If mDisposed = False Then
 
                 If disposing = True Then
 
-                    For Each vxtEvent In mEvents.Values
+                    For Each visEvent In mEvents.Values
 
-                        vxtEvent.Delete()
+                        visEvent.Delete()
 
                     Next
 
