@@ -82,8 +82,8 @@ Public Class Connect
 
             'アプリケーションのイベントに対し、処理を登録
             _visAppEventListener = New VisAppEventListener(_visApp)
-            _visAppEventListener.SetEventListening(2S, True)
-            _visAppEventListener.SetEventListening(1S, True)
+            _visAppEventListener.SetEventListening(VisAppEventListener.VisEventCode.DocumentOpened, True)
+            _visAppEventListener.SetEventListening(VisAppEventListener.VisEventCode.DocumentCreated, True)
 
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Visco for Baseball(OnConnection)", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)

@@ -130,7 +130,7 @@ Class DrawingUpdater
     ''' either case.
     ''' </summary>
     Private Sub GameSet(gsMasu As Masu)
-        gsMasu.DrawScoreMark(43, Baseball.DrawingPosition.AutoPosition, ViscoStencil.StencilIDs.ScoreMark)
+        gsMasu.DrawScoreMark(ViscoStencil.MarkIDs.GameSet, Baseball.DrawingPosition.AutoPosition, ViscoStencil.StencilIDs.ScoreMark)
         gsMasu.Inning.InningTotal.ShowZero(True)
         If gsMasu.Inning.ActiveMasuID > 0 Then
             gsMasu.Inning.ChangeProc(False)

@@ -239,25 +239,25 @@ Friend Class GameSetController
                     ' Master 44 is used when the inning's score property is above zero, and
                     ' master 45 otherwise.
                     If inningScore > 0 Then
-                        okijiShape = mst.MasterShape(44)
+                        okijiShape = mst.MasterShape(ViscoStencil.MarkIDs.SmallBatu)
                         ' Positions are in inches. Each inning column is 10 mm, which is
                         ' 10/25.4 = 0.3937 in, so inning 3 sits 0.787 in right of inning 1.
                         xPos = 4.202755905511811 + ((inningNum - 1) * 10 / 25.4)
                         yPos = 10.54527559055118
                     Else
-                        okijiShape = mst.MasterShape(45)
+                        okijiShape = mst.MasterShape(ViscoStencil.MarkIDs.BigBatu)
                         xPos = 4.05511811023622 + ((inningNum - 1) * 10 / 25.4)
                         yPos = 10.635826771653543
                     End If
                 Case Else
                     If inningScore > 0 Then
-                        okijiShape = mst.MasterShape(44)
+                        okijiShape = mst.MasterShape(ViscoStencil.MarkIDs.SmallBatu)
                         ' In older documents the column is 8.5 mm and the offset counts from
                         ' inning 0. For example, inning 1 adds 0.3346 in.
                         xPos = 3.818897637795276 + (inningNum * 8.5 / 25.4)
                         yPos = 10.206692913385828
                     Else
-                        okijiShape = mst.MasterShape(45)
+                        okijiShape = mst.MasterShape(ViscoStencil.MarkIDs.BigBatu)
                         xPos = 3.690944881889764 + (inningNum * 8.5 / 25.4)
                         yPos = 10.354330708661418
                     End If

@@ -32,7 +32,7 @@ Friend Class GetManyValues
         SRCStream.SetValue(CShort(VisSectionIndices.visSectionUser), 4 * current + 1)
         SRCStream.SetValue(CShort(VisRowIndices.visRowFirst + rowIndex), 4 * current + 2)
         ' Cell 0 is the first cell of the row.
-        SRCStream.SetValue(CShort(0), 4 * current + 3)
+        SRCStream.SetValue(CShort(VisCellIndices.visUserValue), 4 * current + 3)
         current += 1
     End Sub
 
@@ -40,7 +40,7 @@ Friend Class GetManyValues
         SRCStream.SetValue(CShort(shapeId), 4 * current)
         SRCStream.SetValue(CShort(VisSectionIndices.visSectionProp), 4 * current + 1)
         SRCStream.SetValue(CShort(VisRowIndices.visRowFirst + rowIndex), 4 * current + 2)
-        SRCStream.SetValue(CShort(0), 4 * current + 3)
+        SRCStream.SetValue(CShort(VisCellIndices.visCustPropsValue), 4 * current + 3)
         current += 1
     End Sub
 

@@ -33,7 +33,7 @@ Partial Friend Class Inning
     End Sub
     Public Function IsInning() As Boolean
         ' Only a shape of Type 2 whose first user cell formula equals Inning is accepted.
-        If IsNothing(MyShape) = False AndAlso MyShape.Type = 2 Then
+        If IsNothing(MyShape) = False AndAlso MyShape.Type = Visio.VisShapeTypes.visTypeGroup Then
             Dim row As VisCommon.UserDefinedCell = Users(UserCell.ShapeKind)
             If IsNothing(row) Then
                 Return False
@@ -369,7 +369,7 @@ Partial Friend Class Inning
             Next
             If dropChangeMark Then
                 Dim chengeMasu As Masu = Me.ChangeMasu
-                chengeMasu.DrawScoreMark(6, DrawingPosition.AutoPosition)
+                chengeMasu.DrawScoreMark(ViscoStencil.MarkIDs.Change, DrawingPosition.AutoPosition)
             End If
             ' This runs only when nothing was recorded in this continuation column (see IsScored),
             ' so the expansion made by ExpandInning is undone here.
@@ -638,9 +638,9 @@ Partial Friend Class Inning
         Dim intUserCell As Short = UserCell.Record
         Dim i As Integer
         For i = 0 To id - 1
-            ary.SetValue(CShort(242), 3 * i)
+            ary.SetValue(CShort(Visio.VisSectionIndices.visSectionUser), 3 * i)
             ary.SetValue(CShort(intUserCell + i), 3 * i + 1)
-            ary.SetValue(CShort(0), 3 * i + 2)
+            ary.SetValue(CShort(Visio.VisCellIndices.visUserValue), 3 * i + 2)
         Next
         If id > 0 Then
             MyShape.GetResults(ary, Visio.VisGetSetArgs.visGetStrings, Nothing, val)
@@ -1025,9 +1025,9 @@ Partial Friend Class Inning
         ' Only two or three out boxes choose a master. Any other count leaves master as Nothing.
         Select Case outMasus.Count
             Case 2
-                master = ssStencil.Master(3)
+                master = ssStencil.Master(ViscoStencil.EtcIDs.DoublePlay)
             Case 3
-                master = ssStencil.Master(4)
+                master = ssStencil.Master(ViscoStencil.EtcIDs.TriplePlay)
         End Select
 
         Dim scorePage As ScorePage = Nothing

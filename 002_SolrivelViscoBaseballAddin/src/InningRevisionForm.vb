@@ -219,28 +219,28 @@ Friend Class InningRevisionForm
             If view Is Nothing Then Return
             Dim dgv = DirectCast(sender, DataGridView)
             Select Case e.ColumnIndex
-                Case 0 '打者
+                Case ViewColIndexes.Batter '打者
                     e.Value = view.Batter
-                Case 1 '走者
+                Case ViewColIndexes.Runner '走者
                     e.Value = view.Runner
-                Case 2 'プレイ内容
+                Case ViewColIndexes.Play 'プレイ内容
                     e.Value = view.PlayDesc
                     ' The "> " prefix marks an advance tied to an earlier play.
                     If view.IsRelatedAdvance Then
                         e.Value = "> " & e.Value.ToString()
                     End If
-                Case 3 'B
+                Case ViewColIndexes.Ball 'B
                     ' Zero counts are shown blank.
                     e.Value = IIf(view.AfterCounts.Ball = 0, "", view.AfterCounts.Ball)
-                Case 4 'S
+                Case ViewColIndexes.Strike 'S
                     e.Value = IIf(view.AfterCounts.Strike = 0, "", view.AfterCounts.Strike)
-                Case 5 'O
+                Case ViewColIndexes.Out 'O
                     e.Value = IIf(view.AfterCounts.Out = 0, "", view.AfterCounts.Out)
-                Case 6 ' 一塁
+                Case ViewColIndexes.FirstBase ' 一塁
                     e.Value = String.Join(",", view.AfterRun.GetBattingOrdersOnBase(1, view.BattingOrder))
-                Case 7 ' 二塁
+                Case ViewColIndexes.SecondBase ' 二塁
                     e.Value = String.Join(",", view.AfterRun.GetBattingOrdersOnBase(2, view.BattingOrder))
-                Case 8 ' 三塁
+                Case ViewColIndexes.ThirdBase ' 三塁
                     e.Value = String.Join(",", view.AfterRun.GetBattingOrdersOnBase(3, view.BattingOrder))
             End Select
         Catch ex As Exception

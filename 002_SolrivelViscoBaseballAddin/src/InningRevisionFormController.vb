@@ -17,10 +17,10 @@ Class InningRevisionFormController
     Sub New(visApp As VisApp)
         _visApp = visApp
         _visAppEventListener = New VisAppEventListener(_visApp)
-        _visAppEventListener.SetEventListening(4352, True)
-        _visAppEventListener.SetEventListening(203, True)
-        _visAppEventListener.SetEventListening(704, True)
-        _visAppEventListener.SetEventListening(16386, True)
+        _visAppEventListener.SetEventListening(VisAppEventListener.VisEventCode.MarkerEvent, True)
+        _visAppEventListener.SetEventListening(VisAppEventListener.VisEventCode.ExitScope, True)
+        _visAppEventListener.SetEventListening(VisAppEventListener.VisEventCode.WindowTurnedToPage, True)
+        _visAppEventListener.SetEventListening(VisAppEventListener.VisEventCode.BeforeDocumentClose, True)
     End Sub
 
     '====================================================

@@ -757,7 +757,7 @@ Friend Class KakeenForm
         With MyRunnerPinchFlows(passCount - 1)
             For i = 1 To 8
                 ' If all nine entries are set, no zero is found and 0 is returned.
-                If .PinchFlow(i) = CType(0, FieldPlayer) Then
+                If .PinchFlow(i) = FieldPlayer.NONE Then
                     lastIndex = .PinchFlow(i - 1)
                     Exit For
                 End If

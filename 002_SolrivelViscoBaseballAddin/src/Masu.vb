@@ -259,27 +259,27 @@ Partial Class Masu
         'ボールカウントの作成
         Select Case prm.PlayRecordType
             Case Baseball.PlayRecordType.Ball        'ボールカウントのボール
-                DrawScoreMark(32, DrawingPosition.BallCount)
+                DrawScoreMark(ViscoStencil.MarkIDs.Ball, DrawingPosition.BallCount)
             Case Baseball.PlayRecordType.BallIntentional
-                DrawScoreMark(33, DrawingPosition.BallCount)
+                DrawScoreMark(ViscoStencil.MarkIDs.BallIntentional, DrawingPosition.BallCount)
             Case Baseball.PlayRecordType.BuntFoul
-                DrawScoreMark(35, DrawingPosition.BallCount)
+                DrawScoreMark(ViscoStencil.MarkIDs.BuntFoul, DrawingPosition.BallCount)
             Case Baseball.PlayRecordType.BuntSwing
-                DrawScoreMark(34, DrawingPosition.BallCount)
+                DrawScoreMark(ViscoStencil.MarkIDs.BuntSwing, DrawingPosition.BallCount)
             Case Baseball.PlayRecordType.DeadBall
-                DrawScoreMark(19, DrawingPosition.First)
+                DrawScoreMark(ViscoStencil.MarkIDs.DeadBall, DrawingPosition.First)
             Case Baseball.PlayRecordType.Foul
-                DrawScoreMark(31, DrawingPosition.BallCount)
+                DrawScoreMark(ViscoStencil.MarkIDs.Foul, DrawingPosition.BallCount)
             Case Baseball.PlayRecordType.FoulAttack
-                DrawScoreMark(36, DrawingPosition.First)
+                DrawScoreMark(ViscoStencil.MarkIDs.FoulAttack, DrawingPosition.First)
             Case Baseball.PlayRecordType.Interfere
-                DrawScoreMark(28, DrawingPosition.First)
+                DrawScoreMark(ViscoStencil.MarkIDs.Interfere, DrawingPosition.First)
             Case Baseball.PlayRecordType.MissOrder
-                DrawScoreMark(37, DrawingPosition.First)
+                DrawScoreMark(ViscoStencil.MarkIDs.MissOrder, DrawingPosition.First)
             Case Baseball.PlayRecordType.StrikeLooking
-                DrawScoreMark(29, DrawingPosition.BallCount)
+                DrawScoreMark(ViscoStencil.MarkIDs.StrikeLooking, DrawingPosition.BallCount)
             Case Baseball.PlayRecordType.StrikeSwing
-                DrawScoreMark(30, DrawingPosition.BallCount)
+                DrawScoreMark(ViscoStencil.MarkIDs.StrikeSwing, DrawingPosition.BallCount)
         End Select
 
         'ストライクとボールをマスに反映する
@@ -296,7 +296,7 @@ Partial Class Masu
     ' スコアモード専用メソッド
     '------------------------------------------------------------------------------------------------------------
     Public Sub DrawBallCountFoulError(prm As PlayRecordKakeen2)
-        Dim kansho = DrawScoreMark(47, DrawingPosition.BallCount)
+        Dim kansho = DrawScoreMark(ViscoStencil.MarkIDs.FoulError, DrawingPosition.BallCount)
         Dim cellsKansho As New UserDefinedCells(kansho)
         Dim cellKanshoText As UserDefinedCell = cellsKansho.Row("Text")
         If IsNothing(cellKanshoText) = False Then
@@ -316,7 +316,7 @@ Partial Class Masu
         Select Case timing
             Case OccasionCase.Pitching            '放置すればタイミングをチェック時刻として採用される場合
                 num += 1
-                visShape = tgtMasu.DrawScoreMark(22, DrawingPosition.BallCount)
+                visShape = tgtMasu.DrawScoreMark(ViscoStencil.MarkIDs.Timing, DrawingPosition.BallCount)
                 visShape.Text = timingString(num)
             Case OccasionCase.BeforeAfter          'タイミングを前項目から持ち越す場合
                 ' With nothing stacked in this box yet, or when expansion is deferred, the carried
@@ -326,7 +326,7 @@ Partial Class Masu
                 End If
                 If tgtMasu.LastCount = "" Then                      '前項目がない場合の特殊処理
                     num += 1
-                    visShape = tgtMasu.DrawScoreMark(22, DrawingPosition.BallCount)
+                    visShape = tgtMasu.DrawScoreMark(ViscoStencil.MarkIDs.Timing, DrawingPosition.BallCount)
                     visShape.Text = timingString(num)
                 Else                                                     '前項目シェイプを書き換える場合
                     ' Reuses the previous mark, and stamps a time on it only if it has no text
@@ -339,7 +339,7 @@ Partial Class Masu
                 End If
             Case OccasionCase.Balk           '他項目の有無に関わらず、必ず時刻が刻まれる場合
                 num += 1
-                visShape = tgtMasu.DrawScoreMark(22, DrawingPosition.BallCount)
+                visShape = tgtMasu.DrawScoreMark(ViscoStencil.MarkIDs.Timing, DrawingPosition.BallCount)
                 visShape.Text = timingString(num)
         End Select
 
@@ -366,7 +366,7 @@ Partial Class Masu
                 ' DrawingPosition values. The mark is rotated (i-1)*90 degrees: 0, 90, 180 and 270
                 ' for bases 1 to 4.
                 For i = curRunner + 1 To curRunner + advNum
-                    shp = DrawScoreMark(10, CType(i, DrawingPosition))
+                    shp = DrawScoreMark(ViscoStencil.MarkIDs.BaseLine, CType(i, DrawingPosition))
                     shp.Cells("Angle").FormulaForce = CStr((i - 1) * 90) + " deg"
                 Next
             Case AdvanceType.TieBreakRunner    '進塁なし　但し例外として打撃完了
@@ -376,9 +376,9 @@ Partial Class Masu
                 ' segments at bases 1 and 2.
                 For i = curRunner + 1 To curRunner + advNum - 1           '進塁の動画
                     If [continue] Then
-                        shp = DrawScoreMark(15, CType(i, DrawingPosition))
+                        shp = DrawScoreMark(ViscoStencil.MarkIDs.ContinueCuv, CType(i, DrawingPosition))
                     Else
-                        shp = DrawScoreMark(11, CType(i, DrawingPosition))
+                        shp = DrawScoreMark(ViscoStencil.MarkIDs.AdvanceArrow, CType(i, DrawingPosition))
                     End If
                     shp.Cells("Angle").FormulaForce = CStr((i - 1) * 90) + " deg"
                     ' Every segment except the last has its arrow turned off, so a multi-base
@@ -390,7 +390,7 @@ Partial Class Masu
                 ' After Next, i equals curRunner+advNum (or curRunner+1 when the loop did not
                 ' run), so the continuation mark lands on the final base.
                 If [continue] Then
-                    shp = DrawScoreMark(14, CType(i, DrawingPosition))
+                    shp = DrawScoreMark(ViscoStencil.MarkIDs.ContinueLine, CType(i, DrawingPosition))
                     shp.Cells("Angle").FormulaForce = CStr((i - 1) * 90) + " deg"
                 End If
         End Select
@@ -400,7 +400,7 @@ Partial Class Masu
 
         Select Case advType
             Case AdvanceType.Anda, AdvanceType.NotAnda, AdvanceType.Push, AdvanceType.NormalAdvance
-                shp = DrawScoreMark(7, endPosition)
+                shp = DrawScoreMark(ViscoStencil.MarkIDs.BatterNo, endPosition)
                 shp.Text = because.ToString
                 ' NoDaten and the circle are set only when the runner reaches home. The reason
                 ' mark itself is always drawn.
@@ -413,25 +413,25 @@ Partial Class Masu
                     End If
                 End If
             Case AdvanceType.Steal
-                shp = DrawScoreMark(23, endPosition)
+                shp = DrawScoreMark(ViscoStencil.MarkIDs.Steal, endPosition)
                 shp.Text = timingString(Me.Inning.CheckNum)
             Case AdvanceType.WildPitch, AdvanceType.WildPitchRunaway
-                shp = DrawScoreMark(24, endPosition)
+                shp = DrawScoreMark(ViscoStencil.MarkIDs.WildPitch, endPosition)
                 shp.Text = timingString(Me.Inning.CheckNum)
             Case AdvanceType.PassBall, AdvanceType.PassBallRunaway
-                shp = DrawScoreMark(25, endPosition)
+                shp = DrawScoreMark(ViscoStencil.MarkIDs.PassBall, endPosition)
                 shp.Text = timingString(Me.Inning.CheckNum)
             Case AdvanceType.Obstraction
-                shp = DrawScoreMark(27, endPosition)
+                shp = DrawScoreMark(ViscoStencil.MarkIDs.Obstruction, endPosition)
                 shp.Text = "OB" + CInt(DirectCast(prm, PlayRecordAdvance).Fielder).ToString
             Case AdvanceType.Sissaku, AdvanceType.Soukyuu
-                shp = DrawScoreMark(9, endPosition)
+                shp = DrawScoreMark(ViscoStencil.MarkIDs.SmallDefenseNo, endPosition)
                 writeSissakuText(shp, DirectCast(prm, PlayRecordAdvance))
             Case AdvanceType.Balk
-                shp = DrawScoreMark(26, endPosition)
+                shp = DrawScoreMark(ViscoStencil.MarkIDs.Balk, endPosition)
                 shp.Text = timingString(Me.Inning.CheckNum)
             Case AdvanceType.TieBreakRunner
-                shp = DrawScoreMark(48, endPosition)
+                shp = DrawScoreMark(ViscoStencil.MarkIDs.TieBreakRunner, endPosition)
                 shp.Text = DirectCast(prm, PlayRecordTiebreak).Mark
         End Select
         
@@ -439,7 +439,7 @@ Partial Class Masu
         If curRunner = 4 Then
             curRunner = 0
             '得点の描画（クリアが前提）
-            shp = DrawScoreMark(4, DrawingPosition.Center)                      '得点を描画
+            shp = DrawScoreMark(ViscoStencil.MarkIDs.Score, DrawingPosition.Center)                      '得点を描画
             ScoreRecordNo = Inning.RecordNum
             If earnedRun = True Then
                 ' Score shares one cell with the out count written by DrawOutCount. 6 marks an
@@ -462,7 +462,7 @@ Partial Class Masu
         Dim t As String = ""
         Dim c As String = Nothing
 
-        Dim shp As Visio.Shape = DrawScoreMark(9, CType(outBase, DrawingPosition))
+        Dim shp As Visio.Shape = DrawScoreMark(ViscoStencil.MarkIDs.SmallDefenseNo, CType(outBase, DrawingPosition))
         Dim sh As New ShapeSheet(shp)
         Dim cells As UserDefinedCells = sh.UserDefinedCells
 
@@ -528,10 +528,10 @@ Partial Class Masu
         If IsNothing(objTO) = False Then
             ' OutType 1 is a tag out and 2 a force out. Each mark is written only when its setting
             ' is on.
-            If prm.OutType = 1 And G_Settings.TouchOut Then
+            If prm.OutType = OutType.TouchOut And G_Settings.TouchOut Then
                 objTO.SetValue(G_Settings.TouchOutMark, True)
             End If
-            If prm.OutType = 2 And G_Settings.ForceOut Then
+            If prm.OutType = OutType.ForceOut And G_Settings.ForceOut Then
                 objTO.SetValue(G_Settings.ForceOutMark, True)
             End If
         End If
@@ -539,7 +539,7 @@ Partial Class Masu
         shp.Cells("Char.Size").Formula = c
         If prm.Reason = 1 Then
             '盗塁死の場合、盗塁記録の矢印消去
-            shp = DrawScoreMark(14, CType(outBase, DrawingPosition))
+            shp = DrawScoreMark(ViscoStencil.MarkIDs.ContinueLine, CType(outBase, DrawingPosition))
             shp.Cells("Angle").FormulaForce = CStr((outBase - 1) * 90) + " deg"
         End If
     End Sub
@@ -643,7 +643,7 @@ Partial Class Masu
         End If
         ' Only ScoreMark master 20 gets this text, and only when StrikeOutMark is 1.
         If stencilId = ViscoStencil.StencilIDs.ScoreMark And _
-            masterId = 20 And _
+            masterId = ViscoStencil.MarkIDs.BuntFailure And _
             G_Settings.StrikeOutMark = 1 Then
             drtd.Text = "◆Ｋ"
         End If
@@ -655,7 +655,7 @@ Partial Class Masu
     '---------------------------------------------------------------------------------------------------------------
     Public Sub DrawBattingResult(prm As PlayRecordKakeen2)
         Dim i As Integer
-        Dim shp As Visio.Shape = DrawScoreMark(8, DrawingPosition.First)
+        Dim shp As Visio.Shape = DrawScoreMark(ViscoStencil.MarkIDs.DefenseNo, DrawingPosition.First)
         Dim sh As New ShapeSheet(shp)
         Dim cells As UserDefinedCells = sh.UserDefinedCells
 
@@ -753,9 +753,9 @@ Partial Class Masu
         'スコア以外の描画
         Select Case prm.Result
             Case KakeenResult.NaiyaAnda
-                DrawScoreMark(12, DrawingPosition.First)                 '内野安打のマークを描画
+                DrawScoreMark(ViscoStencil.MarkIDs.InfieldHit, DrawingPosition.First)                 '内野安打のマークを描画
             Case KakeenResult.BuntHit
-                DrawScoreMark(13, DrawingPosition.First)                 'バントヒットのマークを描画
+                DrawScoreMark(ViscoStencil.MarkIDs.BuntHit, DrawingPosition.First)                 'バントヒットのマークを描画
         End Select
 
     End Sub
@@ -765,7 +765,7 @@ Partial Class Masu
     '---------------------------------------------------------------------------------------------------------------
     Public Sub DrawRunawayResult(prm As PlayRecordRunaway)
         Dim t As String = Nothing
-        Dim shp As Visio.Shape = DrawScoreMark(21, DrawingPosition.First)
+        Dim shp As Visio.Shape = DrawScoreMark(ViscoStencil.MarkIDs.Runaway, DrawingPosition.First)
 
         Select Case prm.Result
             Case PlayRecordRunaway.ResultKind.Safe                 '振り逃げで出塁
@@ -790,7 +790,7 @@ Partial Class Masu
     ' 守備妨害(捕手・野手)結果をマスに描画するメソッド
     '---------------------------------------------------------------------------------------------------------------
     Public Sub DrawDefInterfere(prm As PlayRecordDefInterfere)
-        Dim shp As Visio.Shape = DrawScoreMark(9, DrawingPosition.First)
+        Dim shp As Visio.Shape = DrawScoreMark(ViscoStencil.MarkIDs.SmallDefenseNo, DrawingPosition.First)
 
         shp.Text = "IP" + CStr(prm.FieldPlayer)
     End Sub
@@ -882,8 +882,8 @@ Partial Class Masu
                 ' A second pinch hitter in the same box is appended as a new line on the existing
                 ' name shape rather than drawn again.
                 If IsNothing(visShape) Then
-                    visText = DrawScoreMark(40, DrawingPosition.Change)    'この場ではマスシェイプの作成に留める
-                    visShape = DrawScoreMark(38, DrawingPosition.BatterName)
+                    visText = DrawScoreMark(ViscoStencil.MarkIDs.BlueLine, DrawingPosition.Change)    'この場ではマスシェイプの作成に留める
+                    visShape = DrawScoreMark(ViscoStencil.MarkIDs.Batter, DrawingPosition.BatterName)
                     visShape.Text = objPH.Name
                     setControlHandle(Me.Shape, visShape)
                 Else
@@ -896,9 +896,9 @@ Partial Class Masu
                         Exit For
                     End If
                 Next
-                Dim visText = DrawScoreMark(40, DrawingPosition.Change)    'この場ではマスシェイプの作成に留める
+                Dim visText = DrawScoreMark(ViscoStencil.MarkIDs.BlueLine, DrawingPosition.Change)    'この場ではマスシェイプの作成に留める
                 ' Runner 1..3 maps onto PinchRunner1..3, so Runner must be at least 1 here.
-                Dim visShape = DrawScoreMark(42, CType(Me.Runner - 1 + DrawingPosition.RunnerCircle1, DrawingPosition))             '凡退塁0起算 /１塁起算に変換
+                Dim visShape = DrawScoreMark(ViscoStencil.MarkIDs.PinchRunner, CType(Me.Runner - 1 + DrawingPosition.RunnerCircle1, DrawingPosition))             '凡退塁0起算 /１塁起算に変換
                 visShape.Text = objPR.Name
                 setControlHandle_ForPR(Me.Shape, visShape)
             Case MemberChangeMode.ChangeFielder, MemberChangeMode.ChangePitcher     '配置換・守備交代
@@ -924,7 +924,7 @@ Partial Class Masu
                 ' Drops the trailing vbLf. An empty member list leaves t empty and Substring
                 ' throws.
                 t = t.Substring(0, t.Length - 1)
-                visText = DrawScoreMark(41, DrawingPosition.Change)
+                visText = DrawScoreMark(ViscoStencil.MarkIDs.RedLine, DrawingPosition.Change)
                 Dim posPrev As Double = Me.NextPos        '引き継がれたポジションは前マスの他マークとの接続のために必要
                 Dim posUnder As Double = 0.7874015748031497         '次のマス位置まで書く
                 Dim pinX As Double = 0.01968503937007874
@@ -946,7 +946,7 @@ Partial Class Masu
                 ' Moves the name above the lowest bottom edge of any existing fielder-change name,
                 ' so names do not overlap.
                 pinY = getPositionOfDropFielderName(Me.Shape, pinY)
-                visShape = DrawScoreMark(39, DrawingPosition.FielderName)
+                visShape = DrawScoreMark(ViscoStencil.MarkIDs.Pitcher, DrawingPosition.FielderName)
                 visShape.Text = t
                 ' The leader line's end follows the change mark's height plus 0.5 mm through a
                 ' formula, so it tracks that shape after edits.

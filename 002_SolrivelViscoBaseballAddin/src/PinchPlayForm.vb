@@ -232,7 +232,7 @@ Partial Friend Class PinchPlayForm
                 If index > 0 Then lblArrow(index).Visible = testOK
                 Dim selIndex As Integer = cboPinch(index).SelectedIndex
                 ' Item 0 (セーフ/アウト) and items 10 to 12 end the chain.
-                If testOK And (selIndex = 0 Or selIndex = 10 Or selIndex = 11 Or selIndex = 12) Then
+                If testOK And (selIndex = FieldPlayer.NONE Or selIndex = FieldPlayer.PinchRunner Or selIndex = 11 Or selIndex = 12) Then
                     If testOK And _pinchType = PinchType.Kakeen Then
                         ' Only a pinch-runner end allows an error choice; any other end asks for
                         ' tag or force instead.

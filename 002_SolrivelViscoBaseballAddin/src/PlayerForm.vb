@@ -127,8 +127,8 @@ Partial Friend Class PlayerForm
 
         ' Scale factors against the designed tab size of 929x440. A tab 1115 wide gives 1.2, so
         ' the 200-wide name box becomes 240.
-        Dim wkWidth As Double = Me.TabControl1.Width / 929
-        Dim wkHeight As Double = Me.TabControl1.Height / 440
+        Dim wkWidth As Double = Me.TabControl1.Width / cDefaultTabWidth
+        Dim wkHeight As Double = Me.TabControl1.Height / cDefaultTabHeight
 
         Me.lblBattingOrder.Width = CInt(60 * wkWidth)
         Me.lblBattingOrder.Height = CInt(30 * wkHeight)
@@ -345,7 +345,7 @@ Partial Friend Class PlayerForm
         Next
         MyFromMethod = False
 
-        Dim wkWidth As Double = Me.TabControl1.Width / 929
+        Dim wkWidth As Double = Me.TabControl1.Width / cDefaultTabWidth
         Me.lvwPlayerInfo.Columns(0).Width = CInt(48 * wkWidth)
         Me.lvwPlayerInfo.Columns(1).Width = CInt(178 * wkWidth)
 
@@ -471,8 +471,8 @@ Partial Friend Class PlayerForm
                 End If
             Next
             For i = 0 To p - 1
-                If (PlayerLists(tm).Player(i).Name.IndexOf(Chr(34)) > -1 Or _
-                    PlayerLists(tm).Player(i).Number.IndexOf(Chr(34)) > -1) Then
+                If (PlayerLists(tm).Player(i).Name.IndexOf(Constants.DoubleQuotationChar) > -1 Or _
+                    PlayerLists(tm).Player(i).Number.IndexOf(Constants.DoubleQuotationChar) > -1) Then
                     MessageBox.Show("名前または背番号に二重引用符(" & Chr(34) & ")が含まれています。" & vbCrLf & _
                                     "二重引用符を含む文字列は設定出来ません。", _
                                     "無効な文字列", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -923,7 +923,7 @@ Partial Friend Class PlayerForm
             If chkDH.Checked = False Then
                 For team = 0 To 1
                     For i = 0 To 9
-                        If PlayerLists(team).Player(i).PositionInt = 10 Then
+                        If PlayerLists(team).Player(i).PositionInt = CInt(PlayerPosition.DesignatedHitter) Then
                             PlayerLists(team).Player(i).PositionInt = 0
                         End If
                     Next

@@ -434,7 +434,7 @@ Friend Class ScorePage
             End Try
 
             Dim stencil As New ViscoStencil(Page.Application, ViscoStencil.StencilIDs.Document)
-            Dim connectorMaster As Visio.Master = stencil.Master(15)
+            Dim connectorMaster As Visio.Master = stencil.Master(ViscoStencil.DocIDs.YobiConnector)
             For i As Integer = 0 To 15
                 ' At most 16 connectors are drawn, one per substitute slot. The loop stops at the
                 ' first index past the list.
@@ -471,7 +471,7 @@ Friend Class ScorePage
         For scoreBlock As Integer = 0 To 11
             pageSel.DeselectAll()
 
-            Dim scoreCellMaster As Visio.Master = stencil.Master(7)
+            Dim scoreCellMaster As Visio.Master = stencil.Master(ViscoStencil.DocIDs.Masu)
             ' This is the centre of column scoreBlock. Block 0 sits at 59 + 12.5 = 71.5 mm, and
             ' each following block is 25 mm further right.
             Dim baseX As Double = 59 / 25.4 + (cellWidth / 2.0) + (cellWidth * scoreBlock)
@@ -546,16 +546,16 @@ Friend Class ScorePage
             ' InningNum1 therefore carries along the row. For example, block index 1 creates
             ' InningNum2 from "InningNum1!User.Inning+User.InningAdd".
             If scoreBlock = 0 Then
-                inningNumShape = targetPage.Drop(stencil.Master(5), baseX, baseY)
+                inningNumShape = targetPage.Drop(stencil.Master(ViscoStencil.DocIDs.StartInningNum), baseX, baseY)
                 inningNumShape.Name = "InningNum1"
             Else
-                inningNumShape = targetPage.Drop(stencil.Master(6), baseX, baseY)
+                inningNumShape = targetPage.Drop(stencil.Master(ViscoStencil.DocIDs.InningNum), baseX, baseY)
                 inningNumShape.Name = "InningNum" & (scoreBlock + 1).ToString
                 cell = New UserDefinedCells(inningNumShape)
                 cell.Row("Inning").SetValue("InningNum" & scoreBlock & "!User.Inning+User.InningAdd", False)
             End If
 
-            Dim mainTotalShape As Visio.Shape = targetPage.Drop(stencil.Master(1), baseX, 41 / 25.4)
+            Dim mainTotalShape As Visio.Shape = targetPage.Drop(stencil.Master(ViscoStencil.DocIDs.InningTotal), baseX, 41 / 25.4)
             mainTotalShape.Name = "InningTotal" & (scoreBlock + 1).ToString
         Next
 
@@ -567,7 +567,7 @@ Friend Class ScorePage
             ' mm, in line with the score cells.
             posY = 62 / 25.4 + (cellHeight * (10 - orderNum))
 
-            Dim OrderShape As Visio.Shape = targetPage.Drop(stencil.Master(2), 38 / 25.4, posY)
+            Dim OrderShape As Visio.Shape = targetPage.Drop(stencil.Master(ViscoStencil.DocIDs.OrderInfo), 38 / 25.4, posY)
             OrderShape.Name = "Order" & orderNum.ToString
 
             For playerNum As Integer = 0 To 4
@@ -576,13 +576,13 @@ Friend Class ScorePage
                 posY = (54 + (4 - playerNum) * 4) / 25.4 + (cellHeight * (10 - orderNum))
 
                 '守備見出し（神の手）
-                Dim FieldTotalShape As Visio.Shape = targetPage.Drop(stencil.Master(3), 11 / 25.4, posY)
+                Dim FieldTotalShape As Visio.Shape = targetPage.Drop(stencil.Master(ViscoStencil.DocIDs.DefenseTotal), 11 / 25.4, posY)
                 ' This uses the same playerNum * 10 + orderNum numbering as setOrderInfoSub,
                 ' giving 1 to 50.
                 FieldTotalShape.Name = "DefenseTotal" & (playerNum * 10 + orderNum).ToString
 
                 '攻撃見出し（戦力）
-                Dim BattingTotalShape As Visio.Shape = targetPage.Drop(stencil.Master(4), 387 / 25.4, posY)
+                Dim BattingTotalShape As Visio.Shape = targetPage.Drop(stencil.Master(ViscoStencil.DocIDs.BattingTotal), 387 / 25.4, posY)
                 BattingTotalShape.Name = "AttackTotal" & (playerNum * 10 + orderNum).ToString
             Next
 
@@ -596,19 +596,19 @@ Friend Class ScorePage
             For playerNum As Integer = 0 To 3
                 '守備見出し（神の手）
                 posY = (27 - (4 * playerNum)) / 25.4
-                Dim FieldTotalShape As Visio.Shape = targetPage.Drop(stencil.Master(3), (11 + 103 * orderNum) / 25.4, posY)
+                Dim FieldTotalShape As Visio.Shape = targetPage.Drop(stencil.Master(ViscoStencil.DocIDs.DefenseTotal), (11 + 103 * orderNum) / 25.4, posY)
                 ' playerNum + orderNum * 4 + 1 runs 1 to 16, down each column and then across.
                 ' With "00" this gives the suffixes 101 to 116 that setYobiOrder looks up.
                 FieldTotalShape.Name = "RDefenseTotal1" & (playerNum + (orderNum * 4) + 1).ToString("00")
                 yobiLayer.Add(FieldTotalShape, 1)
 
                 '守備打順シェイプ
-                Dim OrderShape As Visio.Shape = targetPage.Drop(stencil.Master(14), (33.65 + 103 * orderNum) / 25.4, posY)
+                Dim OrderShape As Visio.Shape = targetPage.Drop(stencil.Master(ViscoStencil.DocIDs.YobiPlayer), (33.65 + 103 * orderNum) / 25.4, posY)
                 OrderShape.Name = "ROrderInfo1" & (playerNum + (orderNum * 4) + 1).ToString("00")
                 yobiLayer.Add(OrderShape, 1)
 
                 '攻撃見出し（戦力）
-                Dim BattingTotalShape As Visio.Shape = targetPage.Drop(stencil.Master(4), (78.3 + 103 * orderNum) / 25.4, posY)
+                Dim BattingTotalShape As Visio.Shape = targetPage.Drop(stencil.Master(ViscoStencil.DocIDs.BattingTotal), (78.3 + 103 * orderNum) / 25.4, posY)
                 BattingTotalShape.Name = "RAttackTotal1" & (playerNum + (orderNum * 4) + 1).ToString("00")
                 yobiLayer.Add(BattingTotalShape, 1)
             Next
@@ -619,7 +619,7 @@ Friend Class ScorePage
         Dim totalSetter As New SetManyValues(1 * 21)
         Dim total As Visio.Shape
 
-        total = targetPage.Drop(stencil.Master(3), 11 / 25.4, 41 / 25.4)
+        total = targetPage.Drop(stencil.Master(ViscoStencil.DocIDs.DefenseTotal), 11 / 25.4, 41 / 25.4)
         total.Name = "DefenseTotal"
         totalSetter.SetSRC(total.ID, Visio.VisSectionIndices.visSectionObject, Visio.VisRowIndices.visRowXFormOut, Visio.VisCellIndices.visXFormHeight, "22 mm")
         ' Each sum names all 50 main slots and all 16 substitute slots. Adding, removing or
@@ -630,7 +630,7 @@ Friend Class ScorePage
         totalSetter.SetSRC(total.ID, Visio.VisSectionIndices.visSectionProp, Visio.VisRowIndices.visRowXForm1D, Visio.VisCellIndices.visXFormWidth, """合計""")
 
         ' 38.7 cm equals 387 mm, the same x as the per-player batting totals.
-        total = targetPage.Drop(stencil.Master(4), 38.7 / 2.54, 41 / 25.4)
+        total = targetPage.Drop(stencil.Master(ViscoStencil.DocIDs.BattingTotal), 38.7 / 2.54, 41 / 25.4)
         total.Name = "AttackTotal"
         totalSetter.SetSRC(total.ID, Visio.VisSectionIndices.visSectionObject, Visio.VisRowIndices.visRowXFormOut, Visio.VisCellIndices.visXFormHeight, "22 mm")
         totalSetter.SetCustProp(total.ID, 0, "AttackTotal1!Prop.Dasekisuu+AttackTotal2!Prop.Dasekisuu+AttackTotal3!Prop.Dasekisuu+AttackTotal4!Prop.Dasekisuu+AttackTotal5!Prop.Dasekisuu+AttackTotal6!Prop.Dasekisuu+AttackTotal7!Prop.Dasekisuu+AttackTotal8!Prop.Dasekisuu+AttackTotal9!Prop.Dasekisuu+AttackTotal10!Prop.Dasekisuu+AttackTotal11!Prop.Dasekisuu+AttackTotal12!Prop.Dasekisuu+AttackTotal13!Prop.Dasekisuu+AttackTotal14!Prop.Dasekisuu+AttackTotal15!Prop.Dasekisuu+AttackTotal16!Prop.Dasekisuu+AttackTotal17!Prop.Dasekisuu+AttackTotal18!Prop.Dasekisuu+AttackTotal19!Prop.Dasekisuu+AttackTotal20!Prop.Dasekisuu+AttackTotal21!Prop.Dasekisuu+AttackTotal22!Prop.Dasekisuu+AttackTotal23!Prop.Dasekisuu+AttackTotal24!Prop.Dasekisuu+AttackTotal25!Prop.Dasekisuu+AttackTotal26!Prop.Dasekisuu+AttackTotal27!Prop.Dasekisuu+AttackTotal28!Prop.Dasekisuu+AttackTotal29!Prop.Dasekisuu+AttackTotal30!Prop.Dasekisuu+AttackTotal31!Prop.Dasekisuu+AttackTotal32!Prop.Dasekisuu+AttackTotal33!Prop.Dasekisuu+AttackTotal34!Prop.Dasekisuu+AttackTotal35!Prop.Dasekisuu+AttackTotal36!Prop.Dasekisuu+AttackTotal37!Prop.Dasekisuu+AttackTotal38!Prop.Dasekisuu+AttackTotal39!Prop.Dasekisuu+AttackTotal40!Prop.Dasekisuu+AttackTotal41!Prop.Dasekisuu+AttackTotal42!Prop.Dasekisuu+AttackTotal43!Prop.Dasekisuu+AttackTotal44!Prop.Dasekisuu+AttackTotal45!Prop.Dasekisuu+AttackTotal46!Prop.Dasekisuu+AttackTotal47!Prop.Dasekisuu+AttackTotal48!Prop.Dasekisuu+AttackTotal49!Prop.Dasekisuu+AttackTotal50!Prop.Dasekisuu+RAttackTotal101!Prop.Dasekisuu+RAttackTotal102!Prop.Dasekisuu+RAttackTotal103!Prop.Dasekisuu+RAttackTotal104!Prop.Dasekisuu+RAttackTotal105!Prop.Dasekisuu+RAttackTotal106!Prop.Dasekisuu+RAttackTotal107!Prop.Dasekisuu+RAttackTotal108!Prop.Dasekisuu+RAttackTotal109!Prop.Dasekisuu+RAttackTotal110!Prop.Dasekisuu+RAttackTotal111!Prop.Dasekisuu+RAttackTotal112!Prop.Dasekisuu+RAttackTotal113!Prop.Dasekisuu+RAttackTotal114!Prop.Dasekisuu+RAttackTotal115!Prop.Dasekisuu+RAttackTotal116!Prop.Dasekisuu")
@@ -650,7 +650,7 @@ Friend Class ScorePage
         totalSetter.SetSRC(total.ID, Visio.VisSectionIndices.visSectionProp, Visio.VisRowIndices.visRowLock, Visio.VisCellIndices.visXFormWidth, """合計""")
         totalSetter.SetResults(targetPage)
 
-        Dim team As Visio.Shape = targetPage.Drop(stencil.Master(13), 43.5 / 25.4, 256.75 / 25.4)
+        Dim team As Visio.Shape = targetPage.Drop(stencil.Master(ViscoStencil.DocIDs.TeamName), 43.5 / 25.4, 256.75 / 25.4)
         team.Name = "Team"
         ' The team name is copied from the page this object wraps, not from the new page.
         team.Text = MyPage.Shapes.Item("Team").Text

@@ -77,7 +77,7 @@ Friend Class SettingForm
     ''' </summary>
     Private Function checkInput() As Boolean
         'タッチアウトマーク
-        If txtTouchOutMark.Text.IndexOf(Chr(34)) > -1 Then
+        If txtTouchOutMark.Text.IndexOf(Constants.DoubleQuotationChar) > -1 Then
             MessageBox.Show(
                 "「タッチアウト記号」に二重引用符(" & Chr(34) & ")が含まれています。" & vbNewLine &
                 "二重引用符を含む文字列は設定出来ません。",
@@ -86,7 +86,7 @@ Friend Class SettingForm
             Return False
         End If
         '封殺マーク
-        If txtForceOutMark.Text.IndexOf(Chr(34)) > -1 Then
+        If txtForceOutMark.Text.IndexOf(Constants.DoubleQuotationChar) > -1 Then
             MessageBox.Show(
                 "「封殺記号」に二重引用符(" & Chr(34) & ")が含まれています。" & vbNewLine &
                 "二重引用符を含む文字列は設定出来ません。",

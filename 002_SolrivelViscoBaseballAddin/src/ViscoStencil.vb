@@ -185,7 +185,7 @@ Friend Class ViscoStencil
             End If
         Catch
             Try
-                stencil = MyApp.Documents.OpenEx(st, 4)
+                stencil = MyApp.Documents.OpenEx(st, visio.VisOpenSaveArgs.visOpenDocked)
             Catch
                 ' Returns Nothing when the file cannot be opened, so later Master calls fail
                 ' and show their own message.

@@ -1189,19 +1189,19 @@ Namespace Solrivel.VisioLib
                 Dim flags As Short
 
                 If setFormulas Then
-                    flags += 1
+                    flags += Visio.VisGetSetArgs.visSetFormulas
                 End If
 
                 If setBlastGuards Then
-                    flags += 2
+                    flags += Visio.VisGetSetArgs.visSetBlastGuards
                 End If
 
                 If setTestCircular Then
-                    flags += 4
+                    flags += Visio.VisGetSetArgs.visSetTestCircular
                 End If
 
                 If setUniversalSyntax Then
-                    flags += 8
+                    flags += Visio.VisGetSetArgs.visSetUniversalSyntax
                 End If
 
                 mShape.SetResults(mSetSRCStream.ToArray(), _
