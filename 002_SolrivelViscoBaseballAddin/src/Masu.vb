@@ -666,7 +666,7 @@ Partial Class Masu
         If prm.IsFair = False Then t1 = "f"
         ' Flow codes 10 to 13 print as the two-fielder pairs below. Any other code prints as its
         ' number.
-        Select Case CInt(prm.Flow(0))
+        Select Case prm.Flow(0)
             Case 10
                 t1 += "56"
             Case 11
@@ -726,14 +726,14 @@ Partial Class Masu
         cells.Row("Text1").SetValue(t1, True)
         cells.Row("Text2").SetValue(t2, True)
         cells.Row("Text3").SetValue(t3, True)
-        cells.Row("TextFC").SetValue(CBool(prm.Result = KakeenResult.Yasen).ToString, True)
+        cells.Row("TextFC").SetValue((prm.Result = KakeenResult.Yasen).ToString, True)
         Dim objTO As UserDefinedCell = cells.Row("TO")
 
         If IsNothing(objTO) = False Then
-            If CBool(G_Settings.TouchOut) = True And CBool(prm.OutType = OutType.TouchOut) Then
+            If G_Settings.TouchOut = True And prm.OutType = OutType.TouchOut Then
                 objTO.SetValue(G_Settings.TouchOutMark, True)
             End If
-            If CBool(G_Settings.ForceOut) = True And CBool(prm.OutType = OutType.ForceOut) Then
+            If G_Settings.ForceOut = True And prm.OutType = OutType.ForceOut Then
                 objTO.SetValue(G_Settings.ForceOutMark, True)
             End If
         End If

@@ -152,8 +152,8 @@ Partial Friend Class PlayerForm
             btnChange(i).Size = New Size(CInt(30 * wkWidth), CInt(30 * wkHeight))
             ' Five controls per row, so tab order runs row by row. Row 9 takes 45 to 49, ahead of
             ' the list buttons at 50 to 55.
-            btnChange(i).TabIndex = CInt(i * 5)
-            btnChange(i).Tag = CInt(i)
+            btnChange(i).TabIndex = i * 5
+            btnChange(i).Tag = i
             btnChange(i).Text = "代"
             lblOrder(i) = New Label
             lblOrder(i).BackColor = SystemColors.Control
@@ -161,8 +161,8 @@ Partial Friend Class PlayerForm
             lblOrder(i).ForeColor = SystemColors.ControlText
             lblOrder(i).Location = New Point(CInt(38 * wkWidth), CInt((60 + i * 30) * wkHeight))
             lblOrder(i).Size = New Size(CInt(60 * wkWidth), CInt(30 * wkHeight))
-            lblOrder(i).TabIndex = CInt(i * 5 + 1)
-            lblOrder(i).Tag = CInt(i)
+            lblOrder(i).TabIndex = i * 5 + 1
+            lblOrder(i).Tag = i
             lblOrder(i).Text = ""
             lblOrder(i).TextAlign = ContentAlignment.MiddleCenter
             txtNumber(i) = New TextBox
@@ -172,8 +172,8 @@ Partial Friend Class PlayerForm
             txtNumber(i).ImeMode = System.Windows.Forms.ImeMode.Disable
             txtNumber(i).Location = New Point(CInt(100 * wkWidth), CInt((60 + i * 30) * wkHeight))
             txtNumber(i).Size = New Size(CInt(80 * wkWidth), CInt(30 * wkHeight))
-            txtNumber(i).TabIndex = CInt(i * 5 + 2)
-            txtNumber(i).Tag = CInt(i)
+            txtNumber(i).TabIndex = i * 5 + 2
+            txtNumber(i).Tag = i
             txtNumber(i).Text = ""
             txtPlayer(i) = New TextBox
             txtPlayer(i).BackColor = SystemColors.Window
@@ -181,8 +181,8 @@ Partial Friend Class PlayerForm
             txtPlayer(i).ImeMode = System.Windows.Forms.ImeMode.[On]
             txtPlayer(i).Location = New Point(CInt(184 * wkWidth), CInt((60 + i * 30) * wkHeight))
             txtPlayer(i).Size = New Size(CInt(200 * wkWidth), CInt(30 * wkHeight))
-            txtPlayer(i).TabIndex = CInt(i * 5 + 3)
-            txtPlayer(i).Tag = CInt(i)
+            txtPlayer(i).TabIndex = i * 5 + 3
+            txtPlayer(i).Tag = i
             txtPlayer(i).Text = ""
             cboPosition(i) = New ComboBox
             cboPosition(i).BackColor = SystemColors.Window
@@ -192,8 +192,8 @@ Partial Friend Class PlayerForm
             ' Eleven items show the full list without scrolling.
             cboPosition(i).MaxDropDownItems = 11
             cboPosition(i).Size = New Size(CInt(210 * wkWidth), CInt(30 * wkHeight))
-            cboPosition(i).TabIndex = CInt(i * 5 + 4)
-            cboPosition(i).Tag = CInt(i)
+            cboPosition(i).TabIndex = i * 5 + 4
+            cboPosition(i).Tag = i
             If chkDH.Checked = False Then
                 cboPosition(i).Items.RemoveAt(10)
             End If

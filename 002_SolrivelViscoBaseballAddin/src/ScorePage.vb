@@ -266,9 +266,9 @@ Friend Class ScorePage
 
             Dim invisibleScores() As String = Global.Solrivel.Visco.BaseballAddin.InningTotal.getInvisibleScoreArray(scoreShape)
             Dim num As Integer
-            For i As Integer = 0 To CInt(inningNum - MaxInning - 1)
+            For i As Integer = 0 To inningNum - MaxInning - 1
                 ' Missing or non-numeric entries count as zero instead of failing.
-                If invisibleScores.Length > i AndAlso Integer.TryParse(invisibleScores(CInt(i)), num) Then
+                If invisibleScores.Length > i AndAlso Integer.TryParse(invisibleScores(i), num) Then
                     tokuten += num
                 End If
             Next
