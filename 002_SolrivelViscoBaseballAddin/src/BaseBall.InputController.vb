@@ -415,7 +415,7 @@ Friend Class InputController
                             advrec.AdvNum = frm.AdvNumOfRunners(i)
                             advrec.Continue = False
                             advrec.RelatedBatter = record.BattingOrder
-                            ' Only a Choice_Hit result marks these advances as not earning RBIs.
+                            ' Only a KakeenResult.Yasen result marks these advances as not earning RBIs.
                             advrec.NotRBIs = (record.Result = KakeenResult.Yasen)
                             result.Add(advrec)
                         Next

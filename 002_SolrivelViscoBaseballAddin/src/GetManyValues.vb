@@ -4,7 +4,7 @@ Imports Solrivel.Visco.BaseballAddin.Solrivel.VisioLib
 Imports Microsoft.Office.Interop.Visio
 
 ''' <summary>
-''' 0.0: GetMany()の結果返却に使用するヘルパークラス
+''' 0.0: Page.GetResultsの結果返却に使用するヘルパークラス
 ''' </summary>
 ''' <remarks>
 ''' </remarks>

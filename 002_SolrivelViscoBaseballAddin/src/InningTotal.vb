@@ -57,7 +57,7 @@ Friend Class InningTotal
     Public Sub AddDeadBall()
         addValue(2)
     End Sub
-    ''' <summary>三振数を加算する</summary>
+    ''' <summary>失策数を加算する</summary>
     Public Sub AddSissaku()
         addValue(3)
     End Sub

@@ -66,7 +66,7 @@ Friend Class KakeenForm
             End Select
             p.ReturnFlow.AddRange(MyReturnFlow)
             If MyResult = KakeenResult.Honruida Then
-                ' A home run picked in this dialog is always stored as SiteiHomeRun.
+                ' A home run picked in this dialog is always stored as KakeenResult.Honruida_ExtraAdv.
                 p.Result = KakeenResult.Honruida_ExtraAdv
             Else
                 p.Result = MyResult

@@ -14,7 +14,6 @@ Imports Microsoft.Office.Interop.Visio
 ''' <c>SID/Solrivel.Visco.ViscoAddin.Something/Color=#FF0000/Offset=5</c>
 ''' </example>
 ''' </remarks>
-''' <seealso cref="ScheduleEventContext"/>
 Friend Class MarkerEventContext
     ''' <summary>
     ''' StringDictionary stores keys in lowercase, so "SID" in a context string matches KEY_SID.

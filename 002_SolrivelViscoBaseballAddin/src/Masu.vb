@@ -897,7 +897,7 @@ Partial Class Masu
                     End If
                 Next
                 Dim visText = DrawScoreMark(ViscoStencil.MarkIDs.BlueLine, DrawingPosition.Change)    'この場ではマスシェイプの作成に留める
-                ' Runner 1..3 maps onto PinchRunner1..3, so Runner must be at least 1 here.
+                ' Runner 1..3 maps onto DrawingPosition.RunnerCircle1..3, so Runner must be at least 1 here.
                 Dim visShape = DrawScoreMark(ViscoStencil.MarkIDs.PinchRunner, CType(Me.Runner - 1 + DrawingPosition.RunnerCircle1, DrawingPosition))             '凡退塁0起算 /１塁起算に変換
                 visShape.Text = objPR.Name
                 setControlHandle_ForPR(Me.Shape, visShape)

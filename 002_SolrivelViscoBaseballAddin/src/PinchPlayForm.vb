@@ -49,7 +49,7 @@ Partial Friend Class PinchPlayForm
                 If flow(index) = FieldPlayer.NONE Then       '未終了
                     Exit For
                 ElseIf flow(index) = FieldPlayer.PinchRunner Then   'ダミーネクスト、代走
-                    ' A pinch-runner terminator is reported as NotEndPreviousPlay, so callers see
+                    ' A pinch-runner terminator is reported as FieldPlayer.NONE, so callers see
                     ' one kind of chain end.
                     flow(index) = FieldPlayer.NONE
                     Exit For

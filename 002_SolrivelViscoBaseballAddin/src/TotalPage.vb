@@ -321,7 +321,7 @@ Friend Class TotalPage
         Dim TeamSide() As String = {"F", "L"}
         Dim currentTeamID As Integer = CurrentTeam
 
-        'ReturnResultコマンドの集合
+        'Page.GetResultsコマンドの集合
         Dim cmds As New GetManyValues(2828)
 
 

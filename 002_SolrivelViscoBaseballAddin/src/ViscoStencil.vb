@@ -341,7 +341,7 @@ Friend Class ViscoStencil
                 Return PlayRecordType.Foul
             Case BallIDs.FoulAttack
                 Return PlayRecordType.FoulAttack
-            ' Interfere maps to StrikeLookingInterfere, not to a type of the same name.
+            ' Interfere maps to PlayRecordType.Interfere, the type of the same name.
             Case BallIDs.Interfere
                 Return PlayRecordType.Interfere
             Case BallIDs.MissOrder
