@@ -14,7 +14,7 @@ Public Class TextTransform
     Public Sub New(ByRef visShape As Shape)
         ' The zero flag lets an inherited row count as existing, so a row that comes from a
         ' master is not added a second time on this shape.
-        If Not visShape.RowExists(VisSectionIndices.visSectionObject, VisRowIndices.visRowTextXForm, 0) Then _
+        If Not visShape.RowExists(VisSectionIndices.visSectionObject, VisRowIndices.visRowTextXForm, VisExistsFlags.visExistsAnywhere) Then _
             visShape.AddRow(VisSectionIndices.visSectionObject, VisRowIndices.visRowTextXForm, VisRowTags.visTagDefault)
 
         ' The row is looked up once here, and every getter and setter acts on this shape only.

@@ -12,7 +12,7 @@ Public Class Character
     ''' and writes the first formatting run for the life of this object.
     ''' </summary>
     Public Sub New(ByRef visShape As Shape)
-        MyVisioRow = visShape.Section(visSectionCharacter).Row(0)
+        MyVisioRow = visShape.Section(visSectionCharacter).Row(VisRowIndices.visRowFirst)
     End Sub
 #Region "CharRow Cells"
 #Region "Cell Ace: Font"

@@ -20,7 +20,7 @@ Public Class ConnectionPoint
     End Sub
 
     Public Function GetXResult() As Double
-        Return CDbl(GetCellResult(MyVisioRow.Cell(Visio.VisCellIndices.visX)))
+        Return CDbl(GetCellResult(MyVisioRow.Cell(Visio.VisCellIndices.visCnnctX)))
     End Function
 
     ''' <summary>
@@ -28,50 +28,50 @@ Public Class ConnectionPoint
     ''' have no such overload.
     ''' </summary>
     Public Function GetXResult(ByVal unitCode As Visio.VisUnitCodes) As Double
-        Return CDbl(GetCellResult(MyVisioRow.Cell(Visio.VisCellIndices.visX), unitCode))
+        Return CDbl(GetCellResult(MyVisioRow.Cell(Visio.VisCellIndices.visCnnctX), unitCode))
     End Function
 
     Public Function GetXFormula() As String
-        Return GetCellFormula(MyVisioRow.Cell(Visio.VisCellIndices.visX))
+        Return GetCellFormula(MyVisioRow.Cell(Visio.VisCellIndices.visCnnctX))
     End Function
 
     ''' <summary>
     ''' A Double argument stores a fixed result; the String overloads store a formula instead.
     ''' </summary>
     Public Sub SetX(ByVal value As Double)
-        SetCellResult(MyVisioRow.Cell(Visio.VisCellIndices.visX), value)
+        SetCellResult(MyVisioRow.Cell(Visio.VisCellIndices.visCnnctX), value)
     End Sub
 
     Public Sub SetX(ByVal value As Double, ByVal unitCode As Visio.VisUnitCodes)
-        SetCellResult(MyVisioRow.Cell(Visio.VisCellIndices.visX), value, unitCode)
+        SetCellResult(MyVisioRow.Cell(Visio.VisCellIndices.visCnnctX), value, unitCode)
     End Sub
 
     Public Sub SetX(ByVal value As String)
-        SetCellFormula(MyVisioRow.Cell(Visio.VisCellIndices.visX), value)
+        SetCellFormula(MyVisioRow.Cell(Visio.VisCellIndices.visCnnctX), value)
     End Sub
 
     Public Function GetYResult() As Double
-        Return CDbl(GetCellResult(MyVisioRow.Cell(Visio.VisCellIndices.visY)))
+        Return CDbl(GetCellResult(MyVisioRow.Cell(Visio.VisCellIndices.visCnnctY)))
     End Function
 
     Public Function GetYResult(ByVal unitCode As Visio.VisUnitCodes) As Double
-        Return CDbl(GetCellResult(MyVisioRow.Cell(Visio.VisCellIndices.visY), unitCode))
+        Return CDbl(GetCellResult(MyVisioRow.Cell(Visio.VisCellIndices.visCnnctY), unitCode))
     End Function
 
     Public Function GetYFormula() As String
-        Return GetCellFormula(MyVisioRow.Cell(Visio.VisCellIndices.visY))
+        Return GetCellFormula(MyVisioRow.Cell(Visio.VisCellIndices.visCnnctY))
     End Function
 
     Public Sub SetY(ByVal value As Double)
-        SetCellResult(MyVisioRow.Cell(Visio.VisCellIndices.visY), value)
+        SetCellResult(MyVisioRow.Cell(Visio.VisCellIndices.visCnnctY), value)
     End Sub
 
     Public Sub SetY(ByVal value As Double, ByVal unitCode As Visio.VisUnitCodes)
-        SetCellResult(MyVisioRow.Cell(Visio.VisCellIndices.visY), value, unitCode)
+        SetCellResult(MyVisioRow.Cell(Visio.VisCellIndices.visCnnctY), value, unitCode)
     End Sub
 
     Public Sub SetY(ByVal value As String)
-        SetCellFormula(MyVisioRow.Cell(Visio.VisCellIndices.visY), value)
+        SetCellFormula(MyVisioRow.Cell(Visio.VisCellIndices.visCnnctY), value)
     End Sub
 
     Public Function GetDirXResult() As Double

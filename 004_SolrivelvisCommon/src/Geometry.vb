@@ -14,11 +14,11 @@ Public Class Geometries
 
     Default Public ReadOnly Property Item(ByVal index As Short) As Geometry
         Get
-            ' An out-of-range index returns Nothing instead of throwing. The section number is 10
-            ' plus the index, so index 2 asks for section 12. AddItem and DeleteItem add the index
-            ' to visSectionFirstComponent instead.
+            ' An out-of-range index returns Nothing instead of throwing. The section number is
+            ' visSectionFirstComponent plus the index, as in AddItem and DeleteItem, so index 2 asks
+            ' for section 12.
             If (index >= 0) And (index <= MyVisioShape.GeometryCount - 1) Then
-                Return New Geometry(MyVisioShape.Section(CType(10 + index, Short)))
+                Return New Geometry(MyVisioShape.Section(CType(CShort(Visio.VisSectionIndices.visSectionFirstComponent) + index, Short)))
             Else
                 Return Nothing
             End If

@@ -326,7 +326,7 @@ Public Class MenuUtils
     ''' <summary>
     ''' カスタムメニューの終了処理
     ''' </summary>
-    Public Sub EndCreateCustomMenu(Optional ByVal MenuSetKind As Integer = 1)
+    Public Sub EndCreateCustomMenu(Optional ByVal MenuSetKind As Integer = eMenuSetKind.Document)
         Dim i As Integer
 
         ' Undoes the disabling left by the caption lookups, so every top menu is usable again.

@@ -32,10 +32,7 @@ Public Class OneDEndPoints
     Public Function GetBeginXResult() As Double
         Dim myCell As Visio.Cell
 
-        ' The XForm index constants are used here only as column positions in the 1-D row. PinX is
-        ' position 0, which in this row is BeginX; PinY, Width and Height likewise stand for
-        ' BeginY, EndX and EndY.
-        myCell = MyVisioRow.Cell(Visio.VisCellIndices.visXFormPinX)
+        myCell = MyVisioRow.Cell(Visio.VisCellIndices.vis1DBeginX)
 
         ' Without a unit code, GetCellResult decides the unit of the number. Pass a unit code when
         ' the caller needs a fixed unit.
@@ -50,7 +47,7 @@ Public Class OneDEndPoints
     Public Function GetBeginXResult(ByVal unitCode As VisUnitCodes) As Double
         Dim myCell As Visio.Cell
 
-        myCell = MyVisioRow.Cell(Visio.VisCellIndices.visXFormPinX)
+        myCell = MyVisioRow.Cell(Visio.VisCellIndices.vis1DBeginX)
 
         ' The result is converted to the given unit. A begin point one inch from the origin reads
         ' as 25.4 with visMillimeters.
@@ -65,7 +62,7 @@ Public Class OneDEndPoints
     Public Shadows Function GetBeginXFormula() As String
         Dim myCell As Visio.Cell
 
-        myCell = MyVisioRow.Cell(Visio.VisCellIndices.visXFormPinX)
+        myCell = MyVisioRow.Cell(Visio.VisCellIndices.vis1DBeginX)
 
         ' Returns the formula text rather than the evaluated number, so a point driven by a
         ' reference reads as that expression.
@@ -80,7 +77,7 @@ Public Class OneDEndPoints
     Public Overloads Sub SetBeginX(ByVal value As Double)
         Dim myCell As Visio.Cell
 
-        myCell = MyVisioRow.Cell(Visio.VisCellIndices.visXFormPinX)
+        myCell = MyVisioRow.Cell(Visio.VisCellIndices.vis1DBeginX)
 
         ' Moves only the begin point while the end point stays put, so the line changes length and
         ' angle.
@@ -95,7 +92,7 @@ Public Class OneDEndPoints
     Public Overloads Sub SetBeginX(ByVal value As Double, ByVal unitCode As VisUnitCodes)
         Dim myCell As Visio.Cell
 
-        myCell = MyVisioRow.Cell(Visio.VisCellIndices.visXFormPinX)
+        myCell = MyVisioRow.Cell(Visio.VisCellIndices.vis1DBeginX)
 
         SetCellResult(myCell, value, unitCode)
     End Sub
@@ -108,7 +105,7 @@ Public Class OneDEndPoints
     Public Overloads Sub SetBeginX(ByVal value As String)
         Dim myCell As Visio.Cell
 
-        myCell = MyVisioRow.Cell(Visio.VisCellIndices.visXFormPinX)
+        myCell = MyVisioRow.Cell(Visio.VisCellIndices.vis1DBeginX)
 
         ' The string is parsed as a formula, not shown as text. A reference expression makes the
         ' point follow the referenced cell.
@@ -124,7 +121,7 @@ Public Class OneDEndPoints
         Dim myCell As Visio.Cell
 
         ' Position 1 of the 1-D row, which is BeginY.
-        myCell = MyVisioRow.Cell(Visio.VisCellIndices.visXFormPinY)
+        myCell = MyVisioRow.Cell(Visio.VisCellIndices.vis1DBeginY)
 
         GetBeginYResult = GetCellResult(myCell)
     End Function
@@ -137,7 +134,7 @@ Public Class OneDEndPoints
     Public Function GetBeginYResult(ByVal unitCode As VisUnitCodes) As Double
         Dim myCell As Visio.Cell
 
-        myCell = MyVisioRow.Cell(Visio.VisCellIndices.visXFormPinY)
+        myCell = MyVisioRow.Cell(Visio.VisCellIndices.vis1DBeginY)
 
         GetBeginYResult = GetCellResult(myCell, unitCode)
     End Function
@@ -150,7 +147,7 @@ Public Class OneDEndPoints
     Public Shadows Function GetBeginYFormula() As String
         Dim myCell As Visio.Cell
 
-        myCell = MyVisioRow.Cell(Visio.VisCellIndices.visXFormPinY)
+        myCell = MyVisioRow.Cell(Visio.VisCellIndices.vis1DBeginY)
 
         GetBeginYFormula = GetCellFormula(myCell)
     End Function
@@ -163,7 +160,7 @@ Public Class OneDEndPoints
     Public Overloads Sub SetBeginY(ByVal value As Double)
         Dim myCell As Visio.Cell
 
-        myCell = MyVisioRow.Cell(Visio.VisCellIndices.visXFormPinY)
+        myCell = MyVisioRow.Cell(Visio.VisCellIndices.vis1DBeginY)
 
         SetCellResult(myCell, value)
     End Sub
@@ -176,7 +173,7 @@ Public Class OneDEndPoints
     Public Overloads Sub SetBeginY(ByVal value As Double, ByVal unitCode As VisUnitCodes)
         Dim myCell As Visio.Cell
 
-        myCell = MyVisioRow.Cell(Visio.VisCellIndices.visXFormPinY)
+        myCell = MyVisioRow.Cell(Visio.VisCellIndices.vis1DBeginY)
 
         SetCellResult(myCell, value, unitCode)
     End Sub
@@ -189,7 +186,7 @@ Public Class OneDEndPoints
     Public Overloads Sub SetBeginY(ByVal value As String)
         Dim myCell As Visio.Cell
 
-        myCell = MyVisioRow.Cell(Visio.VisCellIndices.visXFormPinY)
+        myCell = MyVisioRow.Cell(Visio.VisCellIndices.vis1DBeginY)
 
         SetCellFormula(myCell, value)
     End Sub
@@ -202,9 +199,7 @@ Public Class OneDEndPoints
     Public Function GetEndXResult() As Double
         Dim myCell As Visio.Cell
 
-        ' Width shares position 2 with EndX, so this reads the end point's X coordinate, not a
-        ' length.
-        myCell = MyVisioRow.Cell(Visio.VisCellIndices.visXFormWidth)
+        myCell = MyVisioRow.Cell(Visio.VisCellIndices.vis1DEndX)
 
         GetEndXResult = GetCellResult(myCell)
     End Function
@@ -217,7 +212,7 @@ Public Class OneDEndPoints
     Public Function GetEndXResult(ByVal unitCode As VisUnitCodes) As Double
         Dim myCell As Visio.Cell
 
-        myCell = MyVisioRow.Cell(Visio.VisCellIndices.visXFormWidth)
+        myCell = MyVisioRow.Cell(Visio.VisCellIndices.vis1DEndX)
 
         GetEndXResult = GetCellResult(myCell, unitCode)
     End Function
@@ -230,7 +225,7 @@ Public Class OneDEndPoints
     Public Shadows Function GetEndXFormula() As String
         Dim myCell As Visio.Cell
 
-        myCell = MyVisioRow.Cell(Visio.VisCellIndices.visXFormWidth)
+        myCell = MyVisioRow.Cell(Visio.VisCellIndices.vis1DEndX)
 
         GetEndXFormula = GetCellFormula(myCell)
     End Function
@@ -243,7 +238,7 @@ Public Class OneDEndPoints
     Public Overloads Sub SetEndX(ByVal value As Double)
         Dim myCell As Visio.Cell
 
-        myCell = MyVisioRow.Cell(Visio.VisCellIndices.visXFormWidth)
+        myCell = MyVisioRow.Cell(Visio.VisCellIndices.vis1DEndX)
 
         ' Moves only the end point while the begin point stays put.
         SetCellResult(myCell, value)
@@ -257,7 +252,7 @@ Public Class OneDEndPoints
     Public Overloads Sub SetEndX(ByVal value As Double, ByVal unitCode As VisUnitCodes)
         Dim myCell As Visio.Cell
 
-        myCell = MyVisioRow.Cell(Visio.VisCellIndices.visXFormWidth)
+        myCell = MyVisioRow.Cell(Visio.VisCellIndices.vis1DEndX)
 
         SetCellResult(myCell, value, unitCode)
     End Sub
@@ -270,7 +265,7 @@ Public Class OneDEndPoints
     Public Overloads Sub SetEndX(ByVal value As String)
         Dim myCell As Visio.Cell
 
-        myCell = MyVisioRow.Cell(Visio.VisCellIndices.visXFormWidth)
+        myCell = MyVisioRow.Cell(Visio.VisCellIndices.vis1DEndX)
 
         SetCellFormula(myCell, value)
     End Sub
@@ -283,8 +278,7 @@ Public Class OneDEndPoints
     Public Function GetEndYResult() As Double
         Dim myCell As Visio.Cell
 
-        ' Height shares position 3 with EndY, so the value is the end point's Y coordinate.
-        myCell = MyVisioRow.Cell(Visio.VisCellIndices.visXFormHeight)
+        myCell = MyVisioRow.Cell(Visio.VisCellIndices.vis1DEndY)
 
         GetEndYResult = GetCellResult(myCell)
     End Function
@@ -297,7 +291,7 @@ Public Class OneDEndPoints
     Public Function GetEndYResult(ByVal unitCode As VisUnitCodes) As Double
         Dim myCell As Visio.Cell
 
-        myCell = MyVisioRow.Cell(Visio.VisCellIndices.visXFormHeight)
+        myCell = MyVisioRow.Cell(Visio.VisCellIndices.vis1DEndY)
 
         GetEndYResult = GetCellResult(myCell, unitCode)
     End Function
@@ -310,7 +304,7 @@ Public Class OneDEndPoints
     Public Shadows Function GetEndYFormula() As String
         Dim myCell As Visio.Cell
 
-        myCell = MyVisioRow.Cell(Visio.VisCellIndices.visXFormHeight)
+        myCell = MyVisioRow.Cell(Visio.VisCellIndices.vis1DEndY)
 
         GetEndYFormula = GetCellFormula(myCell)
     End Function
@@ -323,7 +317,7 @@ Public Class OneDEndPoints
     Public Overloads Sub SetEndY(ByVal value As Double)
         Dim myCell As Visio.Cell
 
-        myCell = MyVisioRow.Cell(Visio.VisCellIndices.visXFormHeight)
+        myCell = MyVisioRow.Cell(Visio.VisCellIndices.vis1DEndY)
 
         SetCellResult(myCell, value)
     End Sub
@@ -336,7 +330,7 @@ Public Class OneDEndPoints
     Public Overloads Sub SetEndY(ByVal value As Double, ByVal unitCode As VisUnitCodes)
         Dim myCell As Visio.Cell
 
-        myCell = MyVisioRow.Cell(Visio.VisCellIndices.visXFormHeight)
+        myCell = MyVisioRow.Cell(Visio.VisCellIndices.vis1DEndY)
 
         SetCellResult(myCell, value, unitCode)
     End Sub
@@ -349,7 +343,7 @@ Public Class OneDEndPoints
     Public Overloads Sub SetEndY(ByVal value As String)
         Dim myCell As Visio.Cell
 
-        myCell = MyVisioRow.Cell(Visio.VisCellIndices.visXFormHeight)
+        myCell = MyVisioRow.Cell(Visio.VisCellIndices.vis1DEndY)
 
         SetCellFormula(myCell, value)
     End Sub

@@ -30,11 +30,11 @@ Public Class Scratch
     ''' Without a unit code, no unit is passed to GetCellResult.
     ''' </summary>
     Public Function GetXResult() As Double
-        Return GetCellResult(MyVisioRow.Cell(Visio.VisCellIndices.visX))
+        Return GetCellResult(MyVisioRow.Cell(Visio.VisCellIndices.visScratchX))
     End Function
 
     Public Function GetXResult(ByVal unitCode As Visio.VisUnitCodes) As Double
-        Return GetCellResult(MyVisioRow.Cell(Visio.VisCellIndices.visX), unitCode)
+        Return GetCellResult(MyVisioRow.Cell(Visio.VisCellIndices.visScratchX), unitCode)
     End Function
 
     ''' <summary>
@@ -42,18 +42,18 @@ Public Class Scratch
     ''' </summary>
     Public Function GetXFormula(Optional ByVal valueIsText As Boolean = True) As String
         If valueIsText Then
-            Return GetCellText(MyVisioRow.Cell(Visio.VisCellIndices.visX))
+            Return GetCellText(MyVisioRow.Cell(Visio.VisCellIndices.visScratchX))
         Else
-            Return GetCellFormula(MyVisioRow.Cell(Visio.VisCellIndices.visX))
+            Return GetCellFormula(MyVisioRow.Cell(Visio.VisCellIndices.visScratchX))
         End If
     End Function
 
     Public Sub SetX(ByVal value As Double)
-        SetCellResult(MyVisioRow.Cell(Visio.VisCellIndices.visX), value)
+        SetCellResult(MyVisioRow.Cell(Visio.VisCellIndices.visScratchX), value)
     End Sub
 
     Public Sub SetX(ByVal value As Double, ByVal unitCode As Visio.VisUnitCodes)
-        SetCellResult(MyVisioRow.Cell(Visio.VisCellIndices.visX), value, unitCode)
+        SetCellResult(MyVisioRow.Cell(Visio.VisCellIndices.visScratchX), value, unitCode)
     End Sub
 
     ''' <summary>
@@ -62,9 +62,9 @@ Public Class Scratch
     ''' </summary>
     Public Sub SetX(ByVal value As String, Optional ByVal valueIsText As Boolean = True)
         If valueIsText Then
-            SetCellText(MyVisioRow.Cell(Visio.VisCellIndices.visX), value)
+            SetCellText(MyVisioRow.Cell(Visio.VisCellIndices.visScratchX), value)
         Else
-            SetCellFormula(MyVisioRow.Cell(Visio.VisCellIndices.visX), value)
+            SetCellFormula(MyVisioRow.Cell(Visio.VisCellIndices.visScratchX), value)
         End If
     End Sub
 #End Region
@@ -74,34 +74,34 @@ Public Class Scratch
     ''' Y works exactly as X does, including the text default of the String overloads.
     ''' </summary>
     Public Function GetYResult() As Double
-        Return GetCellResult(MyVisioRow.Cell(Visio.VisCellIndices.visY))
+        Return GetCellResult(MyVisioRow.Cell(Visio.VisCellIndices.visScratchY))
     End Function
 
     Public Function GetYResult(ByVal unitCode As Visio.VisUnitCodes) As Double
-        Return GetCellResult(MyVisioRow.Cell(Visio.VisCellIndices.visY), unitCode)
+        Return GetCellResult(MyVisioRow.Cell(Visio.VisCellIndices.visScratchY), unitCode)
     End Function
 
     Public Function GetYFormula(Optional ByVal valueIsText As Boolean = True) As String
         If valueIsText Then
-            Return GetCellText(MyVisioRow.Cell(Visio.VisCellIndices.visY))
+            Return GetCellText(MyVisioRow.Cell(Visio.VisCellIndices.visScratchY))
         Else
-            Return GetCellFormula(MyVisioRow.Cell(Visio.VisCellIndices.visY))
+            Return GetCellFormula(MyVisioRow.Cell(Visio.VisCellIndices.visScratchY))
         End If
     End Function
 
     Public Sub SetY(ByVal value As Double)
-        SetCellResult(MyVisioRow.Cell(Visio.VisCellIndices.visY), value)
+        SetCellResult(MyVisioRow.Cell(Visio.VisCellIndices.visScratchY), value)
     End Sub
 
     Public Sub SetY(ByVal value As Double, ByVal unitCode As Visio.VisUnitCodes)
-        SetCellResult(MyVisioRow.Cell(Visio.VisCellIndices.visY), value, unitCode)
+        SetCellResult(MyVisioRow.Cell(Visio.VisCellIndices.visScratchY), value, unitCode)
     End Sub
 
     Public Sub SetY(ByVal value As String, Optional ByVal valueIsText As Boolean = True)
         If valueIsText Then
-            SetCellText(MyVisioRow.Cell(Visio.VisCellIndices.visY), value)
+            SetCellText(MyVisioRow.Cell(Visio.VisCellIndices.visScratchY), value)
         Else
-            SetCellFormula(MyVisioRow.Cell(Visio.VisCellIndices.visY), value)
+            SetCellFormula(MyVisioRow.Cell(Visio.VisCellIndices.visScratchY), value)
         End If
     End Sub
 #End Region

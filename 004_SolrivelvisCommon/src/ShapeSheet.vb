@@ -28,7 +28,7 @@ Public Class ShapeSheet
     Public Function OneDEndPoints() As OneDEndPoints
         ' Only shapes that have the 1-D endpoints row get a wrapper. For any other shape the
         ' function ends without a Return and yields Nothing.
-        If MyVisioShape.RowExists(1, Visio.VisRowIndices.visRowXForm1D, False) Then
+        If MyVisioShape.RowExists(Visio.VisSectionIndices.visSectionObject, Visio.VisRowIndices.visRowXForm1D, False) Then
             Return New OneDEndPoints(MyVisioShape)
         End If
     End Function
@@ -104,7 +104,7 @@ Public Class ShapeSheet
     Public Function GroupProperties() As GroupProperties
         ' As with OneDEndPoints, a shape without the group row yields Nothing rather than a
         ' wrapper.
-        If MyVisioShape.RowExists(1, Visio.VisRowIndices.visRowGroup, False) Then
+        If MyVisioShape.RowExists(Visio.VisSectionIndices.visSectionObject, Visio.VisRowIndices.visRowGroup, False) Then
             Return New GroupProperties(MyVisioShape)
         End If
     End Function

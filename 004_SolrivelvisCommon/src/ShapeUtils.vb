@@ -335,7 +335,7 @@ Public Class ShapeUtils
         Try
             ' A missing or empty Controls section falls through with no Return, which yields
             ' False.
-            If MyVisioShape.SectionExists(VisSectionIndices.visSectionControls, 0) Then
+            If MyVisioShape.SectionExists(VisSectionIndices.visSectionControls, VisExistsFlags.visExistsAnywhere) Then
 
                 visSection = MyVisioShape.Section(VisSectionIndices.visSectionControls)
                 If visSection.Count > 0 Then

@@ -16,7 +16,7 @@ Public Class TextFields
     Public Sub New(ByRef visShape As Shape)
         ' A third argument of 0 lets a row inherited from a master count as existing. Only a shape
         ' with no field row at all gets a new field here.
-        If Not visShape.RowExists(VisSectionIndices.visSectionTextField, VisRowIndices.visRowField, 0) Then
+        If Not visShape.RowExists(VisSectionIndices.visSectionTextField, VisRowIndices.visRowField, VisExistsFlags.visExistsAnywhere) Then
             ' Adding a field is what creates the Text Fields row. Without it, the Row lookup below
             ' has no row to return. This also writes into the shape's text, so constructing the
             ' object is not read-only.

@@ -13,7 +13,7 @@ Public Class UserDefinedCells
     Public Sub New(ByRef visShape As Shape)
         ' With 0 as the second argument, a section inherited from the master also counts as
         ' existing, so none is added in that case.
-        If NOT (visShape.SectionExists(VisSectionIndices.visSectionUser, 0)) Then
+        If NOT (visShape.SectionExists(VisSectionIndices.visSectionUser, VisExistsFlags.visExistsAnywhere)) Then
             ' Constructing this object changes the shape: a missing User section is added even
             ' when the caller only reads.
             visShape.AddSection(VisSectionIndices.visSectionUser)
@@ -82,7 +82,7 @@ Public Class UserDefinedCells
     ''' <remarks></remarks>
     Public Function AddRow() As UserDefinedCell
         'Add a new row at the end of the UserDefinedCell subsection
-        Dim rowNumber As Short = MyVisioSection.Shape.AddRow(Visio.VisSectionIndices.visSectionUser, Visio.VisRowIndices.visRowLast, 0)
+        Dim rowNumber As Short = MyVisioSection.Shape.AddRow(Visio.VisSectionIndices.visSectionUser, Visio.VisRowIndices.visRowLast, Visio.VisRowTags.visTagDefault)
         ' visRowLast appends, and the returned number is the new row's index, which is then used
         ' to fetch the row.
         Dim myVisioRow As Visio.Row = MyVisioSection.Row(rowNumber)
