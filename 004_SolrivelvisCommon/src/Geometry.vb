@@ -26,7 +26,7 @@ Public Class Geometries
     End Property
 
     Public Function Count() As Short
-        Return CType(MyVisioShape.GeometryCount, Short)
+        Return MyVisioShape.GeometryCount
     End Function
 
     Public Function AddItem() As Geometry

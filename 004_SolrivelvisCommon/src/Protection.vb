@@ -12,9 +12,9 @@ Public Class Protection
     Private MyVisioRow As Visio.Row
 
     Sub New(ByRef visShape As Visio.Shape)
-        ' Section takes a Short index, hence the CShort on the enum. All lock cells sit in the
-        ' visRowLock row of the object section, so this one row serves every member below.
-        MyVisioRow = visShape.Section(CShort(Visio.VisSectionIndices.visSectionObject)).Row(Visio.VisRowIndices.visRowLock)
+        ' All lock cells sit in the visRowLock row of the object section, so this one row serves
+        ' every member below.
+        MyVisioRow = visShape.Section(Visio.VisSectionIndices.visSectionObject).Row(Visio.VisRowIndices.visRowLock)
     End Sub
 
 #Region " Protection_LockWidth "
