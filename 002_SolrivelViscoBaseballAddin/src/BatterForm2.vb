@@ -245,6 +245,7 @@ Friend Class BatterForm2
         While (activeCnt < frameCnt)
             Application.DoEvents()
         End While
+        ImageAnimator.StopAnimate(image, AddressOf OnFrameChanged)
     End Sub
 
     ''' <summary>フレームごとの処理</summary>
@@ -430,6 +431,8 @@ Friend Class BatterForm2
         g.InterpolationMode = System.Drawing.Drawing2D.InterpolationMode.High
 
         g.DrawImage(img, 0, 0, size, size)
+        g.Dispose()
+        img.Dispose()
 
         button.Image = bmp
     End Sub
@@ -489,7 +492,9 @@ Friend Class BatterForm2
         'リソースのパスを取得
         Dim resPath As String = String.Format("{0}.runner_state_{1}.png", "Solrivel.Visco.BaseballAddin", stateBit)
 
+        Dim oldImage As Image = picRunner.Image
         picRunner.Image = System.Drawing.Image.FromStream(myAssembly.GetManifestResourceStream(resPath))
+        If oldImage IsNot Nothing Then oldImage.Dispose()
 
 
     End Sub
