@@ -385,7 +385,6 @@ Public Class Connect
 
 
                     If Me._stillActivated = False Then
-                        Me._stillActivated = True
                         ''まずイベントセット
                         _visAppEventListener.SetEventListening(CShort(Visio.VisEventCodes.visEvtApp Or Visio.VisEventCodes.visEvtMarker),
                                                                 True)
@@ -400,6 +399,7 @@ Public Class Connect
 
                         '訂正画面クラスの作成
                         Me._inningRevisionController = New InningRevisionFormController(_visApp)
+                        Me._stillActivated = True
                     End If
 
                     'CustomUIを開始
