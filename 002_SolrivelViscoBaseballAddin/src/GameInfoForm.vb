@@ -430,10 +430,12 @@ Friend Class GameInfoForm
                                         ' is filled in parallel by row.
                                         Me.cboFirstTeam.Items.Add(buffer(0))
                                         Me.cboLastTeam.Items.Add(buffer(0))
-                                        ' A row without a second column adds no manager, which
-                                        ' shifts the index pairing for every team after it.
+                                        ' A row without a second column adds an empty manager, which
+                                        ' keeps the index pairing for every team after it.
                                         If buffer.Length > 1 Then
                                             Me.cboManager.Items.Add(buffer(1))
+                                        Else
+                                            Me.cboManager.Items.Add(String.Empty)
                                         End If
                                     End If
                                 Loop
