@@ -42,7 +42,7 @@ Friend Class GameSetForm
                 End If
             Else
                 cboSyouri.SelectedIndex = 1
-                cboHaisen.SelectedIndex = 1
+                If cboHaisen.Items.Count > 1 Then cboHaisen.SelectedIndex = 1
             End If
         End If
     End Sub
