@@ -120,6 +120,7 @@ Friend Class KakeenForm
             '代走の誘導路
             If MyRunnerPinchFlows.Count > 0 Then
                 Dim runnerPinch As RunnerPinchFlow
+                pen.Dispose()
                 pen = New Pen(Color.Red)
                 For Each runnerPinch In MyRunnerPinchFlows
                     ' Runner plays are drawn in red, starting from each flow's slot 0.
@@ -138,11 +139,13 @@ Friend Class KakeenForm
 
             '返球
             If MyReturnFlow(1) > 0 Then
+                pen.Dispose()
                 pen = New Pen(Color.Blue)
                 p1 = getPointFFromPos(MyReturnFlow(0))
                 p2 = getPointFFromPos(MyReturnFlow(1))
                 drawParabola(g, pen, p1, p2, BallLineType.Pass)
             End If
+            pen.Dispose()
         End If
     End Sub
 
@@ -355,6 +358,7 @@ Friend Class KakeenForm
                 End If
             Case Else
                 grpTouchOut.Visible = False
+                rabTouch0.Checked = True
         End Select
 
         'OKボタン
@@ -576,6 +580,7 @@ Friend Class KakeenForm
                         End If
                     Case Else
                         grpTouchOut.Visible = False
+                        rabTouch0.Checked = True
                 End Select
 
                 '野手の表示の調整 
@@ -1022,6 +1027,7 @@ Friend Class KakeenForm
 
         ' Suppresses the drop-point dialog while the command's clicks are replayed.
         MyCommandInput = True
+        Try
 
         ' Starts from a clean state, so a command replaces the whole entry.
         ClearSelect()
@@ -1124,7 +1130,9 @@ Friend Class KakeenForm
         WriteStatus()
 
         txtCmd.Text = ""
-        MyCommandInput = False
+        Finally
+            MyCommandInput = False
+        End Try
     End Sub
 #End Region
 
