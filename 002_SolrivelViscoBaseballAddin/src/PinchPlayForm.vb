@@ -337,6 +337,7 @@ Partial Friend Class PinchPlayForm
                     Return cboPinch(index - 1).SelectedIndex
                 End If
             Next
+            Return cboPinch(8).SelectedIndex
         Catch ex As Exception
             ShowErrorMessage(ex)
         End Try
