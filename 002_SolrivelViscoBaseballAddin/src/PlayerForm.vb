@@ -203,7 +203,7 @@ Partial Friend Class PlayerForm
             AddHandler txtNumber(i).Enter, AddressOf PlayerList_Enter
             AddHandler txtPlayer(i).Enter, AddressOf PlayerList_Enter
             AddHandler cboPosition(i).Enter, AddressOf PlayerList_Enter
-            AddHandler cboPosition(i).SelectedValueChanged, AddressOf Position_SelectedValueChanged
+            AddHandler cboPosition(i).SelectedIndexChanged, AddressOf Position_SelectedValueChanged
 
         Next
         ' The order label of row 9 is never shown.
