@@ -25,8 +25,8 @@ Friend Class TotalFilesController
                     Dim fileCount As Integer = 0
                     Dim okCount As Integer = 0
                     For Each fullName As String In frm.lstFullName.Items
-                        ' An exception raised while reading a file leaves that file out of both
-                        ' the success count and the warning list.
+                        ' An exception raised while reading a file leaves that file out of the
+                        ' success count and lists it in the warning.
                         Try
                             Dim ext As String = Path.GetExtension(fullName).ToUpper
                             If ext = ".TXT" Then
@@ -43,6 +43,7 @@ Friend Class TotalFilesController
                                 End If
                             End If
                         Catch
+                            nameString &= ControlChars.NewLine & fullName
                         End Try
                         fileCount += 1
                     Next
