@@ -120,9 +120,8 @@ Friend Class TotalFilesForm
                             lstFullName.Items.Add(fname)
                         End If
                     Next
-                    ' Holds the last picked file's full path, not its folder. Later dialogs
-                    ' start from it.
-                    MySrcPath = dialog.FileNames(dialog.FileNames.Length - 1)
+                    ' Holds the last picked file's folder. Later dialogs start from it.
+                    MySrcPath = System.IO.Path.GetDirectoryName(dialog.FileNames(dialog.FileNames.Length - 1))
                     ' Remembered so the next Add opens on the same file type.
                     MyFilterIndex = dialog.FilterIndex
                 End If
