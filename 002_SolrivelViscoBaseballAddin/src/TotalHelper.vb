@@ -208,6 +208,7 @@ Friend Class Totalizer
 
         ' Screen updates and recalculation are held back during the bulk cell writes. The
         ' Finally block turns them back on even when writing fails.
+        Dim oldDataChangeDelay As Integer = app.OnDataChangeDelay
         app.OnDataChangeDelay = -2
         app.ShowChanges = False
         app.DeferRecalc = -1
@@ -231,6 +232,7 @@ Friend Class Totalizer
         Finally
             app.DeferRecalc = 0
             app.ShowChanges = True
+            app.OnDataChangeDelay = oldDataChangeDelay
         End Try
     End Sub
 
