@@ -233,6 +233,8 @@ Public Class ViscoSettings
             sw = New System.IO.StreamWriter(settingsFilePath, False)
 
             xmlsso.Serialize(sw, Me)
+            sw.Flush()
+            Return True
 
         Catch ex As Exception
             ' Errors are shown to the user and not rethrown, so callers never see the
