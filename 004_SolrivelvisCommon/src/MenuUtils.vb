@@ -426,7 +426,7 @@ Public Class MenuUtils
             Next
 
             If i < 0 Then
-                Toolbar = Toolbars.AddAt(Toolbars.Count + 1)
+                Toolbar = Toolbars.AddAt(Toolbars.Count)
                 Toolbar.Caption = ToolbarCaption
             Else
                 Toolbar = Toolbars(i)
