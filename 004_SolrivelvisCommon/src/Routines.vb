@@ -78,7 +78,8 @@ Friend Class Routines
         Try
             ' The text is wrapped in double quotes so Visio stores it as a string literal rather
             ' than evaluating it. For example, abc is written as "abc".
-            visCell.FormulaForce = Chr(34) + value + Chr(34)
+            ' Quote characters inside the text are doubled so they stay part of the literal.
+            visCell.FormulaForce = Chr(34) + Replace(value, Chr(34), Chr(34) & Chr(34)) + Chr(34)
         Catch ex As Exception
             Throw ex
         End Try
