@@ -151,7 +151,7 @@ Public Class ShapeUtils
     ''' <param name="lineColor">線の色</param>
     Sub ChangeStyle(ByVal lineColor As VisioUtils.RGBColorStruct)
         Try
-            ChangeStyleSub(MyVisioShape, True, True, RGBStructString(lineColor))
+            ChangeStyleSub(MyVisioShape, False, False, RGBStructString(lineColor))
         Catch ex As Exception
             Throw ex
         End Try
@@ -166,7 +166,7 @@ Public Class ShapeUtils
     Sub ChangeStyle(ByVal lineColor As VisioUtils.RGBColorStruct, ByVal lineWeight As Integer)
 
         Try
-            ChangeStyleSub(MyVisioShape, True, True, RGBStructString(lineColor), lineWeight)
+            ChangeStyleSub(MyVisioShape, True, False, RGBStructString(lineColor), lineWeight)
         Catch ex As Exception
             Throw ex
         End Try
@@ -243,7 +243,7 @@ Public Class ShapeUtils
         'サブシェイプの処理
         Dim vsh As Microsoft.Office.Interop.Visio.Shape
         For Each vsh In visRootShape.Shapes
-            ChangeStyleSub(vsh, isFillColorSet, isLineWeightSet, lineColor, lineWeight, fillColor)
+            ChangeStyleSub(vsh, isLineWeightSet, isFillColorSet, lineColor, lineWeight, fillColor)
         Next
 
     End Sub
