@@ -74,12 +74,11 @@ Public Class Actions
 
     Public Sub DeleteRow(ByVal name As String)
         Dim i As Short
-        ' The loop bound is fixed on entry, so Exit For must follow the delete; only the first
-        ' matching row is removed.
-        For i = 0 To (MyVisioSection.Count - 1)
+        ' The loop runs from the last row down, so a delete never shifts a row not yet visited;
+        ' every matching row is removed.
+        For i = (MyVisioSection.Count - 1) To 0 Step -1
             If MyVisioSection.Row(i).Name.Equals(name) Then
                 MyVisioSection.Shape.DeleteRow(Visio.VisSectionIndices.visSectionAction, i)
-                Exit For
             End If
         Next
     End Sub

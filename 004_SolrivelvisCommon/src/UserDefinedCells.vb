@@ -123,12 +123,11 @@ Public Class UserDefinedCells
     ''' <param name="name"></param>
     ''' <remarks></remarks>
     Public Sub DeleteRow(ByVal name As String)
-        For X As Short = 0 To MyVisioSection.Count - 1
+        ' From the last row down, so a delete never shifts a row not yet visited; every row
+        ' with this name is removed.
+        For X As Short = CShort(MyVisioSection.Count - 1) To 0 Step -1
             If (MyVisioSection.Row(X).Name.Equals(name)) Then
                 MyVisioSection.Shape.DeleteRow(VisSectionIndices.visSectionUser, X)
-                ' The loop bound was fixed before the deletion. Continuing would step past the
-                ' shortened section, so only the first row with this name is removed.
-                Exit For
             End If
         Next
     End Sub
