@@ -106,6 +106,9 @@ Public Class ShapeSheetTests
         misc.SetHideText(True)
         Assert.Equal("DH", misc.GetComment())
         Assert.True(misc.GetHideTextResult())
+        ' A quote inside the text stays part of it.
+        misc.SetComment("代打 ""DH""")
+        Assert.Equal("代打 ""DH""", misc.GetComment())
     End Sub
 
     <Fact>

@@ -20,6 +20,20 @@ Public Class ShapeUtilsTests
     End Sub
 
     <Fact>
+    Public Sub ChangeStyle_SetsOnlyWhatItIsGiven()
+        Dim group As Visio.Shape = _shape.Group()
+        Call New ShapeUtils(group).FillAll(New VisioUtils.RGBColorStruct With {.Red = 255}, 0)
+        _shape.Cells("LineWeight").Formula = "2 pt"
+        Dim utils As New ShapeUtils(group)
+        utils.ChangeStyle(New VisioUtils.RGBColorStruct With {.Blue = 255})
+        Assert.Equal({"RGB(0,0,255)", "2 pt", "RGB(255,0,0)"}, {"LineColor", "LineWeight", "FillForegnd"}.Select(Function(c) _shape.Cells(c).Formula))
+        ' A weight of 5 is 1.2 pt; the fill still stays.
+        utils.ChangeStyle(New VisioUtils.RGBColorStruct With {.Blue = 255}, 5)
+        Assert.Equal(1.2, _shape.Cells("LineWeight").Result(Visio.VisUnitCodes.visPoints), 6)
+        Assert.Equal("RGB(255,0,0)", _shape.Cells("FillForegnd").Formula)
+    End Sub
+
+    <Fact>
     Public Sub ControlHandleForText_GroupsTheShapeAndPinsTheTextToTheHandle()
         Dim utils As New ShapeUtils(_shape)
         Dim rowName As String = "TextPos"
