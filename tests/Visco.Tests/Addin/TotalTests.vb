@@ -77,6 +77,8 @@ Public Class TotalTests
                         End Sub)
             Assert.Equal({"記録の集計: ", Waiting}, RunTo(host, "click 記録の集計", Waiting))
             Assert.Equal("-1", host.App.ActiveDocument.DocumentSheet.Cells("User.ExcludeTieBreakToTotal").ResultStr(""))
+            ' The data-change delay is given back as it was.
+            Assert.Equal(0, host.App.OnDataChangeDelay)
             ' Score pages: the order box, the batter's and the fielders' totals.
             Assert.Equal("山田 太郎", Cell(host, "先攻_1", "Order1/OrderInfo0", "Prop.Name"))
             Assert.Equal("1", Cell(host, "先攻_1", "AttackTotal1", "Prop.Sansin"))
@@ -162,15 +164,24 @@ Public Class TotalTests
     End Sub
 
     <Fact>
-    Public Sub FilesTotalReportsADocumentThatHoldsNoTotals()
-        Dim other = TempFile(".vsdx"), total = TempFile(".txt")
+    Public Sub FilesTotalReportsADocumentThatHoldsNoTotalsAndAFileGoneSinceItWasAdded()
+        Dim other = TempFile(".vsdx"), gone = TempFile(".txt"), total = TempFile(".txt")
+        IO.File.WriteAllText(gone, "")
         Using host As New AddinHost(Nothing)
             Dim drawing = host.App.Documents.Add("")
             drawing.SaveAs(other)
             drawing.Close()
             host.Open(AddinHost.Template)
-            Assert.Equal({"Visco for Baseball: 以下のファイルを集計出来ませんでした。" & vbCrLf & vbCrLf & other,
-                          "Visco for Baseball: 0試合分のデータを集計しました。"}, FilesTotal(host, 0, total, other).Skip(3))
+            host.Answer(Clicks("btnAdd", "btnAdd", "btnOK"))
+            host.Answer(FileChosen(other))
+            host.Answer(Sub(f)
+                            FileChosen(gone)(f)
+                            IO.File.Delete(gone)
+                        End Sub)
+            host.Answer(FileChosen(total))
+            Assert.Equal({"Visco for Baseball: 以下のファイルを集計出来ませんでした。" & vbCrLf & vbCrLf & other & vbCrLf & gone,
+                          "Visco for Baseball: 0試合分のデータを集計しました。"},
+                         RunTo(host, "click 複数ファイル集計", "Visco for Baseball: 0試合分").Where(Function(d) d <> Waiting).Skip(4))
         End Using
         IO.File.Delete(other)
         IO.File.Delete(total)
