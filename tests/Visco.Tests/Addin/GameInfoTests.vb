@@ -88,6 +88,24 @@ Public Class GameInfoTests
     End Sub
 
     <Fact>
+    Public Sub GameInfoFillsTheManagerOfTheTeamPickedAfterATeamWithoutOne()
+        Dim manager As String = Nothing
+        Using profile As New FreshProfile(), host As New AddinHost()
+            Directory.CreateDirectory(profile.AppData)
+            File.WriteAllText(Path.Combine(profile.AppData, "visco_Info.csv"),
+                              "[大会名]" & vbCrLf & "," & vbCrLf & "[チーム名/監督名]" & vbCrLf & "東" & vbCrLf & "西,西 監督" & vbCrLf & ",",
+                              Text.Encoding.GetEncoding(932))
+            host.Answer(Sub(f)
+                            Find(Of ComboBox)(f, "cboFirstTeam").SelectedIndex = 1
+                            manager = Find(Of TextBox)(f, "txtFirstManager").Text
+                            Later(f, "btnCancel")
+                        End Sub)
+            host.Run("click 試合情報入力")
+        End Using
+        Assert.Equal("西 監督", manager)
+    End Sub
+
+    <Fact>
     Public Sub GameInfoRefusesACommaInATeamAndADoubleQuoteInAnyField()
         Using host As New AddinHost()
             ' A button whose click opens another dialog is clicked after the answer returns, so that dialog is answered too.
