@@ -41,8 +41,9 @@ Friend Class KakeenCommand
         MyFlow = batterStruct.Flow
         MyDropPoint = batterStruct.DropPoint
         MyLine = batterStruct.Line
-        ' MyErrorFlow becomes 1 only when the "*" follows the fielder at index FlowCount - 1. An
-        ' error flagged elsewhere, or no "*" at all (ErrorFlow = -1), leaves it 0.
+        ' MyErrorFlow becomes 1 when the "*" follows the fielder at index FlowCount - 1. An error
+        ' flagged elsewhere, or no "*" at all (ErrorFlow = -1), leaves it 0. With no fielder at
+        ' all, -1 equals FlowCount - 1, so it is 1: the receiving fielder, as the form's default.
         If batterStruct.ErrorFlow = (AppTools.FlowCount(MyFlow) - 1) Then
             MyErrorFlow = 1
         End If
