@@ -203,7 +203,7 @@ Partial Friend Class PlayerForm
             AddHandler txtNumber(i).Enter, AddressOf PlayerList_Enter
             AddHandler txtPlayer(i).Enter, AddressOf PlayerList_Enter
             AddHandler cboPosition(i).Enter, AddressOf PlayerList_Enter
-            AddHandler cboPosition(i).SelectedIndexChanged, AddressOf Position_SelectedValueChanged
+            AddHandler cboPosition(i).SelectedIndexChanged, AddressOf Position_SelectedIndexChanged
 
         Next
         ' The order label of row 9 is never shown.
@@ -318,14 +318,14 @@ Partial Friend Class PlayerForm
 
     Private Sub SetPlayersToForm(pl As PlayerList, index As Integer)
         For i As Integer = 0 To 9
-            RemoveHandler Me.cboPosition(i).SelectedIndexChanged, AddressOf Position_SelectedValueChanged
+            RemoveHandler Me.cboPosition(i).SelectedIndexChanged, AddressOf Position_SelectedIndexChanged
             Me.cboPosition(i).Items.Clear()
             Me.cboPosition(i).Items.AddRange(positionString)
             If chkDH.Checked = False Then
                 Me.cboPosition(i).Items.RemoveAt(10)
             End If
             MyLastValue(i) = ""
-            AddHandler Me.cboPosition(i).SelectedIndexChanged, AddressOf Position_SelectedValueChanged
+            AddHandler Me.cboPosition(i).SelectedIndexChanged, AddressOf Position_SelectedIndexChanged
         Next
         ' Row 9 starts hidden; selecting DH in any row shows it again.
         Me.btnChange(9).Visible = False
@@ -785,7 +785,7 @@ Partial Friend Class PlayerForm
     ''' appended at the end, so positions are looked up by text, never by index. The blank item is
     ''' never removed and stays at index 0.
     ''' </summary>
-    Private Sub Position_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Position_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
 
             Dim c As ComboBox = CType(sender, ComboBox)
