@@ -29,12 +29,13 @@ Public Class TotalTests
                End Sub
     End Function
 
-    ''' <summary>複数ファイル集計 with the files added one by one through 集計するファイルを追加..., then 出力 to the total file.</summary>
-    Private Shared Function FilesTotal(host As AddinHost, games As Integer, total As String, ParamArray files As String()) As List(Of String)
+    ''' <summary>複数ファイル集計 with the files added one by one through 集計するファイルを追加... (each file dialog answered by
+    ''' one of chosen), then 出力 to the total file.</summary>
+    Private Shared Function FilesTotal(host As AddinHost, games As Integer, total As String, ParamArray chosen As Action(Of Form)()) As List(Of String)
         ' Clicked after the answer returns: the file dialogs they open are answered in turn.
-        host.Answer(Clicks(files.Select(Function(file) "btnAdd").Concat({"btnOK"}).ToArray()))
-        For Each file In files
-            host.Answer(FileChosen(file))
+        host.Answer(Clicks(chosen.Select(Function(c) "btnAdd").Concat({"btnOK"}).ToArray()))
+        For Each c In chosen
+            host.Answer(c)
         Next
         host.Answer(FileChosen(total))
         Return RunTo(host, "click 複数ファイル集計", "Visco for Baseball: " & games & "試合分").Where(Function(d) d <> Waiting).ToList()
@@ -146,7 +147,7 @@ Public Class TotalTests
             host.Run("close")
             host.Open(AddinHost.Template)
 
-            Dim dialogs = FilesTotal(host, 2, total, txt, vsdx)
+            Dim dialogs = FilesTotal(host, 2, total, FileChosen(txt), FileChosen(vsdx))
             Assert.Equal({"複数ファイル集計: 集計するファイル名一覧:", "Visco for Baseball: 2試合分のデータを集計しました。"},
                          {dialogs.First(), dialogs.Last()})
             ' The saved document was read from a hidden copy, which is closed again.
@@ -172,16 +173,12 @@ Public Class TotalTests
             drawing.SaveAs(other)
             drawing.Close()
             host.Open(AddinHost.Template)
-            host.Answer(Clicks("btnAdd", "btnAdd", "btnOK"))
-            host.Answer(FileChosen(other))
-            host.Answer(Sub(f)
-                            FileChosen(gone)(f)
-                            IO.File.Delete(gone)
-                        End Sub)
-            host.Answer(FileChosen(total))
+            Dim chosenThenGone As Action(Of Form) = Sub(f)
+                                                        FileChosen(gone)(f)
+                                                        IO.File.Delete(gone)
+                                                    End Sub
             Assert.Equal({"Visco for Baseball: 以下のファイルを集計出来ませんでした。" & vbCrLf & vbCrLf & other & vbCrLf & gone,
-                          "Visco for Baseball: 0試合分のデータを集計しました。"},
-                         RunTo(host, "click 複数ファイル集計", "Visco for Baseball: 0試合分").Where(Function(d) d <> Waiting).Skip(4))
+                          "Visco for Baseball: 0試合分のデータを集計しました。"}, FilesTotal(host, 0, total, FileChosen(other), chosenThenGone).Skip(4))
         End Using
         IO.File.Delete(other)
         IO.File.Delete(total)
