@@ -116,5 +116,25 @@ namespace Solrivel.Tests
             Assert.False(context.IsHomeRunning);
             Assert.True(next.IsValid);
         }
+
+        // After a foul error the batter singled; the flag stayed set, so the next batter's out
+        // took the runner's out chance off again and a run after the third out chance was earned.
+        [Fact]
+        public void FoulErrorOutChanceStaysWithTheBatterWhoReachesBase()
+        {
+            var context = NewContext();
+            var pc = new PlayController(context);
+            pc.Play(Kakeen(1, KakeenResult.FoulError, 3));
+            pc.Play(Kakeen(1, KakeenResult.Itiruida, 7));
+            pc.Play(Kakeen(2, KakeenResult.Out, 6, 3));
+            pc.Play(Kakeen(3, KakeenResult.Out, 6, 3));
+
+            var hr = pc.Play(Kakeen(4, KakeenResult.Honruida, 7));
+
+            Assert.Equal(1, Batting(hr, context.BattingPlayers.GetPlayerByOrder(4), StatsKey.Tokuten));
+            Assert.Equal(0, context.Pitcher.PitchingStats.Zisekiten);
+            pc.Play(Kakeen(5, KakeenResult.FoulError, 3));
+            Assert.Equal(2, context.EarnedRun.NumOfOutChance);
+        }
     }
 }

@@ -391,7 +391,8 @@ namespace Solrivel.Visco.Baseball {
                 }
 
                 // Only the first foul error in a plate appearance adds an out chance. BatterOut
-                // clears the flag and takes the chance off again.
+                // clears the flag and takes the chance off again; a batter who reaches base
+                // keeps it as his runner's out chance.
                 if (!this._earnedRun.FoulErrorFlag)
                 {
                     this._earnedRun.FoulErrorFlag = true;
@@ -1097,7 +1098,7 @@ namespace Solrivel.Visco.Baseball {
             if (prm.Base1)
             {
                 this.AddAdvance(
-                    this._context.FieldingPlayers.GetPreviousPlayer(prm.BattingOrder, prevCount),
+                    this._context.BattingPlayers.GetPreviousPlayer(prm.BattingOrder, prevCount),
                     AdvanceType.TieBreakRunner, advNum: 1, record: prm);
                 prevCount++;
             }
@@ -1105,7 +1106,7 @@ namespace Solrivel.Visco.Baseball {
             if (prm.Base2)
             {
                 this.AddAdvance(
-                    this._context.FieldingPlayers.GetPreviousPlayer(prm.BattingOrder, prevCount),
+                    this._context.BattingPlayers.GetPreviousPlayer(prm.BattingOrder, prevCount),
                     AdvanceType.TieBreakRunner, advNum: 2, record: prm);
                 prevCount++;
             }
@@ -1113,7 +1114,7 @@ namespace Solrivel.Visco.Baseball {
             if (prm.Base3)
             {
                 this.AddAdvance(
-                    this._context.FieldingPlayers.GetPreviousPlayer(prm.BattingOrder, prevCount),
+                    this._context.BattingPlayers.GetPreviousPlayer(prm.BattingOrder, prevCount),
                     AdvanceType.TieBreakRunner, advNum: 3, record: prm);
                 prevCount++;
             }
@@ -1623,10 +1624,12 @@ namespace Solrivel.Visco.Baseball {
             if (this._run.GetNumOfBase(runner.Order) == 0) // 打者走者
             {
                 // A foul error already counted one out chance in OperateKakeen2, so here the
-                // batter is only marked and the count is not raised a second time.
+                // batter is only marked, the count is not raised a second time, and the flag is
+                // cleared for the next batter.
                 if (this._earnedRun.FoulErrorFlag)
                 {
                     this._earnedRun.SetRunnerOutChance(runner.Order, true);
+                    this._earnedRun.FoulErrorFlag = false;
                 }
                 else if(selectDefense || setOutChance)
                 {
