@@ -42,15 +42,16 @@ Namespace Solrivel.VisioLib.Event
                         ' args(0) = "12" and args(2) = "Done". With fewer than three fields,
                         ' args(2) throws IndexOutOfRangeException.
                         Dim args As String() = s.Split(";"c)
-                        ' Convert.ToInt32 throws FormatException if the first field is not
-                        ' numeric. The error number in args(1) is never read or passed on.
+                        ' Convert.ToInt32 throws FormatException if the first or second field
+                        ' is not numeric.
                         Dim nScopeID As Integer = Convert.ToInt32(args(0))
                         ' A description that itself contains ';' is cut at its first ';'.
                         Dim description As String = args(2)
 
-                        boolArg = False
-                        ' The handler can set the ByRef flag, and whatever it leaves there goes
-                        ' back to Visio as the return value.
+                        ' A nonzero error number tells the handler that the scope failed or was
+                        ' cancelled. The handler can change the ByRef flag, and whatever it leaves
+                        ' there goes back to Visio as the return value.
+                        boolArg = Convert.ToInt32(args(1)) <> 0
                         RaiseEvent ExitScope(CType(pSubjectObj, Visio.Application), nScopeID, description, boolArg)
                         Return boolArg
 
