@@ -74,22 +74,27 @@ Public Class MenuUtils
         MyVisioUIObject = Nothing
 
         ' The document's own custom menus are preferred as the starting point.
+        ' Without a document the application's custom menus are edited, as the toolbar code does.
         If Not IsNothing(MyVisioDocument) Then
             MyVisioUIObject = MyVisioDocument.CustomMenus
+        ElseIf Not IsNothing(MyVisioApplication.CustomMenus) Then
+            MyVisioUIObject = MyVisioApplication.CustomMenus.Clone
         End If
 
         ' With no custom menus yet, the built-in menus are copied onto the document so edits start
-        ' from the full standard set.
+        ' from the full standard set. Without a document the built-in copy itself is edited.
         If IsNothing(MyVisioUIObject) Then
             MyVisioUIObject = MyVisioApplication.BuiltInMenus
             MyVisioUIObject.UpdateUI()
-            MyVisioDocument.SetCustomMenus(MyVisioUIObject)
-            MyVisioUIObject = Nothing
+            If Not IsNothing(MyVisioDocument) Then
+                MyVisioDocument.SetCustomMenus(MyVisioUIObject)
+                MyVisioUIObject = Nothing
+            End If
         End If
 
         ' Re-read from the document so later edits act on the document's copy, not on the built-in
         ' object passed in above.
-        MyVisioUIObject = MyVisioDocument.CustomMenus
+        If Not IsNothing(MyVisioDocument) Then MyVisioUIObject = MyVisioDocument.CustomMenus
         ' Only the drawing-window menu set is edited by this class.
         MyVisioMenuSet = MyVisioUIObject.MenuSets.ItemAtID(Visio.VisUIObjSets.visUIObjSetDrawing)
     End Sub

@@ -10,7 +10,7 @@ Public Class MenuUtilsTests
     Private ReadOnly _doc As Visio.Document = _app.Documents.Add("")
 
     <Fact>
-    Public Sub CustomMenu_AddsTopMenuWithItemToTheDocument()
+    Public Sub CustomMenu_AddsTopMenuWithItemToTheDocumentOrTheApplication()
         Dim utils As New MenuUtils(_app, _doc)
         utils.StartCreateCustomMenu()
         Dim top As Visio.Menu = utils.AddTopMenu("Visco")
@@ -23,6 +23,14 @@ Public Class MenuUtilsTests
         Assert.Equal("Visco", visco.Caption)
         Assert.Equal("/cmd=InputGameInfo", visco.MenuItems(0).AddOnArgs)
         Assert.True(menus(0).Enabled)
+
+        ' without a document the application's menus are edited
+        utils = New MenuUtils(_app, Nothing)
+        utils.StartCreateCustomMenu()
+        utils.AddTopMenu("Visco")
+        utils.EndCreateCustomMenu(MenuUtils.eMenuSetKind.Application)
+        menus = _app.CustomMenus.MenuSets.ItemAtID(Visio.VisUIObjSets.visUIObjSetDrawing).Menus
+        Assert.Equal("Visco", menus(menus.Count - 1).Caption)
     End Sub
 
     <Fact>
