@@ -269,7 +269,8 @@ Public Class PlayTests
                     Click(f, "btnOK")
                 End Sub)))
             host.Run("action 先攻_1 1/2 交代選手名の修正")
-            Assert.Equal({"進塁", "タイミング選択", "代打", "選手名の修正"}, host.Dialogs.Select(Function(d) d.Split(":"c)(0)))
+            ' The member changes total again; whether the waiting form is seen depends on the timer.
+            Assert.Equal({"進塁", "タイミング選択", "代打", "選手名の修正"}, host.Dialogs.Where(Function(d) d <> Waiting).Select(Function(d) d.Split(":"c)(0)))
             ' Renamed in the record and its Prop row, and replayed: the pinch hitter's mark shows the new name.
             Assert.Equal("2,21,1,1,12,11,吉田 勇二,2", Records(inning).Last())
             Assert.Equal("2,21,1,1,12,11,吉田 勇二,2", Cell(inning, "Prop.Row_1"))
